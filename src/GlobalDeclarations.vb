@@ -1,0 +1,81 @@
+Module GlobalDeclarations
+
+    Friend RENVEVIAAppName As String = "Pulsation Frequency Analysis"
+    Friend ProjectPathName As String = ""
+    Friend EXE_Mode As Boolean = False
+    Friend MessageManager As New MessageMgr
+    Friend FORMMDI As MDI_Form
+    Friend FORMWorkspace As Form
+    Friend FORMInput As Form
+    Friend FORMVisual As Form
+
+    Friend Enum pfaAccessEnum
+        pfaAccessIgnore = 0
+        pfaAccessUse = 1
+    End Enum
+
+    Friend Enum analysisTypeEnum
+        analysisTypeSteady = 0
+        analysisTypeTransientWH = 1
+    End Enum
+
+    Friend Enum JunctionType
+        Flow = 3
+        BOUNDARY = 3
+        Pump = 17
+        PV = 17
+    End Enum
+
+    Friend Enum PumpType
+        Centrifugal = 0
+        FixedFlowrate = 1
+        ReciprocatingGas = 6
+    End Enum
+
+    Friend Enum PDFlowrateType
+        FixedSuctDisch = 1
+        FixedSpeedStroke = 2
+    End Enum
+
+    Friend Enum AppNumEnum
+        PumpTransientAnalysis = 9
+        ReciprocatingCompressor = 20
+    End Enum
+
+    Friend Enum App_ID
+        PipelineStudioapp_Id = AppNumEnum.PumpTransientAnalysis
+        Compscapeapp_Id = AppNumEnum.ReciprocatingCompressor
+    End Enum
+
+    Friend Enum pulsationFreqAnalysisModeEnum
+        None = 0
+        NaturalFrequencyEvaluation = 1
+        SteadyStatePulsation = 2
+    End Enum
+
+    Friend Enum pfacutofftypeEnum
+        pfacutofftypeUser = 0
+        pfacutofftypePDPump = 1
+    End Enum
+
+    Friend Enum PFAPulseSourceEnum
+        PFAPulseSourcePDPump = 0
+        PFAPulseSourceOther = 1
+    End Enum
+
+    Friend Enum transFilePipeEnum
+        transFilePipePressureStatic
+        transFilePipeMassFlow
+        transFilePipeSonicVelocity
+    End Enum
+
+    Friend Enum MaxMinEnum
+        MaxFlag
+        MinFlag
+    End Enum
+
+    Friend Enum diaChangeEnum
+        diaSolverReduced
+    End Enum
+
+End Module

@@ -1,0 +1,86 @@
+Module Units_Mod
+
+    ''' <summary>
+    ''' Unit families, by the numbers the callers load into unit lists.
+    ''' </summary>
+    Friend Enum UnitFamily
+        Length = 1
+        Velocity = 2
+        MassFlow = 3
+        Pressure = 11
+        Time = 24
+        Force = 36
+    End Enum
+
+    Private Structure UnitInfo
+        Friend Family As UnitFamily
+        Friend Factor As Double
+        Friend Offset As Double
+    End Structure
+
+    ' Internal units: feet, ft/s, lbm/s, psia, seconds, lbf. Internal value = value * Factor + Offset.
+    Private ReadOnly Units As New Dictionary(Of String, UnitInfo)(StringComparer.OrdinalIgnoreCase)
+
+    Sub New()
+        AddUnits(UnitFamily.Length, {"feet", "inches", "meters", "cm", "mm", "miles", "km"}, {1, 1 / 12, 3.2808399, 0.032808399, 0.0032808399, 5280, 3280.8399})
+        AddUnits(UnitFamily.Velocity, {"feet/sec", "meters/sec", "feet/min", "km/hr"}, {1, 3.2808399, 1 / 60, 0.91134442})
+        AddUnits(UnitFamily.MassFlow, {"lbm/sec", "lbm/min", "lbm/hr", "kg/sec", "kg/min", "kg/hr"}, {1, 1 / 60, 1 / 3600, 2.2046226, 2.2046226 / 60, 2.2046226 / 3600})
+        AddUnits(UnitFamily.Pressure, {"psia", "psig", "kPa", "kPa (g)", "bar", "bar (g)", "MPa", "atm"}, {1, 1, 0.14503774, 0.14503774, 14.503774, 14.503774, 145.03774, 14.695949})
+        Units("psig") = New UnitInfo With {.Family = UnitFamily.Pressure, .Factor = 1, .Offset = 14.695949}
+        Units("kPa (g)") = New UnitInfo With {.Family = UnitFamily.Pressure, .Factor = 0.14503774, .Offset = 14.695949}
+        Units("bar (g)") = New UnitInfo With {.Family = UnitFamily.Pressure, .Factor = 14.503774, .Offset = 14.695949}
+        AddUnits(UnitFamily.Time, {"seconds", "minutes", "hours", "days", "milliseconds"}, {1, 60, 3600, 86400, 0.001})
+        AddUnits(UnitFamily.Force, {"lbf", "N", "kN", "kgf"}, {1, 0.22480894, 224.80894, 2.2046226})
+    End Sub
+
+    Private Sub AddUnits(ByVal Family As UnitFamily, ByVal Names() As String, ByVal Factors() As Double)
+        For i As Integer = 0 To Names.Length - 1
+            Units(Names(i)) = New UnitInfo With {.Family = Family, .Factor = Factors(i)}
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Converts between two units of one family. An empty or "None" unit leaves the value as it is.
+    ''' </summary>
+    Friend Function ConvertUnits(ByVal Value As Double, ByVal FromUnits As String, ByVal ToUnits As String) As Double
+        If Not UnitsExist(FromUnits) OrElse Not UnitsExist(ToUnits) Then Return Value
+        Dim FromInfo As UnitInfo = Units(FromUnits)
+        Dim ToInfo As UnitInfo = Units(ToUnits)
+        If FromInfo.Family <> ToInfo.Family Then Throw New ArgumentException("Units " & FromUnits & " and " & ToUnits & " do not measure the same quantity.")
+        Return (Value * FromInfo.Factor + FromInfo.Offset - ToInfo.Offset) / ToInfo.Factor
+    End Function
+
+    Friend Function ConvertToInternalUnits(ByVal Value As Double, ByVal FromUnits As String) As Single
+        If Not UnitsExist(FromUnits) Then Return CSng(Value)
+        Dim Info As UnitInfo = Units(FromUnits)
+        Return CSng(Value * Info.Factor + Info.Offset)
+    End Function
+
+    Friend Function ConvertPressure(ByVal Value As Single, ByVal FromUnits As String, ByVal ToUnits As String, ByVal Elevation As Single) As Single
+        Return CSng(ConvertUnits(Value, FromUnits, ToUnits))
+    End Function
+
+    Friend Function Convert_To_seconds(ByVal Value As Single, ByVal FromUnits As String) As Single
+        Return CSng(ConvertUnits(Value, FromUnits, "seconds"))
+    End Function
+
+    Friend Function Convert_From_seconds(ByVal Value As Single, ByVal ToUnits As String) As Single
+        Return CSng(ConvertUnits(Value, "seconds", ToUnits))
+    End Function
+
+    ''' <summary>
+    ''' The factor that turns lbf into the given force units.
+    ''' </summary>
+    Friend Function Convert_From_lbf(ByVal ToUnits As String) As Single
+        Return CSng(ConvertUnits(1, "lbf", ToUnits))
+    End Function
+
+    Friend Function Convert_To_Feet(ByVal Value As Single, ByVal FromUnits As String) As Single
+        Return CSng(ConvertUnits(Value, FromUnits, "feet"))
+    End Function
+
+    Friend Function UnitNames(ByVal Family As UnitFamily) As List(Of String)
+        Return (From u In Units Where u.Value.Family = Family Select u.Key).ToList
+    End Function
+
+End Module
