@@ -91,11 +91,19 @@ Module FileIO_Mod
         If Target Is Nothing Then Throw New NullReferenceException(Names(Index - 1) & " is not set")
         Dim Member As MemberInfo = FindMember(Target.GetType, Names(Index))
         If Member Is Nothing Then Throw New MissingMemberException(Target.GetType.Name & " has no member """ & Names(Index) & """")
+        Dim NewValue As Object
         If Index = Names.Length - 1 Then
-            SetValue(Member, Target, ParseValue(Value, If(TypeOf Member Is FieldInfo, CType(Member, FieldInfo).FieldType, CType(Member, PropertyInfo).PropertyType)))
+            NewValue = ParseValue(Value, If(TypeOf Member Is FieldInfo, CType(Member, FieldInfo).FieldType, CType(Member, PropertyInfo).PropertyType))
         Else
-            SetValue(Member, Target, SetMember(GetValue(Member, Target), Names, Index + 1, Value))
+            NewValue = SetMember(GetValue(Member, Target), Names, Index + 1, Value)
         End If
+        ' A structure is changed through a ValueType variable, which Visual Basic does not copy.
+        Dim StructureValue As ValueType = TryCast(Target, ValueType)
+        If StructureValue IsNot Nothing Then
+            CType(Member, FieldInfo).SetValue(StructureValue, NewValue)
+            Return StructureValue
+        End If
+        SetValue(Member, Target, NewValue)
         Return Target
     End Function
 

@@ -26,7 +26,10 @@ Module SolverStandIn
             For TimeStep As Integer = 1 To TransientControl.TotalTimeSteps
                 Dim Pipes(MaxPipeIndex - 1)() As Single
                 For p As Integer = 0 To MaxPipeIndex - 1
-                    Pipes(p) = Series(p).Select(Function(Values) Values(TimeStep)).ToArray
+                    ReDim Pipes(p)(Series(p).Length - 1)
+                    For Station As Integer = 0 To Series(p).Length - 1
+                        Pipes(p)(Station) = Series(p)(Station)(TimeStep)
+                    Next
                 Next
                 SolverGasTransLoop.StaticPressureOfAllSectionsAcrossAllTime.Add(Pipes)
             Next
