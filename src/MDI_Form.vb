@@ -15,6 +15,24 @@ Friend Class MDI_Form
         LayoutMdi(MdiLayout.Cascade)
     End Sub
 
+    ''' <summary>
+    ''' The PFA check before the run, the run's results, the API 618 evaluation after it, and the
+    ''' run's messages.
+    ''' </summary>
+    Private Sub MNU_RunModel_Click(sender As Object, e As EventArgs) Handles MNU_RunModel.Click
+        Dim UsesPFA As Boolean = AnalysisType = analysisTypeEnum.analysisTypeTransientWH AndAlso pfaAccess = pfaAccessEnum.pfaAccessUse
+        If UsesPFA AndAlso Not CheckPFADataIsConsistent() Then Return
+        MessageManager.Clear()
+        If Not RunSolver() Then Return
+        If UsesPFA Then CheckAPI618()
+        Dim gif As New General_Info_Form
+        gif.HideHelp()
+        gif.Text = "Run Messages"
+        gif.LBL_Header.Text = "The run is complete. Messages:"
+        gif.ShowDataWithList(0, 0, MessageManager.Messages, True, True)
+        gif.ShowDialog(Me)
+    End Sub
+
     Private Sub MNU_Exit_Click(sender As Object, e As EventArgs) Handles MNU_Exit.Click
         Close()
     End Sub

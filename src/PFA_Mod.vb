@@ -672,7 +672,7 @@ Module PFA_Mod
                                             ' steady flow just read from the junction, or the
                                             ' pulse is reported as no longer valid.
                                             Dim pt As Single = .JPump.TransientData(0).YValue(1, 1)
-                                            Dim pt2 As Single = .JPump.TransientData(0).YValue(.JPump.TransientData(0).NumDataPoints - 1, 1)
+                                            Dim pt2 As Single = .JPump.TransientData(0).YValue(.JPump.TransientData(0).NumDataPoints, 1)
                                             If pt <> pt2 Or pt <> mvarInitialSteadyStateFlow Then
                                                 ValidationError.Add("The transient data on pump (" & JctText & ") is no longer a valid pulse.")
                                                 ValidationError.Add("Please go to the Pulsation Frequency Analysis panel in Analysis Setup and click OK to re-apply the pulse.")
@@ -695,7 +695,7 @@ Module PFA_Mod
                                                 Else
                                                     ' The same pulse-shape test as for the pump.
                                                     Dim pt As Single = .TransientData(0).YValue(1, 1)
-                                                    Dim pt2 As Single = .TransientData(0).YValue(.TransientData(0).NumDataPoints - 1, 1)
+                                                    Dim pt2 As Single = .TransientData(0).YValue(.TransientData(0).NumDataPoints, 1)
                                                     If pt <> pt2 Or pt <> mvarInitialSteadyStateFlow Then
                                                         ValidationError.Add("The transient data on assigned flow (" & JctText & ") is no longer a valid pulse.")
                                                         ValidationError.Add("Please go to the Pulsation Frequency Analysis panel in Analysis Setup and click OK to re-apply the pulse.")

@@ -10,6 +10,7 @@ Module Units_Mod
         Pressure = 11
         Time = 24
         Force = 36
+        Temperature = 40
     End Enum
 
     Private Structure UnitInfo
@@ -18,7 +19,7 @@ Module Units_Mod
         Friend Offset As Double
     End Structure
 
-    ' Internal units: feet, ft/s, lbm/s, psia, seconds, lbf. Internal value = value * Factor + Offset.
+    ' Internal units: feet, ft/s, lbm/s, psia, seconds, lbf, deg. R. Internal value = value * Factor + Offset.
     Private ReadOnly Units As New Dictionary(Of String, UnitInfo)(StringComparer.OrdinalIgnoreCase)
 
     Sub New()
@@ -30,6 +31,9 @@ Module Units_Mod
         Units("kPa (g)") = New UnitInfo With {.Family = UnitFamily.Pressure, .Factor = 0.14503774, .Offset = 14.695949}
         Units("bar (g)") = New UnitInfo With {.Family = UnitFamily.Pressure, .Factor = 14.503774, .Offset = 14.695949}
         AddUnits(UnitFamily.Time, {"seconds", "minutes", "hours", "days", "milliseconds"}, {1, 60, 3600, 86400, 0.001})
+        AddUnits(UnitFamily.Temperature, {"deg. R", "deg. F", "K", "deg. C"}, {1, 1, 1.8, 1.8})
+        Units("deg. F") = New UnitInfo With {.Family = UnitFamily.Temperature, .Factor = 1, .Offset = 459.67}
+        Units("deg. C") = New UnitInfo With {.Family = UnitFamily.Temperature, .Factor = 1.8, .Offset = 491.67}
         AddUnits(UnitFamily.Force, {"lbf", "N", "kN", "kgf"}, {1, 0.22480894, 224.80894, 2.2046226})
     End Sub
 
