@@ -298,7 +298,7 @@ Partial Public Class AS_Pulsation
 
     'NOTE THAT WE DON'T NEED TO CHECK PIPE SONIC VELOCITY HERE AS IT WOULD HAVE BEEN
     '       BEEN CHECKED PREVIOUSLY
-    Private Sub BTN_Pulsation_UpdateSectionsTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BTN_Pulsation_UpdateSectionsTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Pulsation_UpdateSectionsAndDuration.Click
 
         ' Raises the shortest pipe's section count and the stop time to the values computed by
         ' Check_Pulsation_Parameters. It only raises them when the current values fall short.
@@ -331,7 +331,7 @@ Partial Public Class AS_Pulsation
         'Convert to readable time
         If (duration < localPFAData.MinDurationSeconds) Then
             'Give one additional significant figure for rounding
-            Dim adjStopTime As Single = CSng(Math.Ceiling(startTime + (localPFAData.MinDurationSeconds * 100.0F)) / 100.0#)
+            Dim adjStopTime As Single = CSng(Math.Ceiling((startTime + localPFAData.MinDurationSeconds) * 100.0F) / 100.0#)
             Dim uAdj As Single = adjStopTime * Convert_From_seconds(localTransientData.bjr.TimeUnits)
             ' The stop time is stored back in the transient screen's own units, rounded to two
             ' decimals.
@@ -484,7 +484,7 @@ Partial Public Class AS_Pulsation
     ''' Select Case True takes the first checked option. In "None" mode nothing changes, so controls
     ''' keep their last enabled state.
     ''' </summary>
-    Private Sub disableOrEnableFieldsBasedOnSelections()
+    Private Sub disableOrEnableFieldsBasedOnSelections() Handles OPT_Mode_NaturalFreqEval.CheckedChanged, OPT_Mode_SSPulsation.CheckedChanged, OPT_PulseMagAuto.CheckedChanged, OPT_PulseMagUser.CheckedChanged, OPT_RecipCompressor.CheckedChanged, OPT_Other.CheckedChanged, CMB_Compressor.SelectedIndexChanged, CHK_UsePulsationResolution.CheckedChanged, CMB_AvgPressure_ToleranceType.SelectedIndexChanged
 
         Select Case True
 

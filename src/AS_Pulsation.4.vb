@@ -16,7 +16,7 @@ Partial Public Class AS_Pulsation
 
     ''' <remarks>This subrountine needs to be called everytime you leave the pulsation form to make sure that everything is properly
     ''' changed.</remarks>
-    Private Sub ValidateInput() Handles TXT_ExcitationRPMNumberOfHeads.TextChanged
+    Private Sub ValidateInput() Handles TXT_ExcitationRPMNumberOfHeads.TextChanged, TXT_Pulsation_MinSamples.TextChanged, TXT_CutoffFreqNumHeads.TextChanged, TXT_CutoffFreqPumpSpeed.TextChanged, TXT_CutoffFreqSpeedBuffer.TextChanged, TXT_CutoffFrequency.TextChanged, TXT_PulseMagUserValue.TextChanged, TXT_PDCompressorRPM.TextChanged, TXT_NumberOfHeads.TextChanged, TXT_ToleranceAvgPressure_Absolute.TextChanged, TXT_ToleranceAvgPressure_Relative.TextChanged, TXT_MaxNumberOfBlocks.TextChanged, TXT_SuccessiveBlocksRequired.TextChanged, TXT_RevsOrStepsPerBlock.TextChanged
 
         ' The first checked mode wins. With no analysis mode chosen nothing is validated, and any
         ' icons already shown stay as they are.
@@ -183,7 +183,7 @@ Partial Public Class AS_Pulsation
 
 #Region " Frequency Analysis Mode Routines "
 
-    Private Sub OPT_Mode_None_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub OPT_Mode_None_CheckedChanged(sender As Object, e As EventArgs) Handles OPT_Mode_None.CheckedChanged
         ' CheckedChanged also fires when this option is unchecked. Layout is only applied for the
         ' newly checked mode.
         If Not OPT_Mode_None.Checked Then Return
@@ -200,7 +200,7 @@ Partial Public Class AS_Pulsation
     End Sub
 
 
-    Private Sub OPT_Mode_NaturalFreqEval_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub OPT_Mode_NaturalFreqEval_CheckedChanged(sender As Object, e As EventArgs) Handles OPT_Mode_NaturalFreqEval.CheckedChanged
 
         If Not OPT_Mode_NaturalFreqEval.Checked Then Return
 
@@ -265,7 +265,7 @@ Partial Public Class AS_Pulsation
 
     End Sub
 
-    Private Sub OPT_Mode_SSPulsation_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub OPT_Mode_SSPulsation_CheckedChanged(sender As Object, e As EventArgs) Handles OPT_Mode_SSPulsation.CheckedChanged
         ' This runs before the Checked test, so the accordion is filtered on both check and
         ' uncheck. It is skipped while LoadFlag is set, and when the control has no parent form.
         If Not LoadFlag Then
@@ -357,19 +357,19 @@ Partial Public Class AS_Pulsation
     ''' Unlike the mode handler, switching the excitation type always replaces the block size with
     ''' its default.
     ''' </summary>
-    Private Sub OPT_RecipCompressor_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub OPT_RecipCompressor_CheckedChanged(sender As Object, e As EventArgs) Handles OPT_RecipCompressor.CheckedChanged
         If Not OPT_RecipCompressor.Checked Then Return
         LBL_RevsOrStepsPerBlock.Text = "Revolutions per block:"
         TXT_RevsOrStepsPerBlock.Text = "10"
     End Sub
 
-    Private Sub OPT_Other_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub OPT_Other_CheckedChanged(sender As Object, e As EventArgs) Handles OPT_Other.CheckedChanged
         If Not OPT_Other.Checked Then Return
         LBL_RevsOrStepsPerBlock.Text = "Time steps per block:"    'Default when OPT_Other is checked.
         TXT_RevsOrStepsPerBlock.Text = "100"
     End Sub
 
-    Friend Sub CHK_UsePulsationResolution_CheckedChanged(sender As Object, e As EventArgs)
+    Friend Sub CHK_UsePulsationResolution_CheckedChanged(sender As Object, e As EventArgs) Handles CHK_UsePulsationResolution.CheckedChanged
         'Artificial transient can only be created when artificial transient resolution exists.  When it does not, special treatment is required.
         If CHK_UsePulsationResolution.Checked Then
             IMG_ArtificialTransientResolution.Image = My.Resources.SS_Pulsation_Chart_Resolved
@@ -378,7 +378,7 @@ Partial Public Class AS_Pulsation
         End If
     End Sub
 
-    Private Sub CMB_Compressor_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub CMB_Compressor_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CMB_Compressor.SelectedIndexChanged
         ' The compressor speed and heads boxes only matter for steady-state pulsation.
         If Not OPT_Mode_SSPulsation.Checked Then Return
 
@@ -400,7 +400,7 @@ Partial Public Class AS_Pulsation
         End If
     End Sub
 
-    Private Sub OPT_EstimateCutOffFreq_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub OPT_EstimateCutOffFreq_CheckedChanged(sender As Object, e As EventArgs) Handles OPT_EstimateCutOffFreq.CheckedChanged
         If OPT_EstimateCutOffFreq.Checked Then
             TXT_CutoffFrequency.Enabled = False
             LBL_CutoffFreqPumpSpeed.Enabled = True
@@ -428,15 +428,15 @@ Partial Public Class AS_Pulsation
         End If
     End Sub
 
-    Private Sub OPT_Pulse_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub OPT_Pulse_CheckedChanged(sender As Object, e As EventArgs) Handles OPT_PulseMagAuto.CheckedChanged, OPT_PulseMagUser.CheckedChanged
         UpdatePeakMagnitudeText()
     End Sub
 
-    Private Sub CMB_PulseLocation_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub CMB_PulseLocation_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CMB_PulseLocation.SelectedIndexChanged
         UpdatePeakMagnitudeText()
     End Sub
 
-    Private Sub TXT_PulseMagUserValue_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TXT_PulseMagUserValue_TextChanged(sender As Object, e As EventArgs) Handles TXT_PulseMagUserValue.TextChanged
         UpdatePeakMagnitudeText()
     End Sub
 
@@ -461,7 +461,7 @@ Partial Public Class AS_Pulsation
         PNL_Advanced.Top = FRM_ExcitationRPMScenarios.Bottom + 5
     End Sub
 
-    Private Sub OPT_RecipCompressor_CheckedChanged()
+    Private Sub OPT_RecipCompressor_CheckedChanged() Handles OPT_RecipCompressor.CheckedChanged, OPT_Other.CheckedChanged
         ' Only steady-state pulsation depends on the excitation type for the cutoff option.
         If Not OPT_Mode_SSPulsation.Checked Then Return
         'Cut off frequency estimation is turned off if periodic steady state is applied to a user defined compressor.
@@ -475,7 +475,7 @@ Partial Public Class AS_Pulsation
     End Sub
 
 
-    Private Sub TXT_PDCompressorRPM_Leave(sender As Object, e As EventArgs)
+    Private Sub TXT_PDCompressorRPM_Leave(sender As Object, e As EventArgs) Handles TXT_PDCompressorRPM.Leave
         ' In this mode the estimate uses the compressor speed and heads. The natural-frequency
         ' pump entries only recompute in their own mode.
         If OPT_Mode_SSPulsation.Checked AndAlso OPT_EstimateCutOffFreq.Checked Then
@@ -483,25 +483,25 @@ Partial Public Class AS_Pulsation
         End If
     End Sub
 
-    Private Sub TXT_NumberOfHeads_Leave(sender As Object, e As EventArgs)
+    Private Sub TXT_NumberOfHeads_Leave(sender As Object, e As EventArgs) Handles TXT_NumberOfHeads.Leave
         If OPT_Mode_SSPulsation.Checked AndAlso OPT_EstimateCutOffFreq.Checked Then
             Call UpdateCutOffFrequencyEstimate()
         End If
     End Sub
 
-    Private Sub TXT_CutoffFreqNumHeads_Leave(sender As Object, e As EventArgs)
+    Private Sub TXT_CutoffFreqNumHeads_Leave(sender As Object, e As EventArgs) Handles TXT_CutoffFreqNumHeads.Leave
         If OPT_Mode_NaturalFreqEval.Checked AndAlso OPT_EstimateCutOffFreq.Checked Then
             Call UpdateCutOffFrequencyEstimate()
         End If
     End Sub
 
-    Private Sub TXT_CutoffFreqPumpSpeed_Leave(sender As Object, e As EventArgs)
+    Private Sub TXT_CutoffFreqPumpSpeed_Leave(sender As Object, e As EventArgs) Handles TXT_CutoffFreqPumpSpeed.Leave
         If OPT_Mode_NaturalFreqEval.Checked AndAlso OPT_EstimateCutOffFreq.Checked Then
             Call UpdateCutOffFrequencyEstimate()
         End If
     End Sub
 
-    Private Sub TXT_CutoffFreqSpeedBuffer_Leave(sender As Object, e As EventArgs)
+    Private Sub TXT_CutoffFreqSpeedBuffer_Leave(sender As Object, e As EventArgs) Handles TXT_CutoffFreqSpeedBuffer.Leave
         ' The buffer feeds the estimate in both modes, so no mode test is needed.
         If OPT_EstimateCutOffFreq.Checked Then
             Call UpdateCutOffFrequencyEstimate()

@@ -128,6 +128,24 @@ Partial Public Class AS_Pulsation
 
 #Region " Local Reference Variables........."
 
+    Friend ReadOnly Property PulsationWorkData As AnalysisSetup.PulsationData
+        Get
+            Return localPFAData
+        End Get
+    End Property
+
+    Friend ReadOnly Property TransientWorkData As AnalysisSetup.TransientData
+        Get
+            Return localTransientData
+        End Get
+    End Property
+
+    Friend ReadOnly Property SectioningWorkData As AnalysisSetup.PipeSectioningData
+        Get
+            Return localPipeSectioningData
+        End Get
+    End Property
+
 #End Region
 
 End Class

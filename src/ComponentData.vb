@@ -6,6 +6,21 @@ Module ComponentData
     Friend ParameterData As New ParameterDataClass
     Friend ScenarioMgr As New ScenarioManager
     Friend ForceSetManager As New ForceSetMgr
+    Friend SolutionData As New SolutionDataClass
+    Friend SolutionUtilitiesData As New AnalysisSetup.SolutionUtilitiesData
+    Friend SectioningData As New SectioningDataClass
+    Friend FluidData As New FluidDataClass
+    Friend DesignAlertMgr As New DesignAlertManager
+
+    Friend Enum pfacutofftypeEnum
+        pfacutofftypeUser = 0
+        pfacutofftypePDPump = 1
+    End Enum
+
+    Friend Enum PFAPulseSourceEnum
+        PFAPulseSourcePDPump = 0
+        PFAPulseSourceOther = 1
+    End Enum
 
     Friend Structure PFAParamsStruct
         Friend Enum PulseMagnitudeType
@@ -88,22 +103,188 @@ Module ComponentData
         Friend TimeStepUnits As String = "seconds"
         Friend TotalTimeSteps As Integer
         Friend TimeStepSeconds As Single
+        Friend SimulationEndType As simEndTypeEnum
+        Friend EventOrDesignAlertID As Integer
+        Friend EventOrDesignAlertName As String = ""
 
-        Friend ReadOnly Property StartTimeSeconds As Single
+        ''' <summary>
+        ''' Held as StartTime in TimeUnits; setting it sets StartTime.
+        ''' </summary>
+        Friend Property StartTimeSeconds As Single
             Get
                 Return Convert_To_seconds(StartTime, TimeUnits)
             End Get
+            Set(ByVal Value As Single)
+                StartTime = Convert_From_seconds(Value, TimeUnits)
+            End Set
         End Property
 
-        Friend ReadOnly Property StopTimeSeconds As Single
+        Friend Property StopTimeSeconds As Single
             Get
                 Return Convert_To_seconds(StopTime, TimeUnits)
             End Get
+            Set(ByVal Value As Single)
+                StopTime = Convert_From_seconds(Value, TimeUnits)
+            End Set
         End Property
     End Class
 
+    ''' <summary>
+    ''' The transient solver's settings. Values of -1 or less mark a setting as unset.
+    ''' </summary>
     Friend Class SolverGasTranSettings
+        Friend Enum SimulationModeEnum
+            ArrowSteady = 0
+            MOCTransient = 1
+        End Enum
+
         Friend GasTranBaseTimeStep As Single
+        Friend GasTranDebug_WriteDebugToFile As Boolean
+        Friend LimitPropertiesToSaturation As Boolean
+        Friend HaltSolverWhenCondensationEncountered As Boolean
+        Friend GridCourantFactor As Single
+        Friend MachChoke As Single
+        Friend FiniteTank_PSI As Single
+        Friend Warn_ExcessivePipeMach_Amount As Single
+        Friend Warn_Substantial_MachIncrease_Amount As Single
+        Friend Warn_MaxTempLowerMargin_Rankine As Single
+        Friend Warn_Condensation_Margin_Amount As Single
+        Friend GeneralInternalIterationLimit As Integer
+        Friend AllowSmallObjectiveConvergence As Boolean
+        Friend BranchMass_Tol, CompCurve_Tol, CompCurveEnergy_Tol, CompFixed_Tol, CompFixedEnergy_Tol, ControlValveParam_Tol, CvFromFlow_Tol As Single
+        Friend ExitCdSubsonic_Tol, ExitCdA_Tol, ExitCv_Tol As Single
+        Friend FiniteTankMassDens_Tol, FiniteTankEnerDens_Tol, FiniteTankPStag_Tol, FiniteTankTStag_Tol As Single
+        Friend InlineCdSubsonic_Tol, InlineCdA_Tol, InlineCv_Tol, InlineKFactor_Tol, InlineResistCurve_Tol As Single
+        Friend KnownMassFlow_Tol, KnownSonic_Tol, SonicAreaKnownMassFlow_Tol As Single
+        Friend StagPressInflow_Tol, StagPressInflowKFactor_Tol, StagPressOutflow_Tol, StagPressOutflowKFactor_Tol, StaticPressInflowKFactor_Tol, StaticPressOutflowKFactor_Tol As Single
+        Friend BranchAbsolutePressureBand As Single
+        Friend BypassArrowInitialPressure_psia As Single
+        Friend BypassArrowInitialVelocity_fps As Single
+        Friend BypassArrowInitialTemperature_rankine As Single
+        Friend ConsiderAxialHeatTransfer As Boolean
+
+        Private Shared ReadOnly Fields() As Reflection.FieldInfo = GetType(SolverGasTranSettings).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+
+        Friend Sub New()
+            LoadDefaults()
+        End Sub
+
+        ''' <summary>
+        ''' Sets every setting but the base time step, which belongs to the run, to its default.
+        ''' </summary>
+        Friend Sub LoadDefaults()
+            For Each Field As Reflection.FieldInfo In Fields.Where(Function(f) f.Name.EndsWith("_Tol"))
+                Field.SetValue(Me, 0.0001F)
+            Next
+            GasTranDebug_WriteDebugToFile = False
+            LimitPropertiesToSaturation = True
+            HaltSolverWhenCondensationEncountered = False
+            GridCourantFactor = 1
+            MachChoke = 1
+            FiniteTank_PSI = 0
+            Warn_ExcessivePipeMach_Amount = 0.3
+            Warn_Substantial_MachIncrease_Amount = 0.1
+            Warn_MaxTempLowerMargin_Rankine = 0
+            Warn_Condensation_Margin_Amount = 0
+            GeneralInternalIterationLimit = 100
+            AllowSmallObjectiveConvergence = False
+            BranchAbsolutePressureBand = 0.01
+            BypassArrowInitialPressure_psia = 14.696
+            BypassArrowInitialVelocity_fps = 0
+            BypassArrowInitialTemperature_rankine = 527.67
+            ConsiderAxialHeatTransfer = False
+        End Sub
+
+        Friend Sub CopyMeFrom(ByVal Source As SolverGasTranSettings)
+            For Each Field As Reflection.FieldInfo In Fields
+                Field.SetValue(Me, Field.GetValue(Source))
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Every setting as text, keyed by its name.
+        ''' </summary>
+        Friend Function CreateDictionary() As Dictionary(Of String, String)
+            Return Fields.ToDictionary(Function(f) f.Name, Function(f) Convert.ToString(f.GetValue(Me), Globalization.CultureInfo.InvariantCulture))
+        End Function
+
+        ''' <summary>
+        ''' The settings, with their values here, that differ from Other's.
+        ''' </summary>
+        Friend Function CreateDifferenceDictionary(ByVal Other As SolverGasTranSettings) As Dictionary(Of String, String)
+            Dim OtherValues As Dictionary(Of String, String) = Other.CreateDictionary
+            Return CreateDictionary.Where(Function(kv) kv.Value <> OtherValues(kv.Key)).ToDictionary(Function(kv) kv.Key, Function(kv) kv.Value)
+        End Function
+
+        ''' <summary>
+        ''' As CreateDifferenceDictionary, without the base time step, which is no advanced parameter.
+        ''' </summary>
+        Friend Function CreateAdvancedParamDifferenceDictionary(ByVal Other As SolverGasTranSettings) As Dictionary(Of String, String)
+            Dim Differences As Dictionary(Of String, String) = CreateDifferenceDictionary(Other)
+            Differences.Remove(NameOf(GasTranBaseTimeStep))
+            Return Differences
+        End Function
+
+        Public Overrides Function Equals(ByVal obj As Object) As Boolean
+            Return TypeOf obj Is SolverGasTranSettings AndAlso CreateDifferenceDictionary(CType(obj, SolverGasTranSettings)).Count = 0
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return GeneralInternalIterationLimit
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The steady solver's settings, each starting at its default.
+    ''' </summary>
+    Friend Class SolutionDataClass
+        Friend NumPipeThermSections As Integer = 10
+        Friend NumHEXThermSections As Integer = 10
+        Friend EnergyBalance As Boolean = True
+        Friend FlowBalance As Boolean = True
+        Friend CheckRelaxResistance As Boolean = True
+        Friend ResistanceTol As Single = 0.001
+        Friend DisableEnthalpyMatchLogic As Boolean
+        Friend UseImprovedStagStaticMethod As Boolean
+        Friend PressureMinAllowed As Single = 0.0001
+        Friend KnownCvxTTurbulentTolerance As Double = 0.00001
+    End Class
+
+    Friend Class SectioningDataClass
+        Friend MinSectionsInShortestPipe As Integer
+    End Class
+
+    Friend Class FluidDataClass
+        Friend EstimatedSonicVel As Single
+    End Class
+
+    Friend Class DesignAlertSetData
+        Friend DASetID As Integer
+        Friend DASetName As String = ""
+    End Class
+
+    ''' <summary>
+    ''' The model's design alert sets, 1-based.
+    ''' </summary>
+    Friend Class DesignAlertManager
+        Private ReadOnly Sets As New List(Of DesignAlertSetData)
+
+        Friend ReadOnly Property DesignAlertSet(ByVal Index As Integer) As DesignAlertSetData
+            Get
+                Return Sets(Index - 1)
+            End Get
+        End Property
+
+        Friend ReadOnly Property NumDesignAlertSets As Integer
+            Get
+                Return Sets.Count
+            End Get
+        End Property
+
+        Friend Function Add(ByVal ID As Integer) As DesignAlertSetData
+            Sets.Add(New DesignAlertSetData With {.DASetID = ID})
+            Return Sets.Last
+        End Function
     End Class
 
     Friend Class ParameterDataClass
@@ -118,5 +299,24 @@ Module ComponentData
     Friend Class ScenarioManager
         Friend ActiveScenario As New Scenario
     End Class
+
+    Friend Function AreAllObjDefined() As Boolean
+        Return JctObj.Skip(1).All(Function(j) j.Defined) AndAlso PipeObj.Skip(1).All(Function(p) p.Defined)
+    End Function
+
+    ''' <summary>
+    ''' Whether the event or design alert that the simulation ends on is still in the model. A
+    ''' multi-condition event's ID is its number, a simple event's the negated number.
+    ''' </summary>
+    Friend Function DoesSimulationEndIDExist() As Boolean
+        Dim ID As Integer = TransientControl.EventOrDesignAlertID
+        Select Case TransientControl.SimulationEndType
+            Case simEndTypeEnum.simEndOnEvent
+                Return If(ID > 0, TransientEventMultiConditionList.ContainsKey(ID), TransientEventSimpleList.ContainsKey(-ID))
+            Case simEndTypeEnum.simEndOnDesignAlert
+                Return Enumerable.Range(1, DesignAlertMgr.NumDesignAlertSets).Any(Function(i) DesignAlertMgr.DesignAlertSet(i).DASetID = ID)
+        End Select
+        Return True
+    End Function
 
 End Module

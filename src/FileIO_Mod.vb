@@ -11,7 +11,10 @@ Module FileIO_Mod
     Private ReadOnly NumberedObjects As New Dictionary(Of String, Func(Of Integer, Object))(StringComparer.OrdinalIgnoreCase) From {
         {"Junction", AddressOf GetJunction},
         {"Pipe", AddressOf GetPipe},
-        {"ForceSet", AddressOf GetForceSet}}
+        {"ForceSet", AddressOf GetForceSet},
+        {"TransientEventMultiCondition", Function(n) GetEvent(TransientEventMultiConditionList, "M", n)},
+        {"TransientEventSimple", Function(n) GetEvent(TransientEventSimpleList, "S", n)},
+        {"DesignAlertSet", AddressOf GetDesignAlertSet}}
 
     ''' <summary>
     ''' Reads the model file: lines "Object.Member[.Member...] = value", members set by name.
@@ -66,6 +69,18 @@ Module FileIO_Mod
         Dim Index As Integer = ForceSetManager.GetForceSetIndexFromID(ID)
         If Index > 0 Then Return ForceSetManager(Index)
         Return ForceSetManager.Add(ID)
+    End Function
+
+    Private Function GetEvent(Of T As {TransientEvent, New})(ByVal List As Dictionary(Of Integer, T), ByVal Kind As String, ByVal Number As Integer) As Object
+        If Not List.ContainsKey(Number) Then List(Number) = New T With {.EventID = Kind & Number}
+        Return List(Number)
+    End Function
+
+    Private Function GetDesignAlertSet(ByVal ID As Integer) As Object
+        For i As Integer = 1 To DesignAlertMgr.NumDesignAlertSets
+            If DesignAlertMgr.DesignAlertSet(i).DASetID = ID Then Return DesignAlertMgr.DesignAlertSet(i)
+        Next
+        Return DesignAlertMgr.Add(ID)
     End Function
 
     ''' <summary>

@@ -53,16 +53,6 @@ Module GlobalDeclarations
         SteadyStatePulsation = 2
     End Enum
 
-    Friend Enum pfacutofftypeEnum
-        pfacutofftypeUser = 0
-        pfacutofftypePDPump = 1
-    End Enum
-
-    Friend Enum PFAPulseSourceEnum
-        PFAPulseSourcePDPump = 0
-        PFAPulseSourceOther = 1
-    End Enum
-
     Friend Enum transFilePipeEnum
         transFilePipePressureStatic
         transFilePipeMassFlow
@@ -72,6 +62,12 @@ Module GlobalDeclarations
     Friend Enum MaxMinEnum
         MaxFlag
         MinFlag
+    End Enum
+
+    Friend Enum simEndTypeEnum
+        simEndOnTime = 0
+        simEndOnEvent = 1
+        simEndOnDesignAlert = 2
     End Enum
 
     Friend Enum diaChangeEnum

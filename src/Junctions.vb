@@ -10,6 +10,7 @@ Friend Class JunctionCommon
     Friend JFlowKnown As New AssignedFlow
     Friend TransientExists As Boolean
     Friend Label As String = ""
+    Friend Defined As Boolean = True
 
     Friend Function NumberAndName(ByVal IncludeName As Boolean, ByVal Style As Integer, ByVal NameFirst As Boolean) As String
         If IncludeName AndAlso Name <> "" Then Return "J" & Number & " (" & Name & ")"
@@ -61,6 +62,10 @@ Friend Class Pump
     Friend PD_FlowrateType As PDFlowrateType
     Friend DesignFlowHead As Single
     Friend DesignFlowHeadUnits As String = ""
+    Friend FlowType As Integer
+    Friend PD_SpeedRPM As Single
+    Friend PD_NumHeads As Integer
+    Friend PD_CylindersAreDoubleActing As Boolean
 
     Friend ReadOnly Property IsFixedFlowPump As Boolean
         Get
@@ -95,6 +100,7 @@ Friend Class PipeData
     Friend NSections As Integer
     Friend LengthTotalFeet As Single
     Friend PFAMaxPercentOfAPILimit As Single
+    Friend Defined As Boolean = True
     Private mvarIDFeet As Single
 
     Friend Property IDFeet(Optional ByVal DiameterType As diaChangeEnum = diaChangeEnum.diaSolverReduced) As Single

@@ -15,6 +15,12 @@ Friend Class MDI_Form
         LayoutMdi(MdiLayout.Cascade)
     End Sub
 
+    Private Sub MNU_AnalysisSetup_Click(sender As Object, e As EventArgs) Handles MNU_AnalysisSetup.Click
+        Using Setup As New AnalysisSetup_Form
+            Setup.ShowDialog(Me)
+        End Using
+    End Sub
+
     Private Sub MNU_Exit_Click(sender As Object, e As EventArgs) Handles MNU_Exit.Click
         Close()
     End Sub

@@ -69,6 +69,30 @@ Module Units_Mod
     End Function
 
     ''' <summary>
+    ''' The factor that turns a time in the given units into seconds.
+    ''' </summary>
+    Friend Function Convert_To_seconds(ByVal FromUnits As String) As Single
+        Return Convert_To_seconds(1, FromUnits)
+    End Function
+
+    Friend Function Convert_From_seconds(ByVal ToUnits As String) As Single
+        Return Convert_From_seconds(1, ToUnits)
+    End Function
+
+    ''' <summary>
+    ''' Fills the list with the units of the family and selects the first.
+    ''' </summary>
+    Friend Sub LoadUnitsInCombo(ByVal Combo As ComboBox, ByVal Family As UnitFamily)
+        Combo.Items.Clear()
+        Combo.Items.AddRange(UnitNames(Family).ToArray)
+        Combo.SelectedIndex = 0
+    End Sub
+
+    Friend Sub Load_Time_Units(ByVal Combo As ComboBox)
+        LoadUnitsInCombo(Combo, UnitFamily.Time)
+    End Sub
+
+    ''' <summary>
     ''' The factor that turns lbf into the given force units.
     ''' </summary>
     Friend Function Convert_From_lbf(ByVal ToUnits As String) As Single

@@ -337,7 +337,7 @@ Namespace AnalysisSetup
                     ' each through a recursive call for that single section.
                     For SectionIndex As Section = Section.NFPA To Section.Reporting1
                         If IsAnalysisSetupSectionValidForApp(SectionIndex) Then
-                            If Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.Undefined And Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.OptionalDefault And Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.OptionalUserDefined Then
+                            If Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.Defined And Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.OptionalDefault And Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.OptionalUserDefined Then
                                 overallstatus = Global.CodeBase.AnalysisSetup.Status.Undefined
                             End If
                         End If

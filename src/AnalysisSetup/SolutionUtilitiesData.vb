@@ -91,7 +91,7 @@ Namespace AnalysisSetup
                     Dim overallstatus As Status = Global.CodeBase.AnalysisSetup.Status.Defined
                     For SectionIndex As Section = Section.ParametricStudy To Section.ThermalLink
                         If IsAnalysisSetupSectionValidForApp(SectionIndex) Then
-                            If Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.Undefined And Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.OptionalDefault And Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.OptionalUserDefined Then
+                            If Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.Defined And Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.OptionalDefault And Status(SectionIndex) <> Global.CodeBase.AnalysisSetup.Status.OptionalUserDefined Then
                                 overallstatus = Global.CodeBase.AnalysisSetup.Status.Undefined
                             End If
                         End If
