@@ -12,6 +12,15 @@ Public Class FoundationTests
         ForceSetManager = New ForceSetMgr
         PFAParameters = New PFAParamsStruct
         FORMMDI = New MDI_Form
+        TransientControl = New TransientControlData
+        GasTranSettings = New SolverGasTranSettings
+        SolutionData = New SolutionDataClass
+        SolutionUtilitiesData = New AnalysisSetup.SolutionUtilitiesData
+        SectioningData = New SectioningDataClass
+        FluidData = New FluidDataClass
+        DesignAlertMgr = New DesignAlertManager
+        TransientEventMultiConditionList.Clear()
+        TransientEventSimpleList.Clear()
         Dim ModelFile As String = Path.Combine(Path.GetDirectoryName(SampleModel), "test_model.txt")
         File.WriteAllLines(ModelFile, File.ReadAllLines(SampleModel).Concat(ExtraLines))
         LoadModel(ModelFile)
