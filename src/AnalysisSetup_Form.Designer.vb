@@ -18,13 +18,13 @@ Partial Class AnalysisSetup_Form
         Me.LST_Sections.ItemHeight = 20
         Me.LST_Sections.Location = New System.Drawing.Point(8, 8)
         Me.LST_Sections.Name = "LST_Sections"
-        Me.LST_Sections.Size = New System.Drawing.Size(300, 650)
+        Me.LST_Sections.Size = New System.Drawing.Size(340, 650)
         '
         'PNL_Section
         '
         Me.PNL_Section.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.PNL_Section.Controls.Add(Me.LBL_NoPanel)
-        Me.PNL_Section.Location = New System.Drawing.Point(316, 8)
+        Me.PNL_Section.Location = New System.Drawing.Point(356, 8)
         Me.PNL_Section.Name = "PNL_Section"
         Me.PNL_Section.Size = New System.Drawing.Size(776, 650)
         '
@@ -38,7 +38,7 @@ Partial Class AnalysisSetup_Form
         'BTN_OK
         '
         Me.BTN_OK.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
-        Me.BTN_OK.Location = New System.Drawing.Point(930, 668)
+        Me.BTN_OK.Location = New System.Drawing.Point(970, 668)
         Me.BTN_OK.Name = "BTN_OK"
         Me.BTN_OK.Size = New System.Drawing.Size(75, 25)
         Me.BTN_OK.Text = "OK"
@@ -47,7 +47,7 @@ Partial Class AnalysisSetup_Form
         '
         Me.BTN_Cancel.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.BTN_Cancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.BTN_Cancel.Location = New System.Drawing.Point(1015, 668)
+        Me.BTN_Cancel.Location = New System.Drawing.Point(1055, 668)
         Me.BTN_Cancel.Name = "BTN_Cancel"
         Me.BTN_Cancel.Size = New System.Drawing.Size(75, 25)
         Me.BTN_Cancel.Text = "Cancel"
@@ -55,7 +55,7 @@ Partial Class AnalysisSetup_Form
         'AnalysisSetup_Form
         '
         Me.CancelButton = Me.BTN_Cancel
-        Me.ClientSize = New System.Drawing.Size(1100, 702)
+        Me.ClientSize = New System.Drawing.Size(1140, 702)
         Me.Controls.Add(Me.LST_Sections)
         Me.Controls.Add(Me.PNL_Section)
         Me.Controls.Add(Me.BTN_OK)
@@ -64,7 +64,7 @@ Partial Class AnalysisSetup_Form
         Me.MinimizeBox = False
         Me.Name = "AnalysisSetup_Form"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Analysis Setup"
         Me.PNL_Section.ResumeLayout(False)
         Me.PNL_Section.PerformLayout()
