@@ -15,6 +15,12 @@ Friend Class MDI_Form
         LayoutMdi(MdiLayout.Cascade)
     End Sub
 
+    Private Sub MNU_AnalysisSetup_Click(sender As Object, e As EventArgs) Handles MNU_AnalysisSetup.Click
+        Using Setup As New AnalysisSetup_Form
+            Setup.ShowDialog(Me)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The PFA check before the run, the run's results, the API 618 evaluation after it, and the
     ''' run's messages.
