@@ -30,12 +30,6 @@ Friend Class RawDataSet
         End Set
     End Property
 
-    Friend ReadOnly Property XValue(ByVal Row As Integer) As Single
-        Get
-            Return XData(Row)
-        End Get
-    End Property
-
     Friend ReadOnly Property YValue(ByVal Row As Integer, ByVal Group As Integer) As Single
         Get
             Return YData(Row, Group)

@@ -103,10 +103,6 @@ Module Units_Mod
         Return CSng(ConvertUnits(1, "lbf", ToUnits))
     End Function
 
-    Friend Function Convert_To_Feet(ByVal Value As Single, ByVal FromUnits As String) As Single
-        Return CSng(ConvertUnits(Value, FromUnits, "feet"))
-    End Function
-
     Friend Function UnitNames(ByVal Family As UnitFamily) As List(Of String)
         Return (From u In Units Where u.Value.Family = Family Select u.Key).ToList
     End Function
