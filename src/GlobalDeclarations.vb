@@ -70,6 +70,14 @@ Module GlobalDeclarations
         simEndOnDesignAlert = 2
     End Enum
 
+    Friend Enum PrimaryWindowEnum
+        WORKSPACE_WINDOW
+        MODEL_DATA_WINDOW
+        VISUAL_REPORT_WINDOW
+        OUTPUT_WINDOW
+        GRAPH_RESULTS_WINDOW
+    End Enum
+
     Friend Enum diaChangeEnum
         diaSolverReduced
     End Enum

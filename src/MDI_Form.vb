@@ -5,6 +5,7 @@ Friend Class MDI_Form
 
     Friend pfaAccess As pfaAccessEnum = pfaAccessEnum.pfaAccessUse
     Friend AnalysisType As analysisTypeEnum = analysisTypeEnum.analysisTypeTransientWH
+    Friend PrimaryWindowActive As PrimaryWindowEnum = PrimaryWindowEnum.WORKSPACE_WINDOW
 
     Private Sub MDI_Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Text = RENVEVIAAppName & " - " & IO.Path.GetFileName(ModelFileName)
@@ -13,6 +14,23 @@ Friend Class MDI_Form
             Child.Show()
         Next
         LayoutMdi(MdiLayout.Cascade)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the form as a window of the main window and brings it to the front.
+    ''' </summary>
+    Friend Sub SetActiveForm(ByVal Child As Form)
+        Child.MdiParent = Me
+        Child.Show()
+        Child.Activate()
+    End Sub
+
+    Private Sub MDI_Form_MdiChildActivate(sender As Object, e As EventArgs) Handles Me.MdiChildActivate
+        Select Case True
+            Case ActiveMdiChild Is FORMInput : PrimaryWindowActive = PrimaryWindowEnum.MODEL_DATA_WINDOW
+            Case ActiveMdiChild Is FORMVisual : PrimaryWindowActive = PrimaryWindowEnum.VISUAL_REPORT_WINDOW
+            Case ActiveMdiChild Is FORMWorkspace : PrimaryWindowActive = PrimaryWindowEnum.WORKSPACE_WINDOW
+        End Select
     End Sub
 
     Private Sub MNU_AnalysisSetup_Click(sender As Object, e As EventArgs) Handles MNU_AnalysisSetup.Click
