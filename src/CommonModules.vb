@@ -94,6 +94,13 @@ Module CommonControls
     End Sub
 
     ''' <summary>
+    ''' The first top-level node of that text, Nothing when none has it (the graph list is flat).
+    ''' </summary>
+    Friend Function FindTreeNodeByText(ByVal Tree As TreeView, ByVal Text As String) As TreeNode
+        Return Tree.Nodes.Cast(Of TreeNode).FirstOrDefault(Function(n) n.Text = Text)
+    End Function
+
+    ''' <summary>
     ''' Disposes the controls inside Parent, clearing their undefined marks.
     ''' </summary>
     Friend Sub DisposeControls(ByVal Parent As Control)

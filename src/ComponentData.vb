@@ -11,6 +11,7 @@ Module ComponentData
     Friend SectioningData As New SectioningDataClass
     Friend FluidData As New FluidDataClass
     Friend DesignAlertMgr As New DesignAlertManager
+    Friend GuideSettings As New GuideSettingsData
 
     Friend Enum pfacutofftypeEnum
         pfacutofftypeUser = 0
@@ -285,6 +286,14 @@ Module ComponentData
             Sets.Add(New DesignAlertSetData With {.DASetID = ID})
             Return Sets.Last
         End Function
+    End Class
+
+    ''' <summary>
+    ''' The graph window of this program shows no guide; the Excel export turns the setting off
+    ''' while it activates that window and restores it.
+    ''' </summary>
+    Friend Class GuideSettingsData
+        Friend AutoShowGraphGuide As Boolean
     End Class
 
     Friend Class ParameterDataClass

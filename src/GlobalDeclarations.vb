@@ -8,6 +8,7 @@ Module GlobalDeclarations
     Friend FORMWorkspace As Form
     Friend FORMInput As Form
     Friend FORMVisual As Form
+    Friend FormGraphTabber As GraphTabber_Form
 
     Friend Enum pfaAccessEnum
         pfaAccessIgnore = 0

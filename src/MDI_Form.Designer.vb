@@ -8,14 +8,18 @@ Partial Class MDI_Form
         Me.MNU_Exit = New System.Windows.Forms.ToolStripMenuItem("E&xit")
         Me.MNU_AnalysisSetup = New System.Windows.Forms.ToolStripMenuItem("&Analysis Setup")
         Me.MNU_RunModel = New System.Windows.Forms.ToolStripMenuItem("&Run Model")
+        Me.MNU_GraphResults = New System.Windows.Forms.ToolStripMenuItem("&Graph Results")
+        Me.GraphList = New GraphList_Panel With {.Dock = System.Windows.Forms.DockStyle.Left, .Width = 180, .Visible = False}
         Me.MNU_Main.SuspendLayout()
         Me.SuspendLayout()
         Me.MNU_File.DropDownItems.Add(Me.MNU_Exit)
         Me.MNU_Main.Items.Add(Me.MNU_File)
         Me.MNU_Main.Items.Add(Me.MNU_AnalysisSetup)
         Me.MNU_Main.Items.Add(Me.MNU_RunModel)
+        Me.MNU_Main.Items.Add(Me.MNU_GraphResults)
         Me.MNU_Main.Name = "MNU_Main"
         Me.ClientSize = New System.Drawing.Size(1000, 700)
+        Me.Controls.Add(Me.GraphList)
         Me.Controls.Add(Me.MNU_Main)
         Me.IsMdiContainer = True
         Me.MainMenuStrip = Me.MNU_Main
@@ -30,4 +34,6 @@ Partial Class MDI_Form
     Friend WithEvents MNU_Exit As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MNU_AnalysisSetup As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MNU_RunModel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MNU_GraphResults As System.Windows.Forms.ToolStripMenuItem
+    Friend GraphList As GraphList_Panel
 End Class

@@ -30,6 +30,7 @@ Friend Class MDI_Form
             Case ActiveMdiChild Is FORMInput : PrimaryWindowActive = PrimaryWindowEnum.MODEL_DATA_WINDOW
             Case ActiveMdiChild Is FORMVisual : PrimaryWindowActive = PrimaryWindowEnum.VISUAL_REPORT_WINDOW
             Case ActiveMdiChild Is FORMWorkspace : PrimaryWindowActive = PrimaryWindowEnum.WORKSPACE_WINDOW
+            Case ActiveMdiChild Is FormGraphTabber : PrimaryWindowActive = PrimaryWindowEnum.GRAPH_RESULTS_WINDOW
         End Select
     End Sub
 
@@ -55,6 +56,14 @@ Friend Class MDI_Form
         gif.LBL_Header.Text = "The run is complete. Messages:"
         gif.ShowDataWithList(0, 0, MessageManager.Messages, True, True)
         gif.ShowDialog(Me)
+    End Sub
+
+    ''' <summary>
+    ''' The graph window, with the graph list beside it.
+    ''' </summary>
+    Private Sub MNU_GraphResults_Click(sender As Object, e As EventArgs) Handles MNU_GraphResults.Click
+        GraphList.Visible = True
+        SetActiveForm(FormGraphTabber)
     End Sub
 
     Private Sub MNU_Exit_Click(sender As Object, e As EventArgs) Handles MNU_Exit.Click

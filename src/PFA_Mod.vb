@@ -1070,8 +1070,8 @@ Module PFA_Mod
         Dim PeakY_Values As New List(Of Single)
         Dim PipeSectionTemp() As Single
         Dim LastPeakX As Integer
-        Dim startTStep As Integer = CInt(TransientControl.StartTimeSeconds)
-        Dim stopTStep As Integer = CInt(TransientControl.StopTimeSeconds)
+        Dim startTStep As Single = TransientControl.StartTimeSeconds
+        Dim stopTStep As Single = TransientControl.StopTimeSeconds
 
         TransOutFile.OpenFile(False, -1, False, False)
 
