@@ -101,7 +101,7 @@ Friend Class GraphTabber_Form
                     Dim Parts() As String = Station.Split(","c)
                     Dim Limit As Tuple(Of Boolean, List(Of Single), List(Of Single)) = CreateAPI618LimitCurveForGraphs(CInt(Parts(0)), CInt(Parts(1)), Settings.PressureUnits)
                     If Limit Is Nothing Then Continue For
-                    If Not Limit.Item1 Then ShowMessage("Pipe " & Parts(0) & " station " & Parts(1) & " lies above 5000, beyond the API 618 limit: consult the vendor.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me)
+                    If Not Limit.Item1 Then ShowMessage("Pipe " & Parts(0) & " station " & Parts(1) & ": the frequency is above 5000 Hz; consult the vendor about the API 618 limit.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me)
                     Series.Add(New GraphSeries With {.Name = "API 618 Limit, Pipe " & Parts(0) & " Station " & Parts(1), .X = Limit.Item2.ConvertAll(Function(v) CDbl(v)), .Y = Limit.Item3.ConvertAll(Function(v) CDbl(v))})
                 Next
             End If
