@@ -126,20 +126,20 @@ ReturnToMain:
 
         End If
     End Function
-    Private Sub BTN_Done_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub BTN_Done_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_Done.Click
         Close()
     End Sub
-    Private Sub BTN_Help_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub BTN_Help_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_Help.Click
         RENVEVIAHelp(HelpEnum.Exporting_Force_Data).OpenHelpFile()
     End Sub
 
-    Private Sub BTN_IncludeFriction_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub BTN_IncludeFriction_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_IncludeFriction.Click
         RENVEVIAHelp(HelpEnum.Including_Friction_And_Momentum).OpenHelpFile()
     End Sub
-    Private Sub CHK_Friction_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub CHK_Friction_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CHK_Friction.CheckStateChanged
     End Sub
 
-    Private Sub CMB_OutputFrequency_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub CMB_OutputFrequency_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CMB_OutputFrequency.SelectedIndexChanged
         If OPT_OutFileFrequency_EveryStep.Checked Then
             ' Every step always means a frequency of 1, whatever the combo shows.
             ForceFileOutputFrequency = 1
@@ -152,7 +152,7 @@ ReturnToMain:
         UpdateNumberDataPointsSelected()
 
     End Sub
-    Private Sub CMB_TimeUnits_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub CMB_TimeUnits_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CMB_TimeUnits.SelectedIndexChanged
         LBL_TimeStepSizeHeader.Text = "Time Step Size (" & CMB_TimeUnits.Text & "):"
         ' Typed times are read in this unit, so the point counts are recalculated whenever it
         ' changes.
@@ -161,7 +161,7 @@ ReturnToMain:
         UpdateNumberDataPointsSelected()
     End Sub
 
-    Private Sub CaesarIIForceFileForm_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub CaesarIIForceFileForm_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
         ' F1 opens the same help topic as the Help button.
@@ -171,7 +171,7 @@ ReturnToMain:
         End If
     End Sub
 
-    Private Sub CaesarIIForceFileForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub CaesarIIForceFileForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         If ComponentData.GeneralPref.EnterToCloseForm Then
             AcceptButton = BTN_CreateForceFile
         Else
@@ -300,7 +300,7 @@ ReturnToMain:
         Cursor.Current = Cursors.Default
         LoadFlag = False
     End Sub
-    Private Sub CMD_ForceWarningHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub CMD_ForceWarningHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CMD_ForceWarningHelp.Click
         RENVEVIAHelp(HelpEnum.WarningsAboutForceCalculations).OpenHelpFile()
     End Sub
     '------------------------------------------------------------------------------------------------------------------

@@ -391,7 +391,7 @@ Partial Friend Class CaesarIIForceFileForm
     ''' <summary>
     ''' Only checkbox edits in column 0 change the selected count.
     ''' </summary>
-    Private Sub GRD_ForcePairData_AfterEdit(ByVal eventSender As System.Object, ByVal eventArgs As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub GRD_ForcePairData_AfterEdit(ByVal eventSender As System.Object, ByVal eventArgs As C1.Win.C1FlexGrid.RowColEventArgs) Handles GRD_ForcePairData.AfterEdit
         Dim Col As Integer = eventArgs.Col
 
         If Col <> 0 Then
@@ -408,7 +408,7 @@ Partial Friend Class CaesarIIForceFileForm
     ' Purpose:  Button click even to save changes
     '
     '*********************************************************************
-    Private Sub BTN_ForceDefault_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub BTN_ForceDefault_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BTN_ForceDefault.Click
         Dim PromptMsg As String
         Dim ButtonStyle As MessageBoxButtons
         Dim IconStyle As MessageBoxIcon
@@ -432,7 +432,7 @@ Partial Friend Class CaesarIIForceFileForm
 
     End Sub
 
-    Private Sub TXT_StartTimeForce_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TXT_StartTimeForce_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TXT_StartTimeForce.TextChanged
 
         'We will update the Number of data points avaiable here
 
@@ -452,7 +452,7 @@ Partial Friend Class CaesarIIForceFileForm
 
     End Sub
 
-    Private Sub TXT_StopTimeforce_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TXT_StopTimeforce_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TXT_StopTimeforce.TextChanged
 
         Dim bSuccess As Boolean
 
@@ -532,7 +532,7 @@ Partial Friend Class CaesarIIForceFileForm
 
 #End Region
 
-    Private Sub OPT_StartStopTimeForce_AllTimes_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OPT_StartStopTimeForce_AllTimes_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OPT_StartStopTimeForce_AllTimes.CheckedChanged
         Dim bSuccess As Boolean
 
         'Select which radio button
@@ -569,7 +569,7 @@ Partial Friend Class CaesarIIForceFileForm
         End If
     End Sub
 
-    Private Sub OPT_StartStopTimeForce_UserSpecified_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OPT_StartStopTimeForce_UserSpecified_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OPT_StartStopTimeForce_UserSpecified.CheckedChanged
         Dim bSuccess As Boolean
 
         'Select which radio button
@@ -611,7 +611,7 @@ Partial Friend Class CaesarIIForceFileForm
         End If
     End Sub
 
-    Private Sub OPT_OutFileFrequency_EveryStep_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OPT_OutFileFrequency_EveryStep_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OPT_OutFileFrequency_EveryStep.CheckedChanged
 
         If OPT_OutFileFrequency_EveryStep.Checked = True Then
             'Ensure the Drop down box is disabled
@@ -637,7 +637,7 @@ Partial Friend Class CaesarIIForceFileForm
 
     End Sub
 
-    Private Sub OPT_OutFileFrequency_IntermediateSteps_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OPT_OutFileFrequency_IntermediateSteps_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OPT_OutFileFrequency_IntermediateSteps.CheckedChanged
 
         If OPT_OutFileFrequency_IntermediateSteps.Checked = True Then
             'Ensure the Drop down box is enabled
@@ -667,7 +667,7 @@ Partial Friend Class CaesarIIForceFileForm
 
     End Sub
 
-    Private Sub OPT_DisplayPairs_AppliedOnly_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OPT_DisplayPairs_AppliedOnly_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OPT_DisplayPairs_AppliedOnly.CheckedChanged
         'Display Data Points Applied for transient analysis
         'Hide unchecked rows
 
@@ -677,7 +677,7 @@ Partial Friend Class CaesarIIForceFileForm
         End If
     End Sub
 
-    Private Sub OPT_DisplayPairs_ShowAll_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OPT_DisplayPairs_ShowAll_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OPT_DisplayPairs_ShowAll.CheckedChanged
         'Display all Data Points
 
         If OPT_DisplayPairs_ShowAll.Checked = True Then
@@ -685,7 +685,7 @@ Partial Friend Class CaesarIIForceFileForm
         End If
     End Sub
 
-    Private Sub BTN_SelectGridPair_All_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BTN_SelectGridPair_All_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_SelectGridPair_All.Click
         ' On Error Resume Next applies to the rest of the procedure only when EXE_Mode is set.
         ' Otherwise errors propagate to the caller.
         If GlobalDeclarations.EXE_Mode Then
@@ -705,7 +705,7 @@ Partial Friend Class CaesarIIForceFileForm
 
     End Sub
 
-    Private Sub BTN_SelectGridPair_Invert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BTN_SelectGridPair_Invert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_SelectGridPair_Invert.Click
         'Get the current state
         'Set to the opposite state
 
@@ -734,7 +734,7 @@ Partial Friend Class CaesarIIForceFileForm
 
     End Sub
 
-    Private Sub BTN_SelectGridPair_None_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BTN_SelectGridPair_None_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_SelectGridPair_None.Click
         If GlobalDeclarations.EXE_Mode Then
             On Error Resume Next
         End If
@@ -750,7 +750,7 @@ Partial Friend Class CaesarIIForceFileForm
         End With
 
     End Sub
-    Private Sub GRD_ForcePairData_MouseWheel(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GRD_ForcePairData_MouseWheel(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GRD_ForcePairData.MouseWheel
         With GRD_ForcePairData
             ' Each wheel event moves five rows whatever the size of Delta. And evaluates both
             ' conditions, so the row limits are always read.

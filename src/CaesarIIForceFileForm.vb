@@ -14,8 +14,8 @@ Partial Friend Class CaesarIIForceFileForm
 	Public StartTimeSeconds As Single
 	Public NumPoints As Integer
 	Dim DisplayPoints As Integer
-	Public WithEvents CMB_OutputTimeUnits As AFTUnitComboBox
-	Public WithEvents CMB_OutputForceUnits As AFTUnitComboBox
+	Public WithEvents CMB_OutputTimeUnits As RENVEVIAUnitComboBox
+	Public WithEvents CMB_OutputForceUnits As RENVEVIAUnitComboBox
 	Public WithEvents OPT_StartStopTimeForce_UserSpecified As System.Windows.Forms.RadioButton
 	Public WithEvents OPT_StartStopTimeForce_AllTimes As System.Windows.Forms.RadioButton
 	Public WithEvents GRD_ForcePairData As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic
@@ -295,7 +295,7 @@ WriteExceptionTrap:
 	
 	
 	
-	Private Sub BTN_CreateForceFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub BTN_CreateForceFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_CreateForceFile.Click
 		Dim Message As String
 		Dim response As System.Windows.Forms.DialogResult
 		Dim CFN As Integer
@@ -393,7 +393,7 @@ WriteExceptionTrap:
 			Dim NewForm As New Cancel_Form
 			NewForm.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
 			NewForm.Show()
-			NewForm.ShowGenericMessage(AFTAppName, "Writing force file. Please wait...", True)
+			NewForm.ShowGenericMessage(RENVEVIAAppName, "Writing force file. Please wait...", True)
 			' A result above zero signals a failed export.
 			If NewExport.ExportForces() > 0 Then
 				Message = "Error exporting forces."

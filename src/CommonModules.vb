@@ -11,6 +11,13 @@ Module CommonStrings
         Return Not EmptyString(Units)
     End Function
 
+    ''' <summary>
+    ''' Six significant figures; the callers' flag changes nothing here.
+    ''' </summary>
+    Friend Function FormatStandard(ByVal Value As Double, ByVal Unused As Boolean) As String
+        Return Value.ToString("G6")
+    End Function
+
 End Module
 
 Module CommonNumbers
@@ -64,6 +71,14 @@ Module CommonNumbers
         Return CDbl(Value).ToString("F" & NumDecimals)
     End Function
 
+    Friend Function NearLong(ByVal Value As Double, ByVal Unused As Boolean) As Long
+        Return CLng(Math.Round(Value, MidpointRounding.AwayFromZero))
+    End Function
+
+    Friend Function Sqrt(ByVal Value As Double) As Double
+        Return Math.Sqrt(Value)
+    End Function
+
 End Module
 
 Module CommonControls
@@ -89,7 +104,7 @@ Module CommonControls
     ''' <summary>
     ''' Selects the item of that text, without regard to case; none when no item has it.
     ''' </summary>
-    Friend Sub Change_ComboBox_ListIndex(ByVal Combo As ComboBox, ByVal Text As String)
+    Friend Sub Change_ComboBox_ListIndex(ByVal Combo As ComboBox, ByVal Text As String, Optional ByVal Unused1 As Boolean = False, Optional ByVal Unused2 As Boolean = False, Optional ByVal Unused3 As Boolean = False)
         Combo.SelectedIndex = Combo.FindStringExact(Text)
     End Sub
 
@@ -102,6 +117,82 @@ Module CommonControls
             HideControlUndefinedIcon(Child)
             Child.Dispose()
         Next
+    End Sub
+
+    ' Forms keep the look their designer gives them.
+    Friend Sub SetFormStyles(ByVal Owner As Form, ByVal Style As Integer)
+    End Sub
+
+    Friend Sub SetFonts(ByVal Owner As Form)
+    End Sub
+
+    Friend Sub SetCheckBox(ByVal Box As CheckBox, ByVal Value As Boolean)
+        Box.Checked = Value
+    End Sub
+
+    ''' <summary>
+    ''' Adds the numbers First to Last in steps of StepSize, each followed by Suffix.
+    ''' </summary>
+    Friend Sub FillComboNumbers(ByVal Combo As ComboBox, ByVal First As Integer, ByVal Last As Integer, ByVal StepSize As Integer, ByVal Suffix As String, ByVal ClearFirst As Boolean)
+        If ClearFirst Then Combo.Items.Clear()
+        For Value As Integer = First To Last Step StepSize
+            Combo.Items.Add(Value & Suffix)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Enables or disables the controls inside Container; the flags change nothing here.
+    ''' </summary>
+    Friend Sub EnableControlsInContainer(ByVal Owner As Form, ByVal Container As Control, ByVal Enable As Boolean, ByVal Unused1 As Boolean, ByVal Unused2 As Boolean)
+        For Each Child As Control In Container.Controls
+            Child.Enabled = Enable
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The rows below the header whose cell in Col is checked.
+    ''' </summary>
+    Friend Function NumberOfSelectedItemsInGrid(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal Col As Integer) As Integer
+        Return Enumerable.Range(1, Math.Max(Grid.Rows - 1, 0)).Count(Function(r) Grid.Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpChecked, r, Col) = C1.Win.C1FlexGrid.Classic.CellCheckedSettings.flexChecked)
+    End Function
+
+    ''' <summary>
+    ''' Hides the rows below the header whose cell in Col is not checked, or shows every row.
+    ''' </summary>
+    Friend Sub HideGridUncheckedRows(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal Col As Integer, ByVal Hide As Boolean)
+        For r As Integer = 1 To Grid.Rows - 1
+            CType(Grid, DataGridView).Rows(r).Visible = Not Hide OrElse Grid.Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpChecked, r, Col) = C1.Win.C1FlexGrid.Classic.CellCheckedSettings.flexChecked
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Fits the columns and rows to their text, each row ExtraHeight taller; the other size and
+    ''' the flags change nothing here.
+    ''' </summary>
+    Friend Sub SizeGridGeneric(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal ExtraHeight As Integer, ByVal Unused1 As Integer, ByVal Unused2 As Boolean, ByVal Unused3 As Boolean)
+        Grid.DefaultCellStyle.WrapMode = DataGridViewTriState.True
+        Grid.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
+        Grid.AutoResizeRows(DataGridViewAutoSizeRowsMode.AllCells)
+        For Each Row As DataGridViewRow In CType(Grid, DataGridView).Rows
+            Row.Height += ExtraHeight
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Aligns the column's cells from FirstRow on, and its header cells above FirstRow unless
+    ''' HeaderAlign is -1.
+    ''' </summary>
+    Friend Sub SetGridColAlignment(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal Align As C1.Win.C1FlexGrid.TextAlignEnum, ByVal Col As Integer, ByVal FirstRow As Integer, ByVal HeaderAlign As C1.Win.C1FlexGrid.TextAlignEnum)
+        Dim Alignments() As DataGridViewContentAlignment = {DataGridViewContentAlignment.TopLeft, DataGridViewContentAlignment.MiddleLeft, DataGridViewContentAlignment.BottomLeft, DataGridViewContentAlignment.TopCenter, DataGridViewContentAlignment.MiddleCenter, DataGridViewContentAlignment.BottomCenter, DataGridViewContentAlignment.TopRight, DataGridViewContentAlignment.MiddleRight, DataGridViewContentAlignment.BottomRight}
+        Grid.Columns(Col).DefaultCellStyle.Alignment = Alignments(Align)
+        If HeaderAlign < 0 Then Return
+        For r As Integer = 0 To Math.Min(FirstRow, Grid.Rows) - 1
+            CType(Grid, DataGridView).Rows(r).Cells(Col).Style.Alignment = Alignments(HeaderAlign)
+        Next
+    End Sub
+
+    Friend Sub SetGridCellColor(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal CellColor As Color, ByVal Row1 As Integer, ByVal Col1 As Integer, ByVal Row2 As Integer, ByVal Col2 As Integer)
+        Grid.Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpBackColor, Row1, Col1, Row2, Col2) = CellColor
     End Sub
 
 End Module
@@ -146,5 +237,27 @@ Module Common_Mod
         WriteLog(ex)
         MessageBox.Show(Owner, Context & ex.Message, RENVEVIAAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
+
+    ''' <summary>
+    ''' Output values at or below this mark a value as not applicable; the arguments change
+    ''' nothing here.
+    ''' </summary>
+    Friend Function GetSpecialOutputFlags(ByVal FlagIndex As Integer, ByVal Unused As Boolean) As Single
+        Return -1.0E+30F
+    End Function
+
+    ''' <summary>
+    ''' The number of the run's time step nearest the time; the flag changes nothing here.
+    ''' </summary>
+    Friend Function GetNearestTimeStep(ByVal TimeSeconds As Double, ByVal Unused As Boolean) As Integer
+        Return CInt(Math.Round(TimeSeconds / SectioningData.TimeStep, MidpointRounding.AwayFromZero))
+    End Function
+
+    ''' <summary>
+    ''' The text of an error met while a file dialog was shown.
+    ''' </summary>
+    Friend Function CMDialogErrorCheck(ByVal ErrorNumber As Integer) As String
+        Return ErrorToString(ErrorNumber)
+    End Function
 
 End Module

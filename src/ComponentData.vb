@@ -11,6 +11,8 @@ Module ComponentData
     Friend SectioningData As New SectioningDataClass
     Friend FluidData As New FluidDataClass
     Friend DesignAlertMgr As New DesignAlertManager
+    Friend GeneralPref As New GeneralPrefClass
+    Friend SystemData As New SystemDataClass
 
     Friend Enum pfacutofftypeEnum
         pfacutofftypeUser = 0
@@ -106,6 +108,11 @@ Module ComponentData
         Friend SimulationEndType As simEndTypeEnum
         Friend EventOrDesignAlertID As Integer
         Friend EventOrDesignAlertName As String = ""
+        Friend ShowForceComponentsCheckboxes As Boolean
+        ''' <summary>
+        ''' Every time step is saved: the results file holds them all.
+        ''' </summary>
+        Friend Const Frequency As Integer = 1
 
         ''' <summary>
         ''' Held as StartTime in TimeUnits; setting it sets StartTime.
@@ -252,6 +259,15 @@ Module ComponentData
 
     Friend Class SectioningDataClass
         Friend MinSectionsInShortestPipe As Integer
+
+        ''' <summary>
+        ''' The run's time step in seconds, which the run sets as TransientControl.TimeStepSeconds.
+        ''' </summary>
+        Friend ReadOnly Property TimeStep As Single
+            Get
+                Return TransientControl.TimeStepSeconds
+            End Get
+        End Property
     End Class
 
     Friend Class FluidDataClass
@@ -289,6 +305,20 @@ Module ComponentData
 
     Friend Class ParameterDataClass
         Friend SIDefault As Boolean
+        Friend UnitSystem As Integer
+
+        Friend Function PreferredUnits(ByVal Family As Integer) As String
+            Return GetDefaultUnits(Family, UnitSystem, False)
+        End Function
+    End Class
+
+    Friend Class GeneralPrefClass
+        Friend NumBackups As Integer
+        Friend EnterToCloseForm As Boolean
+    End Class
+
+    Friend Class SystemDataClass
+        Friend VariableProperties As Integer
     End Class
 
     Friend Class Scenario

@@ -4,6 +4,7 @@ Imports System.Text.RegularExpressions
 Module FileIO_Mod
 
     Friend ModelFileName As String = ""
+    Friend SettingsFileName As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "CodeBase", "settings.ini")
 
     ''' <summary>
     ''' The numbered model objects a model line can name, each found or created by its number.
@@ -147,6 +148,29 @@ Module FileIO_Mod
         ElseIf Value Is Nothing OrElse Value.GetType.IsValueType OrElse TypeOf Value Is String Then
             Throw New MemberAccessException(Member.Name & " is read-only")
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Saves the force-set defaults to the settings file, as "Name = value" lines.
+    ''' </summary>
+    Friend Sub Write_INI_ForceSets()
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(SettingsFileName))
+        IO.File.WriteAllLines(SettingsFileName, {"ForceFileIncludeMomentum = " & ForceFileIncludeMomentum, "ForceFileIncludeFriction = " & ForceFileIncludeFriction})
+    End Sub
+
+    ''' <summary>
+    ''' Reads back the settings file, when there is one, at the start.
+    ''' </summary>
+    Friend Sub Read_INI_ForceSets()
+        If Not IO.File.Exists(SettingsFileName) Then Return
+        For Each Line As String In IO.File.ReadAllLines(SettingsFileName)
+            Dim Parts() As String = Line.Split("="c)
+            If Parts.Length <> 2 Then Continue For
+            Select Case Parts(0).Trim
+                Case "ForceFileIncludeMomentum" : ForceFileIncludeMomentum = CBool(Parts(1).Trim)
+                Case "ForceFileIncludeFriction" : ForceFileIncludeFriction = CBool(Parts(1).Trim)
+            End Select
+        Next
     End Sub
 
     Private Function ParseValue(ByVal Value As String, ByVal ValueType As Type) As Object

@@ -1,6 +1,36 @@
+''' <summary>
+''' A force set's kind: the difference between two pipe stations, or one station against the
+''' ambient pressure.
+''' </summary>
+Friend Enum NodeType
+    Difference = 0
+    Point = 1
+    TransientSteadyState = 2
+    DifferenceExit = 3
+    DifferenceExitTransient = 4
+End Enum
+
+''' <summary>
+''' Pipe lengths locate the station from the pipe's inlet; a unit vector component at or below
+''' GetSpecialOutputFlags(0, True) is not given.
+''' </summary>
 Friend Class ForceSet
     Friend ForceSetID As Integer
     Friend ForceSetName As String = ""
+    Friend Apply As Boolean = True
+    Friend ForceSetType As NodeType
+    Friend FromPipeTag As Integer
+    Friend FromPipeLength As Single
+    Friend FromPipeStation As Integer
+    Friend FromPipeStationLengthFeet As Single
+    Friend ToPipeTag As Integer
+    Friend ToPipeLength As Single
+    Friend ToPipeStation As Integer
+    Friend ToPipeStationLengthFeet As Single
+    Friend AmbientPressure As Single
+    Friend ForceUnitVectorXCoord As Single = GetSpecialOutputFlags(0, True)
+    Friend ForceUnitVectorYCoord As Single = GetSpecialOutputFlags(0, True)
+    Friend ForceUnitVectorZCoord As Single = GetSpecialOutputFlags(0, True)
 End Class
 
 ''' <summary>
@@ -8,6 +38,8 @@ End Class
 ''' </summary>
 Friend Class ForceSetMgr
     Private ForceSets As New List(Of ForceSet)
+    Friend ForceSetAmbientPressureUnits As String = "psia"
+    Friend ForceSetLengthUnits As String = "feet"
 
     Default Friend ReadOnly Property Item(ByVal Index As Integer) As ForceSet
         Get

@@ -82,4 +82,41 @@ Module GlobalDeclarations
         diaSolverReduced
     End Enum
 
+    Friend TransOutFile As New TransOutFileClass
+
+    ' The force-file export.
+    Friend ForceFilePipeStressSoftwareName As String = ""
+    Friend FormGlobalMesssage As New Cancel_Form
+    Friend StartNodeColorLight As Color = Color.FromArgb(204, 255, 204)
+    Friend EndNodeColorLight As Color = Color.FromArgb(255, 214, 214)
+
+    ''' <summary>
+    ''' The model file's name, which heads exported files.
+    ''' </summary>
+    Friend ReadOnly Property ProjectName As String
+        Get
+            Return IO.Path.GetFileName(ModelFileName)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The pipe-stress program a force file is written for. CAESAR II is 0: it alone writes
+    ''' negative forces with one digit fewer.
+    ''' </summary>
+    Friend Enum forceExportFileTypeEnum
+        forceExportFileTypeCAESARII = 0
+        forceExportFileTypeTRIFLEX
+        forceExportFileTypeROHR2
+        forceExportFileTypeAutoPIPE
+    End Enum
+
+    Friend Enum forceAnalysisTypeEnum
+        analysisTypeSpectrum = 0
+        analysisTypeTimeHistory
+    End Enum
+
+    Friend Enum frictionModels
+        frictionAbsolute = 0
+    End Enum
+
 End Module

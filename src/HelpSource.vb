@@ -6,6 +6,9 @@ Module HelpSource
     Friend Enum HelpEnum
         None = -1
         PFA_Excitation_RPM_Scenarios
+        Exporting_Force_Data
+        Including_Friction_And_Momentum
+        WarningsAboutForceCalculations
     End Enum
 
     Friend Class HelpTopic

@@ -8,12 +8,20 @@ Partial Class MDI_Form
         Me.MNU_Exit = New System.Windows.Forms.ToolStripMenuItem("E&xit")
         Me.MNU_AnalysisSetup = New System.Windows.Forms.ToolStripMenuItem("&Analysis Setup")
         Me.MNU_RunModel = New System.Windows.Forms.ToolStripMenuItem("&Run Model")
+        Me.MNU_ForceFiles = New System.Windows.Forms.ToolStripMenuItem("&Force Files")
+        Me.MNU_ForceFileCaesarII = New System.Windows.Forms.ToolStripMenuItem("CAESAR II" & Chr(174))
+        Me.MNU_ForceFileTriflex = New System.Windows.Forms.ToolStripMenuItem("TRIFLEX" & Chr(174))
+        Me.MNU_ForceFileRohr2 = New System.Windows.Forms.ToolStripMenuItem("ROHR2" & Chr(174))
+        Me.MNU_ForceFileAutoPIPE = New System.Windows.Forms.ToolStripMenuItem("AutoPIPE" & Chr(174))
         Me.MNU_Main.SuspendLayout()
         Me.SuspendLayout()
         Me.MNU_File.DropDownItems.Add(Me.MNU_Exit)
         Me.MNU_Main.Items.Add(Me.MNU_File)
         Me.MNU_Main.Items.Add(Me.MNU_AnalysisSetup)
         Me.MNU_Main.Items.Add(Me.MNU_RunModel)
+        Me.MNU_ForceFiles.DropDownItems.AddRange({Me.MNU_ForceFileCaesarII, Me.MNU_ForceFileTriflex, Me.MNU_ForceFileRohr2, Me.MNU_ForceFileAutoPIPE})
+        Me.MNU_ForceFiles.Enabled = False
+        Me.MNU_Main.Items.Add(Me.MNU_ForceFiles)
         Me.MNU_Main.Name = "MNU_Main"
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Controls.Add(Me.MNU_Main)
@@ -30,4 +38,9 @@ Partial Class MDI_Form
     Friend WithEvents MNU_Exit As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MNU_AnalysisSetup As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MNU_RunModel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MNU_ForceFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MNU_ForceFileCaesarII As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MNU_ForceFileTriflex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MNU_ForceFileRohr2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MNU_ForceFileAutoPIPE As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -6,6 +6,8 @@ Friend Class MDI_Form
     Friend pfaAccess As pfaAccessEnum = pfaAccessEnum.pfaAccessUse
     Friend AnalysisType As analysisTypeEnum = analysisTypeEnum.analysisTypeTransientWH
     Friend PrimaryWindowActive As PrimaryWindowEnum = PrimaryWindowEnum.WORKSPACE_WINDOW
+    Friend CMDialogSave As New SaveFileDialog
+    Friend Shared PauseRecoveryFile As Boolean
 
     Private Sub MDI_Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Text = RENVEVIAAppName & " - " & IO.Path.GetFileName(ModelFileName)
@@ -48,6 +50,7 @@ Friend Class MDI_Form
         If UsesPFA AndAlso Not CheckPFADataIsConsistent() Then Return
         MessageManager.Clear()
         If Not RunSolver() Then Return
+        MNU_ForceFiles.Enabled = True
         If UsesPFA Then CheckAPI618()
         Dim gif As New General_Info_Form
         gif.HideHelp()
@@ -55,6 +58,16 @@ Friend Class MDI_Form
         gif.LBL_Header.Text = "The run is complete. Messages:"
         gif.ShowDataWithList(0, 0, MessageManager.Messages, True, True)
         gif.ShowDialog(Me)
+    End Sub
+
+    ''' <summary>
+    ''' Each item is named for the pipe-stress program its force file is written for.
+    ''' </summary>
+    Private Sub MNU_ForceFile_Click(sender As Object, e As EventArgs) Handles MNU_ForceFileCaesarII.Click, MNU_ForceFileTriflex.Click, MNU_ForceFileRohr2.Click, MNU_ForceFileAutoPIPE.Click
+        ForceFilePipeStressSoftwareName = CType(sender, ToolStripMenuItem).Text
+        Using Export As New CaesarIIForceFileForm
+            Export.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub MNU_Exit_Click(sender As Object, e As EventArgs) Handles MNU_Exit.Click

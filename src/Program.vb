@@ -16,6 +16,7 @@ Module Program
         Try
             If Not IO.File.Exists(Args(0)) Then Throw New IO.FileNotFoundException("The model file " & Args(0) & " does not exist.")
             LoadModel(Args(0))
+            Read_INI_ForceSets()
         Catch ex As Exception
             WriteLog(ex)
             ShowMessage("The model could not be loaded." & vbCrLf & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

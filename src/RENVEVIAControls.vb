@@ -30,7 +30,10 @@ Public Class RENVEVIAComboBox
         RENVEVIAList.Clear()
     End Sub
 
-    Friend Sub RENVEVIAListAdd(ByVal Text As String, ByVal Value As Object)
+    ''' <summary>
+    ''' The callers' third argument changes nothing here.
+    ''' </summary>
+    Friend Sub RENVEVIAListAdd(ByVal Text As String, ByVal Value As Object, Optional ByVal Unused As Integer = 0)
         RENVEVIAList.Add(New ListItem(Text, Value))
     End Sub
 
@@ -60,6 +63,10 @@ Public Class RENVEVIAComboBox
         Return SelectedValue
     End Function
 
+    Friend Function RENVEVIAListSelectedNameDisplayText() As String
+        Return Text
+    End Function
+
     ''' <summary>
     ''' The callers' second argument changes nothing here.
     ''' </summary>
@@ -82,10 +89,24 @@ Public Class RENVEVIAComboBox
 End Class
 
 ''' <summary>
-''' A drop-down list of units, filled by LoadUnitsInCombo.
+''' A drop-down list of units, filled by LoadUnitsInCombo or, with values, as its base.
 ''' </summary>
 Public Class RENVEVIAUnitComboBox
-    Inherits ComboBox
+    Inherits RENVEVIAComboBox
+End Class
+
+''' <summary>
+''' A list of texts, each carrying a value.
+''' </summary>
+Public Class AFTListBox
+    Inherits ListBox
+
+    Friend ReadOnly Property AFTList As New List(Of RENVEVIAComboBox.ListItem)
+
+    Friend Sub AFTListAdd(ByVal Text As String, ByVal Value As Object)
+        AFTList.Add(New RENVEVIAComboBox.ListItem(Text, Value))
+        Items.Add(AFTList.Last)
+    End Sub
 End Class
 
 ''' <summary>

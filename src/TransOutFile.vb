@@ -2,7 +2,7 @@
 ''' Reads the run's results file: CSV, column names in the first line, one row per saved time
 ''' step. Values are held in internal units (psia, lbm/sec, feet/sec, lbf) and converted on request.
 ''' </summary>
-Module TransOutFile
+Friend Class TransOutFileClass
 
     Friend FileName As String = ""
     Private Columns As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
@@ -138,6 +138,15 @@ Module TransOutFile
         Next
     End Sub
 
+    ''' <summary>
+    ''' As GetRangeForceValues, into a list from index 0.
+    ''' </summary>
+    Friend Sub GetRangeForceValuesInList(ByVal IncludeMomentum As Boolean, ByVal IncludeFriction As Boolean, ByVal ForceSetID As Integer, ByVal Values As List(Of Single), ByVal StartTime As Single, ByVal StopTime As Single, ByVal Batch As Boolean, ByVal Progress As Object)
+        Dim OneBased() As Single = Nothing
+        GetRangeForceValues(0, IncludeMomentum, IncludeFriction, ForceSetID, OneBased, StartTime, StopTime, Batch, Progress)
+        Values.AddRange(OneBased.Skip(1))
+    End Sub
+
     Friend Function GetMaxMinTransWHSummaryValue(ByVal PipeType As transFilePipeEnum, ByVal PipeNumber As Integer, ByVal Station As Integer, ByVal MaxMin As MaxMinEnum, ByVal Units As String, ByVal AllTime As Boolean) As Single
         Dim Col As Integer = ColumnIndex(PipeColumnName(PipeType, PipeNumber, Station))
         Dim Values As IEnumerable(Of Single) = Rows.Select(Function(r) r(Col))
@@ -145,4 +154,4 @@ Module TransOutFile
         Return CSng(ConvertUnits(Value, InternalUnits(PipeType), Units))
     End Function
 
-End Module
+End Class

@@ -107,4 +107,26 @@ Module Units_Mod
         Return (From u In Units Where u.Value.Family = Family Select u.Key).ToList
     End Function
 
+    ''' <summary>
+    ''' The factor that turns a value in FromUnits into ToUnits; the units name their family.
+    ''' </summary>
+    Friend Function GetConversionFactor(ByVal Family As Integer, ByVal FromUnits As String, ByVal ToUnits As String) As Single
+        Return CSng(ConvertUnits(1, FromUnits, ToUnits))
+    End Function
+
+    ''' <summary>
+    ''' Units show as they are named.
+    ''' </summary>
+    Friend Function GetCustomDisplayUnit(ByVal Family As Integer, ByVal UnitName As String) As String
+        Return UnitName
+    End Function
+
+    ''' <summary>
+    ''' The family's first unit, "" for a family this program has not; the unit system and the flag
+    ''' change nothing here.
+    ''' </summary>
+    Friend Function GetDefaultUnits(ByVal Family As Integer, ByVal UnitSystem As Integer, ByVal Unused As Boolean) As String
+        Return If(UnitNames(CType(Family, UnitFamily)).FirstOrDefault, "")
+    End Function
+
 End Module
