@@ -112,21 +112,21 @@ Partial Friend Class CaesarIIForceFileForm
         Me.TXT_StopTimeforce.Size = New System.Drawing.Size(120, 20)
         Me.TXT_StopTimeforce.Name = "TXT_StopTimeforce"
         Me.FRM_StartStopTimeForce.Controls.Add(Me.TXT_StopTimeforce)
-        Me.LBL_TimeUnits.Location = New System.Drawing.Point(12, 132)
+        Me.LBL_TimeUnits.Location = New System.Drawing.Point(12, 166)
         Me.LBL_TimeUnits.Size = New System.Drawing.Size(100, 20)
         Me.LBL_TimeUnits.Name = "LBL_TimeUnits"
         Me.LBL_TimeUnits.Text = "Time Units:"
         Me.FRM_TimeFrameForce.Controls.Add(Me.LBL_TimeUnits)
-        Me.CMB_TimeUnits.Location = New System.Drawing.Point(120, 128)
+        Me.CMB_TimeUnits.Location = New System.Drawing.Point(120, 162)
         Me.CMB_TimeUnits.Size = New System.Drawing.Size(150, 21)
         Me.CMB_TimeUnits.Name = "CMB_TimeUnits"
         Me.CMB_TimeUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.FRM_TimeFrameForce.Controls.Add(Me.CMB_TimeUnits)
-        Me.LBL_TimeStepSizeHeader.Location = New System.Drawing.Point(12, 166)
+        Me.LBL_TimeStepSizeHeader.Location = New System.Drawing.Point(12, 132)
         Me.LBL_TimeStepSizeHeader.Size = New System.Drawing.Size(200, 20)
         Me.LBL_TimeStepSizeHeader.Name = "LBL_TimeStepSizeHeader"
         Me.FRM_TimeFrameForce.Controls.Add(Me.LBL_TimeStepSizeHeader)
-        Me.LBL_TimeStepSize.Location = New System.Drawing.Point(220, 166)
+        Me.LBL_TimeStepSize.Location = New System.Drawing.Point(220, 132)
         Me.LBL_TimeStepSize.Size = New System.Drawing.Size(100, 20)
         Me.LBL_TimeStepSize.Name = "LBL_TimeStepSize"
         Me.FRM_TimeFrameForce.Controls.Add(Me.LBL_TimeStepSize)
