@@ -82,6 +82,7 @@ Module GlobalDeclarations
         diaSolverReduced
     End Enum
 
+    ' The run's results file, an object: the code reads it in With blocks.
     Friend TransOutFile As New TransOutFileClass
 
     ' The force-file export.
