@@ -11,6 +11,46 @@ Module CommonStrings
         Return Not EmptyString(Units)
     End Function
 
+    Friend Function ToSTR(ByVal Value As Object) As String
+        Return Convert.ToString(Value)
+    End Function
+
+    ''' <summary>
+    ''' The kind's name without its "objtype" prefix: objtypePipe gives "Pipe".
+    ''' </summary>
+    Friend Function ConvertObjTypesEnumToString(ByVal ObjType As objtypesEnum) As String
+        Return ObjType.ToString.Substring("objtype".Length)
+    End Function
+
+    Friend Function AddBrackets(ByVal Text As String, ByVal Unused As Boolean) As String
+        Return "(" & Text & ")"
+    End Function
+
+    ''' <summary>
+    ''' Splits an A1 reference ("B12") into its row (12), column (2) and column letters ("B");
+    ''' text that is no reference gives row and column 0.
+    ''' </summary>
+    Friend Sub ConvertExcelCellReferenceToRC(ByVal Reference As String, ByRef Row As Integer, ByRef Col As Integer, ByRef ColText As String)
+        Dim Parts As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(If(Reference, "").Trim.ToUpperInvariant, "^([A-Z]+)([0-9]+)$")
+        Row = 0
+        Col = 0
+        ColText = Parts.Groups(1).Value
+        If Not Parts.Success Then Return
+        For Each Letter As Char In ColText
+            Col = Col * 26 + AscW(Letter) - AscW("A"c) + 1
+        Next
+        Integer.TryParse(Parts.Groups(2).Value, Row)
+    End Sub
+
+    Friend Function BuildExcelA1String(ByVal Row As Integer, ByVal Col As Integer) As String
+        Dim Letters As String = ""
+        Do While Col > 0
+            Letters = ChrW(AscW("A"c) + (Col - 1) Mod 26) & Letters
+            Col = (Col - 1) \ 26
+        Loop
+        Return Letters & Row
+    End Function
+
 End Module
 
 Module CommonNumbers
@@ -62,6 +102,25 @@ Module CommonNumbers
 
     Friend Function FormatNum(ByVal Value As String, ByVal NumDecimals As Integer, ByVal Style As Integer) As String
         Return CDbl(Value).ToString("F" & NumDecimals)
+    End Function
+
+    ''' <summary>
+    ''' The smallest and largest absolute value of Values(1 to Count).
+    ''' </summary>
+    Friend Sub Find_MaxMin_AbsoluteValues_In_Array(ByVal Values() As Double, ByVal Count As Integer, ByRef MinValue As Single, ByRef MaxValue As Single)
+        Dim Magnitudes As IEnumerable(Of Double) = Values.Skip(1).Take(Count).Select(Function(v) Math.Abs(v))
+        MinValue = CSng(Magnitudes.DefaultIfEmpty(0).Min)
+        MaxValue = CSng(Magnitudes.DefaultIfEmpty(0).Max)
+    End Sub
+
+    ''' <summary>
+    ''' The value with the decimals that give the largest magnitude of the range Digits
+    ''' significant figures, so a column of values shares its decimals.
+    ''' </summary>
+    Friend Function FormattedNumber(ByVal Value As Double, ByVal MinValue As Double, ByVal MaxValue As Double, ByVal Digits As Integer) As String
+        Dim Magnitude As Double = Math.Max(Math.Abs(MinValue), Math.Abs(MaxValue))
+        Dim Decimals As Integer = If(Magnitude = 0, Digits - 1, Digits - 1 - CInt(Math.Floor(Math.Log10(Magnitude))))
+        Return Value.ToString("F" & Math.Max(Decimals, 0))
     End Function
 
 End Module
@@ -119,6 +178,41 @@ Module CommonSort
         End If
     End Sub
 
+    Friend Enum sortsetEnum
+        sortsetTagRegistry
+    End Enum
+
+    ''' <summary>
+    ''' SortArray(1 to NumSorted) gets the indexes of the model's pipes (ObjType objtypePipe) or
+    ''' junctions (any other), in the order of their tags; slot 0 holds 0.
+    ''' </summary>
+    Friend Sub SortedObjects(ByVal ObjType As objtypesEnum, ByVal SortSet As sortsetEnum, ByRef NumSorted As Integer, ByRef SortArray() As Integer, ByVal Unused As Integer)
+        Dim Tags() As Integer
+        If ObjType = objtypesEnum.objtypePipe Then
+            NumSorted = MaxPipeIndex
+            Tags = PipeObj.Select(Function(p) If(p Is Nothing, 0, p.Tag)).ToArray
+        Else
+            NumSorted = MaxJctIndex
+            Tags = JctObj.Select(Function(j) If(j Is Nothing, 0, j.Tag)).ToArray
+        End If
+        SortArray = Enumerable.Range(0, NumSorted + 1).ToArray
+        Sort_Integer_Array_With_IntegerData(Tags, SortArray, NumSorted, False)
+    End Sub
+
+    Friend Function GetObjNameAndNumber(ByVal ObjType As objtypesEnum, ByVal Index As Integer, ByVal NumSorted As Integer, ByVal SortArray() As Integer) As String
+        If ObjType = objtypesEnum.objtypePipe Then Return PipeObj(Index).NumberAndName(True, 1, False)
+        Return JctObj(Index).NumberAndName(True, 1, False)
+    End Function
+
+    Friend Function GetSortedObjTag(ByVal ObjType As objtypesEnum, ByVal Index As Integer) As Integer
+        If ObjType = objtypesEnum.objtypePipe Then Return PipeObj(Index).Tag
+        Return JctObj(Index).Tag
+    End Function
+
+    Friend Function GetSortedJctType(ByVal Index As Integer) As JunctionTypeEnum
+        Return CType(JctObj(Index).JctType, JunctionTypeEnum)
+    End Function
+
 End Module
 
 Module CommonFiles
@@ -128,6 +222,10 @@ Module CommonFiles
     Friend Sub WriteLog(Optional ByVal ex As Exception = Nothing)
         IO.File.AppendAllText(LogFileName, Now.ToString("s") & " " & If(ex Is Nothing, "", ex.ToString) & vbCrLf)
     End Sub
+
+    Friend Function FileExists(ByVal FileName As String) As Boolean
+        Return IO.File.Exists(FileName)
+    End Function
 
 End Module
 
@@ -146,5 +244,19 @@ Module Common_Mod
         WriteLog(ex)
         MessageBox.Show(Owner, Context & ex.Message, RENVEVIAAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
+
+    ''' <summary>
+    ''' Output values at or below the flag are markers, not results; the one marker here is
+    ''' NOT_APPLICABLE, shown as "N/A".
+    ''' </summary>
+    Friend Const NOT_APPLICABLE As Single = -1.0E+30F
+
+    Friend Function GetSpecialOutputFlags(ByVal FlagIndex As Integer, ByVal Highest As Boolean) As Single
+        Return NOT_APPLICABLE
+    End Function
+
+    Friend Function GetSpecialOutputText(ByVal Value As Double) As String
+        Return "N/A"
+    End Function
 
 End Module

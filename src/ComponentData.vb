@@ -11,6 +11,7 @@ Module ComponentData
     Friend SectioningData As New SectioningDataClass
     Friend FluidData As New FluidDataClass
     Friend DesignAlertMgr As New DesignAlertManager
+    Friend SystemData As New SystemDataClass
 
     Friend Enum pfacutofftypeEnum
         pfacutofftypeUser = 0
@@ -291,13 +292,84 @@ Module ComponentData
         Friend SIDefault As Boolean
     End Class
 
+    ''' <summary>
+    ''' The model's one scenario, the base scenario; its results are the results file.
+    ''' </summary>
     Friend Class Scenario
         Friend ReadOnlyScenarioFlag As Integer
-        Friend FullPath As String = ""
+        Friend Name As String = "Base Scenario"
+        Friend FullPath As String = "Base Scenario"
+
+        Friend ReadOnly Property TransientOutputFileNameFullPath As String
+            Get
+                Return TransOutFile.FileName
+            End Get
+        End Property
     End Class
 
     Friend Class ScenarioManager
         Friend ActiveScenario As New Scenario
+        Friend CurrentNumber As Integer = 1
+
+        Friend ReadOnly Property Scenario(ByVal Number As Integer) As Scenario
+            Get
+                Return ActiveScenario
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' The fluid and ambient settings of the model, as the general output shows them.
+    ''' </summary>
+    Friend Class SystemDataClass
+        Friend VariableProperties As VariablePropsConstants
+        Friend ConstantDensity As TFLOAT
+        Friend PAmbientPSIA As Single = 14.696
+        Friend Pressure, Temperature, Density, Viscosity, VaporPressure As Single
+        Friend PressureUnits, TemperatureUnits, DensityUnits, ViscosityUnits, VaporPressureUnits As String
+        Private ReadOnly Fluids() As FluidInfo = {Nothing, New FluidInfo}
+
+        Friend ReadOnly Property ProjectFluid(Optional ByVal Index As Integer = 1) As FluidInfo
+            Get
+                Return Fluids(Index)
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' Pipe transient parameters the export code names by number.
+    ''' </summary>
+    Friend Enum OutputParamsEnum
+        paramPipeMaxMinPercent = 14
+        paramPipeGrade = 29
+        paramPipeTransMinMaxPressSSLTot = 31
+        paramPipeTransMinMaxPressSSLMV = 32
+        paramPipeTransMinMaxPressSSLIGV = 33
+    End Enum
+
+    ''' <summary>
+    ''' Every numeric pipe transient parameter but elevation (15) and station (16) has a max and a min.
+    ''' </summary>
+    Friend Function IsPipeParamMaxMin(ByVal ParamID As Integer) As Boolean
+        Return ParamID <> 15 AndAlso ParamID <> 16 AndAlso PipeTransOutputParams.Any(Function(p) p IsNot Nothing AndAlso p.ID = ParamID AndAlso Not p.TextOnlyOutput)
+    End Function
+
+    Friend Function IsPipeTransParamSSLOnly(ByVal ParamID As Integer) As Boolean
+        Return ParamID >= OutputParamsEnum.paramPipeTransMinMaxPressSSLTot AndAlso ParamID <= OutputParamsEnum.paramPipeTransMinMaxPressSSLIGV
+    End Function
+
+    ''' <summary>
+    ''' This program moves no slurries.
+    ''' </summary>
+    Friend Function IsSettlingSlurryMode() As Boolean
+        Return False
+    End Function
+
+    Friend Class FluidInfo
+        Friend FluidType As FluidLibraryConstants
+        Friend FluidName As String = ""
+        Friend FluidNameAlias As String = ""
+        Friend IndependentVariableType As FluidVariablesEnum
     End Class
 
     Friend Function AreAllObjDefined() As Boolean

@@ -24,6 +24,7 @@ Module GlobalDeclarations
         BOUNDARY = 3
         Pump = 17
         PV = 17
+        optjctTypeCostValve = 35
     End Enum
 
     Friend Enum PumpType
@@ -80,6 +81,67 @@ Module GlobalDeclarations
 
     Friend Enum diaChangeEnum
         diaSolverReduced
+    End Enum
+
+    ' The Excel export.
+    Friend ExcelExportMgr As New ExcelExportManager
+    Friend LanguageObj As New LanguageText
+
+    Friend Enum LangGroupEnum
+        langgroupGENERAL
+        langgroupSOLUTION_INFO
+        langgroupSYSTEM_PROPERTIES
+    End Enum
+
+    Friend Enum MultiScenErrorEnum
+        multiscenerrorNone
+        multiscenerrorNoOutputFile
+        multiscenerrorBadOutputFile
+    End Enum
+
+    Friend Enum PressureAmbientLocationEnum
+        UseElevation
+    End Enum
+
+    Friend Enum optobjCostTypeEnum
+        optobjCostTypeMaterial = 1
+        optobjCostTypeInstallation = 2
+        optobjCostTypeMaintenance = 3
+        optobjCostTypeOperation = 4
+        optobjCostTypeFlowVolume = 5
+        optobjCostTypeInnerSurface = 6
+        optobjCostTypePipeWeight = 7
+        optobjCostTypePipeFluidWeight = 8
+        optobjCostTypeDowntime = 9
+    End Enum
+
+    Friend Enum VariablePropsConstants
+        vpOFF = 0
+        vpACTIVE = 1
+        vpSOLIDSONLY = 2
+        vpCOMPLEX = 3
+    End Enum
+
+    Friend Enum TFLOAT
+        [FALSE] = 0
+        [TRUE] = 1
+    End Enum
+
+    Friend Enum FluidLibraryConstants
+        RENVEVIA_STANDARD
+        HARLEM
+        CHEMPAK
+        CHEMPAK_MIX
+        ASME_STEAM_WATER
+        BAYER_LIQUOR
+        REFPROP
+        REFPROP_MIX
+    End Enum
+
+    Friend Enum FluidVariablesEnum
+        VAR_PT
+        VAR_PH
+        VAR_SOLID
     End Enum
 
 End Module

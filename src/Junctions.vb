@@ -33,6 +33,15 @@ Friend Class JunctionCommon
         Next
     End Sub
 
+    ''' <summary>
+    ''' The number of the junction's Connection-th pipe (from 1), in pipe order; 0 when it has none.
+    ''' </summary>
+    Friend ReadOnly Property PipeNumber(ByVal Connection As Integer) As Integer
+        Get
+            Return PipeObj.Skip(1).Where(Function(p) p.UpstreamJct = Number OrElse p.DownstreamJct = Number).Select(Function(p) p.Number).ElementAtOrDefault(Connection - 1)
+        End Get
+    End Property
+
     Friend Sub UpdateJctLabel(ByVal ShowTransient As Boolean)
         Label = NumberAndName(True, 1, False)
         If ShowTransient AndAlso TransientExists Then Label &= " (T)"
@@ -101,7 +110,32 @@ Friend Class PipeData
     Friend LengthTotalFeet As Single
     Friend PFAMaxPercentOfAPILimit As Single
     Friend Defined As Boolean = True
+    Friend ShowInOutput As Boolean = True
     Private mvarIDFeet As Single
+
+    Friend Function NumberAndName(ByVal IncludeName As Boolean, ByVal Style As Integer, ByVal NameFirst As Boolean) As String
+        If IncludeName AndAlso Name <> "" Then Return "P" & Number & " (" & Name & ")"
+        Return "P" & Number
+    End Function
+
+    Friend ReadOnly Property Area(Optional ByVal DiameterType As diaChangeEnum = diaChangeEnum.diaSolverReduced) As Single
+        Get
+            Return CSng(Math.PI / 4 * IDFeet(DiameterType) ^ 2)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The model holds no elevations: every point of a pipe lies at elevation 0.
+    ''' </summary>
+    Friend Function IntermedElevFt(ByVal StationFeet As Single) As Single
+        Return 0
+    End Function
+
+    Friend ReadOnly Property Zsec(ByVal Section As Integer) As Single
+        Get
+            Return 0
+        End Get
+    End Property
 
     Friend Property IDFeet(Optional ByVal DiameterType As diaChangeEnum = diaChangeEnum.diaSolverReduced) As Single
         Get

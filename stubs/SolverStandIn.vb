@@ -7,6 +7,7 @@ Module SolverStandIn
     ''' pressures of every pipe station. Returns False, having said why, when the file cannot be read.
     ''' </summary>
     Friend Function RunSolver() As Boolean
+        SolveMod.StartDateAndTime = Now.ToString
         TransOutFile.OpenFile(False, -1, False, False)
         If Not TransOutFile.FileIsOpen OrElse TransOutFile.NumTimeSteps < 2 Then
             ShowMessage("The results file " & TransOutFile.FileName & " is missing or cannot be read.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
