@@ -34,10 +34,10 @@ Friend Class ExcelExportItem
     End Function
 
     ''' <summary>
-    ''' The last cell the item fills: its start cell moved by a header and a units row, a label
+    ''' The last cell the item fills: its start cell moved by its header and units rows, a label
     ''' column and a column per parameter (six for a max/min summary), and a row per object, time
-    ''' step or station; a graph's points are known only when it is drawn. "" when the start cell
-    ''' is no cell.
+    ''' step, station or general output line; a graph's points are known only when it is drawn.
+    ''' "" when the start cell is no cell.
     ''' </summary>
     Friend ReadOnly Property EndCell As String
         Get
@@ -64,7 +64,9 @@ Friend Class ExcelExportItem
             If ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeRow OrElse ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeTable Then
                 NumCols = 1 + ExcelExportMgr.GetParameterList(SourceObjectType).Count * If(SourceObjectType = objtypesEnum.objtypePipeTransientMaxMin, 6, 1)
             End If
-            Return BuildExcelA1String(Row + Math.Max(NumRows, 1) + 1, Col + NumCols - 1)
+            Dim HeaderRows As Integer = If(ExcelHeader, 1, 0) + If(ExcelUnits AndAlso ExportType <> ExcelExportManager.ExportTypeEnum.grdExportTypeGraph, 1, 0)
+            If ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeOther Then HeaderRows = 0
+            Return BuildExcelA1String(Row + Math.Max(NumRows, 1) - 1 + HeaderRows, Col + NumCols - 1)
         End Get
     End Property
 

@@ -119,7 +119,7 @@ Partial Class ExcelExportManager_Form
         Me.LBL_Parameter.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left, System.Windows.Forms.AnchorStyles)
         Me.LBL_Parameter.Location = New System.Drawing.Point(12, 324)
         Me.LBL_Parameter.Size = New System.Drawing.Size(170, 20)
-        Me.LBL_Parameter.Text = "Parameter of the selected item:"
+        Me.LBL_Parameter.Text = "Parameter:"
         Me.LBL_Parameter.Name = "LBL_Parameter"
         '
         'CMB_Parameter
@@ -215,7 +215,7 @@ Partial Class ExcelExportManager_Form
         '
         Me.CHK_ClearSheetData.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left, System.Windows.Forms.AnchorStyles)
         Me.CHK_ClearSheetData.Location = New System.Drawing.Point(12, 474)
-        Me.CHK_ClearSheetData.Size = New System.Drawing.Size(300, 22)
+        Me.CHK_ClearSheetData.Size = New System.Drawing.Size(400, 22)
         Me.CHK_ClearSheetData.Text = "Clear the data of each sheet before exporting to it"
         Me.CHK_ClearSheetData.Name = "CHK_ClearSheetData"
         '

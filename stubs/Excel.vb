@@ -51,7 +51,8 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         ''' <summary>
-        ''' Shows the active workbook: a tab per sheet, each a grid of its cells.
+        ''' Shows the active workbook: a tab per sheet, each a grid of its cells, as they are when
+        ''' the program next waits for the user.
         ''' </summary>
         Friend Sub ShowWindow()
             Visible = True
@@ -59,7 +60,14 @@ Namespace Microsoft.Office.Interop.Excel
                 Viewer = New Form With {.Width = 800, .Height = 500}
                 Viewer.Controls.Add(New TabControl With {.Dock = DockStyle.Fill})
             End If
+            Viewer.Show()
+            Viewer.BringToFront()
+            Viewer.BeginInvoke(New MethodInvoker(AddressOf FillWindow))
+        End Sub
+
+        Private Sub FillWindow()
             Dim Book As Workbook = ActiveWorkbook
+            If Book Is Nothing OrElse Viewer.IsDisposed Then Return
             Dim Tabs As TabControl = CType(Viewer.Controls(0), TabControl)
             Viewer.Text = Book.Name & " - Excel"
             Tabs.TabPages.Clear()
@@ -81,8 +89,6 @@ Namespace Microsoft.Office.Interop.Excel
                 Page.Controls.Add(Grid)
                 Tabs.TabPages.Add(Page)
             Next
-            Viewer.Show()
-            Viewer.BringToFront()
         End Sub
 
         Friend Shared Function ColumnName(ByVal Col As Integer) As String
