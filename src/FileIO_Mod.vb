@@ -14,7 +14,8 @@ Module FileIO_Mod
         {"ForceSet", AddressOf GetForceSet},
         {"TransientEventMultiCondition", Function(n) GetEvent(TransientEventMultiConditionList, "M", n)},
         {"TransientEventSimple", Function(n) GetEvent(TransientEventSimpleList, "S", n)},
-        {"DesignAlertSet", AddressOf GetDesignAlertSet}}
+        {"DesignAlertSet", AddressOf GetDesignAlertSet},
+        {"ExcelExportItem", Function(n) ExcelExportMgr.GetExportItemForLoad(n)}}
 
     ''' <summary>
     ''' Reads the model file: lines "Object.Member[.Member...] = value", members set by name.
