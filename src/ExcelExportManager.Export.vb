@@ -1,5 +1,3 @@
-Imports Microsoft.Office.Interop
-
 ''' <summary>
 ''' The state, options and steps of an export that the other parts of ExcelExportManager use.
 ''' </summary>
@@ -29,7 +27,7 @@ Partial Friend Class ExcelExportManager
     Friend Const BatchMode As Boolean = False
     Friend BatchExportMode As Integer = 0
 
-    Friend ExcelApp As Excel.Application
+    Friend ExcelApp As Microsoft.Office.Interop.Excel.Application
     Friend IsNewInstanceOfExcel As Boolean
     Friend IsNewWorkbook As Boolean
     ''' <summary>
@@ -171,7 +169,7 @@ Partial Friend Class ExcelExportManager
     ''' </summary>
     Private Sub RemoveSheet1FromExcel()
         If ExcelWorkbook Is Nothing OrElse ExcelWorkbook.Sheets.Count < 2 Then Return
-        For Each Sheet As Excel.Worksheet In ExcelWorkbook.Sheets
+        For Each Sheet As Microsoft.Office.Interop.Excel.Worksheet In ExcelWorkbook.Sheets
             If Sheet.Name = "Sheet1" Then
                 ExcelApp.DisplayAlerts = False
                 Sheet.Delete()
@@ -196,7 +194,7 @@ Partial Friend Class ExcelExportManager
     ''' <summary>
     ''' The object's values at every saved time step: a time column, then a column per parameter.
     ''' </summary>
-    Private Sub ProcessExcelExportItemXTS(ByRef ExcelWorksheet As Excel.Worksheet, ByVal ExportItem As ExcelExportItem, ByVal ExportItemRow As Integer)
+    Private Sub ProcessExcelExportItemXTS(ByRef ExcelWorksheet As Microsoft.Office.Interop.Excel.Worksheet, ByVal ExportItem As ExcelExportItem, ByVal ExportItemRow As Integer)
         Dim Times As List(Of Double) = Enumerable.Range(0, TransOutFile.NumTimeSteps).Select(Function(s) CDbl(Convert_From_seconds(TransOutFile.TimeValue(s), TransientControl.TimeUnits))).ToList
         WriteValueTable(ExcelWorksheet, ExportItem, ExportItemRow, "Time", TransientControl.TimeUnits, Times)
     End Sub
@@ -204,7 +202,7 @@ Partial Friend Class ExcelExportManager
     ''' <summary>
     ''' The pipe's values station by station: a station column, then a column per parameter.
     ''' </summary>
-    Private Sub ProcessExcelExportItemAxialPoints(ByRef ExcelWorksheet As Excel.Worksheet, ByVal ExportItem As ExcelExportItem, ByVal ExportItemRow As Integer)
+    Private Sub ProcessExcelExportItemAxialPoints(ByRef ExcelWorksheet As Microsoft.Office.Interop.Excel.Worksheet, ByVal ExportItem As ExcelExportItem, ByVal ExportItemRow As Integer)
         Dim Stations As List(Of Double) = Enumerable.Range(0, PipeObj(PipeIndexFromTag(ExportItem.ObjectTag)).NSections + 1).Select(Function(s) CDbl(s)).ToList
         WriteValueTable(ExcelWorksheet, ExportItem, ExportItemRow, "Station", NONE_STRING, Stations)
     End Sub
@@ -215,7 +213,7 @@ Partial Friend Class ExcelExportManager
     ''' time step argument carries the point's number, from 0), converted from internal units.
     ''' Types 0 and 1 export the item's parameter, 2 and 3 every parameter of the object kind.
     ''' </summary>
-    Private Sub WriteValueTable(ByVal Sheet As Excel.Worksheet, ByVal ExportItem As ExcelExportItem, ByVal ExportItemRow As Integer, ByVal LabelHeader As String, ByVal LabelUnits As String, ByVal Labels As List(Of Double))
+    Private Sub WriteValueTable(ByVal Sheet As Microsoft.Office.Interop.Excel.Worksheet, ByVal ExportItem As ExcelExportItem, ByVal ExportItemRow As Integer, ByVal LabelHeader As String, ByVal LabelUnits As String, ByVal Labels As List(Of Double))
         Dim ParamIDs As New List(Of Integer), Families As New List(Of Integer), UnitsList As New List(Of String)
         If ExportItem.ExportType = ExportTypeEnum.grdExportTypeSingleValue OrElse ExportItem.ExportType = ExportTypeEnum.grdExportTypeColumn Then
             ParamIDs.Add(ExportItem.ParameterID)
@@ -269,7 +267,7 @@ Partial Friend Class ExcelExportManager
     ''' Draws the graph saved in the graph list under the item's name and writes its series from
     ''' the start cell: two columns each, x then y, under a header row of the axis titles.
     ''' </summary>
-    Private Sub ProcessExcelExportItemGraph(ByRef ExcelWorksheet As Excel.Worksheet, ByVal ExportItem As ExcelExportItem, ByVal ExportItemRow As Integer)
+    Private Sub ProcessExcelExportItemGraph(ByRef ExcelWorksheet As Microsoft.Office.Interop.Excel.Worksheet, ByVal ExportItem As ExcelExportItem, ByVal ExportItemRow As Integer)
         FORMMDI.GraphList.GraphProcessStart(True)
         FORMMDI.GraphList.lst_Current.SelectedNode = FindTreeNodeByText(FORMMDI.GraphList.lst_Current, ExportItem.GraphListName)
         Dim StartRow, Col As Integer
