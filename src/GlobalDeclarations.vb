@@ -82,4 +82,16 @@ Module GlobalDeclarations
         diaSolverReduced
     End Enum
 
+    Friend FORMOutput As Output_Form
+
+    ''' <summary>
+    ''' Junction kinds as the Output window's junction grids are tagged; the valves are of other
+    ''' programs.
+    ''' </summary>
+    Friend Enum JunctionTypeEnum
+        PUMP = JunctionType.Pump
+        CONTROL_VALVE
+        THREE_WAY_VALVE
+    End Enum
+
 End Module

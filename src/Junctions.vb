@@ -103,6 +103,11 @@ Friend Class PipeData
     Friend Defined As Boolean = True
     Private mvarIDFeet As Single
 
+    Friend Function NumberAndName(ByVal IncludeName As Boolean, ByVal Style As Integer, ByVal NameFirst As Boolean) As String
+        If IncludeName AndAlso Name <> "" Then Return "P" & Number & " (" & Name & ")"
+        Return "P" & Number
+    End Function
+
     Friend Property IDFeet(Optional ByVal DiameterType As diaChangeEnum = diaChangeEnum.diaSolverReduced) As Single
         Get
             Return mvarIDFeet

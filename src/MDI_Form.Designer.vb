@@ -8,12 +8,14 @@ Partial Class MDI_Form
         Me.MNU_Exit = New System.Windows.Forms.ToolStripMenuItem("E&xit")
         Me.MNU_AnalysisSetup = New System.Windows.Forms.ToolStripMenuItem("&Analysis Setup")
         Me.MNU_RunModel = New System.Windows.Forms.ToolStripMenuItem("&Run Model")
+        Me.MNU_Output = New System.Windows.Forms.ToolStripMenuItem("&Output")
         Me.MNU_Main.SuspendLayout()
         Me.SuspendLayout()
         Me.MNU_File.DropDownItems.Add(Me.MNU_Exit)
         Me.MNU_Main.Items.Add(Me.MNU_File)
         Me.MNU_Main.Items.Add(Me.MNU_AnalysisSetup)
         Me.MNU_Main.Items.Add(Me.MNU_RunModel)
+        Me.MNU_Main.Items.Add(Me.MNU_Output)
         Me.MNU_Main.Name = "MNU_Main"
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Controls.Add(Me.MNU_Main)
@@ -30,4 +32,5 @@ Partial Class MDI_Form
     Friend WithEvents MNU_Exit As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MNU_AnalysisSetup As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MNU_RunModel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MNU_Output As System.Windows.Forms.ToolStripMenuItem
 End Class

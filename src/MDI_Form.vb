@@ -30,6 +30,7 @@ Friend Class MDI_Form
             Case ActiveMdiChild Is FORMInput : PrimaryWindowActive = PrimaryWindowEnum.MODEL_DATA_WINDOW
             Case ActiveMdiChild Is FORMVisual : PrimaryWindowActive = PrimaryWindowEnum.VISUAL_REPORT_WINDOW
             Case ActiveMdiChild Is FORMWorkspace : PrimaryWindowActive = PrimaryWindowEnum.WORKSPACE_WINDOW
+            Case ActiveMdiChild Is FORMOutput : PrimaryWindowActive = PrimaryWindowEnum.OUTPUT_WINDOW
         End Select
     End Sub
 
@@ -47,14 +48,20 @@ Friend Class MDI_Form
         Dim UsesPFA As Boolean = AnalysisType = analysisTypeEnum.analysisTypeTransientWH AndAlso pfaAccess = pfaAccessEnum.pfaAccessUse
         If UsesPFA AndAlso Not CheckPFADataIsConsistent() Then Return
         MessageManager.Clear()
+        StartDateAndTime = CStr(Now)
         If Not RunSolver() Then Return
         If UsesPFA Then CheckAPI618()
+        FORMOutput.LoadResults()
         Dim gif As New General_Info_Form
         gif.HideHelp()
         gif.Text = "Run Messages"
         gif.LBL_Header.Text = "The run is complete. Messages:"
         gif.ShowDataWithList(0, 0, MessageManager.Messages, True, True)
         gif.ShowDialog(Me)
+    End Sub
+
+    Private Sub MNU_Output_Click(sender As Object, e As EventArgs) Handles MNU_Output.Click
+        SetActiveForm(FORMOutput)
     End Sub
 
     Private Sub MNU_Exit_Click(sender As Object, e As EventArgs) Handles MNU_Exit.Click

@@ -13,6 +13,7 @@ Module Program
         FORMWorkspace = New Form With {.Text = "Workspace"}
         FORMInput = New Form With {.Text = "Model Data"}
         FORMVisual = New Form With {.Text = "Visual Report"}
+        FORMOutput = New Output_Form
         Try
             If Not IO.File.Exists(Args(0)) Then Throw New IO.FileNotFoundException("The model file " & Args(0) & " does not exist.")
             LoadModel(Args(0))

@@ -12,6 +12,7 @@ Public Class FoundationTests
         ForceSetManager = New ForceSetMgr
         PFAParameters = New PFAParamsStruct
         FORMMDI = New MDI_Form
+        FORMOutput = New Output_Form
         TransientControl = New TransientControlData
         GasTranSettings = New SolverGasTranSettings
         SolutionData = New SolutionDataClass

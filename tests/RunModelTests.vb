@@ -15,12 +15,13 @@ Public Class RunModelTests
             For k As Integer = 0 To Sections(p - 1)
                 Names.Add("Pipe " & p & " Station " & k & " Static Pressure (psia)")
                 Names.Add("Pipe " & p & " Station " & k & " Sonic Velocity (ft/s)")
+                Names.Add("Pipe " & p & " Station " & k & " Mass Flow (lbm/s)")
             Next
         Next
-        Dim Lines As New List(Of String) From {String.Join(",", Names)}
+        Dim Lines As New List(Of String) From {String.Join(",", Names) & ",ForceSet 1 Pressure Force (lbf),ForceSet 2 Pressure Force (lbf)"}
         For i As Integer = 0 To 249
             Dim Pressure As String = (100 + Amplitude * Math.Sin(2 * Math.PI * 20 * i * 0.004)).ToString(Globalization.CultureInfo.InvariantCulture)
-            Lines.Add((i * 0.004).ToString(Globalization.CultureInfo.InvariantCulture) & String.Concat(Enumerable.Repeat("," & Pressure & ",1150", (Names.Count - 1) \ 2)))
+            Lines.Add((i * 0.004).ToString(Globalization.CultureInfo.InvariantCulture) & String.Concat(Enumerable.Repeat("," & Pressure & ",1150,10", (Names.Count - 1) \ 3)) & ",0,0")
         Next
         File.WriteAllLines(FileName, Lines)
         Return FileName
