@@ -17,11 +17,14 @@ Friend Class MDI_Form
     End Sub
 
     ''' <summary>
-    ''' Shows the form as a window of the main window and brings it to the front.
+    ''' Shows the form as a window of the main window and brings it to the front. Mono shows a
+    ''' hidden window again under the others; sending it back and to the front puts it on top.
     ''' </summary>
     Friend Sub SetActiveForm(ByVal Child As Form)
         Child.MdiParent = Me
         Child.Show()
+        Child.SendToBack()
+        Child.BringToFront()
         Child.Activate()
     End Sub
 
