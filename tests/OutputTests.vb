@@ -25,7 +25,9 @@ Public Class OutputTests
         Dim Names As New List(Of String) From {"Time (s)"}
         For p As Integer = 1 To 3
             For s As Integer = 0 To 2
-                Names.AddRange({"Static Pressure (psia)", "Mass Flow (lbm/s)", "Sonic Velocity (ft/s)"}.Select(Function(q) "Pipe " & p & " Station " & s & " " & q))
+                For Each Quantity As String In {"Static Pressure (psia)", "Mass Flow (lbm/s)", "Sonic Velocity (ft/s)"}
+                    Names.Add("Pipe " & p & " Station " & s & " " & Quantity)
+                Next
             Next
         Next
         Names.AddRange({"ForceSet 1 Pressure Force (lbf)", "ForceSet 1 Momentum Force (lbf)", "ForceSet 2 Pressure Force (lbf)"})

@@ -5,7 +5,8 @@ Imports Xunit
 Public Class RunModelTests
 
     ''' <summary>
-    ''' A results file of a 20 Hz pulsation of the given amplitude at every station of pipes 1 to 3.
+    ''' A results file of a 20 Hz pulsation of the given amplitude at every station of pipes 1 to 3,
+    ''' with a steady flow and no force on the sample's two force sets.
     ''' </summary>
     Private Shared Function WriteResults(ByVal Amplitude As Double, ByVal Pipe3Sections As Integer) As String
         Dim FileName As String = Path.Combine(Path.GetTempPath, "run_model_results.csv")
