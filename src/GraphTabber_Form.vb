@@ -19,12 +19,12 @@ Friend Class GraphTabber_Form
             LST_ForceSets.Items.Add(New RENVEVIAComboBox.ListItem(ForceSetManager(i).ForceSetName, ForceSetManager(i).ForceSetID))
         Next
         ' Amplitudes are differences, so only the units counted from absolute zero are offered.
-        CMB_PressureUnits.Items.AddRange(UnitNames(UnitFamily.Pressure).Where(Function(u) ConvertUnits(0, u, "psia") = 0).ToArray)
+        CMB_PressureUnits.Items.AddRange(UnitNames(UnitID.Pressure).Where(Function(u) ConvertUnits(0, u, "psia") = 0).ToArray)
         CMB_PressureUnits.SelectedIndex = 0
         CMB_FlowUnits.Items.Add("None")
-        CMB_FlowUnits.Items.AddRange(UnitNames(UnitFamily.MassFlow).ToArray)
+        CMB_FlowUnits.Items.AddRange(UnitNames(UnitID.MassFlow).ToArray)
         CMB_FlowUnits.SelectedIndex = 0
-        LoadUnitsInCombo(CMB_ForceUnits, UnitFamily.Force)
+        LoadUnitsInCombo(CMB_ForceUnits, UnitID.Force)
     End Sub
 
     Private Sub GraphTabber_Form_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -15,6 +15,7 @@ Partial Class MDI_Form
         Me.MNU_ForceFileTriflex = New System.Windows.Forms.ToolStripMenuItem("TRIFLEX" & Chr(174))
         Me.MNU_ForceFileRohr2 = New System.Windows.Forms.ToolStripMenuItem("ROHR2" & Chr(174))
         Me.MNU_ForceFileAutoPIPE = New System.Windows.Forms.ToolStripMenuItem("AutoPIPE" & Chr(174))
+        Me.MNU_Output = New System.Windows.Forms.ToolStripMenuItem("&Output")
         Me.MNU_Main.SuspendLayout()
         Me.SuspendLayout()
         Me.MNU_File.DropDownItems.Add(Me.MNU_Exit)
@@ -25,6 +26,7 @@ Partial Class MDI_Form
         Me.MNU_ForceFiles.DropDownItems.AddRange({Me.MNU_ForceFileCaesarII, Me.MNU_ForceFileTriflex, Me.MNU_ForceFileRohr2, Me.MNU_ForceFileAutoPIPE})
         Me.MNU_ForceFiles.Enabled = False
         Me.MNU_Main.Items.Add(Me.MNU_ForceFiles)
+        Me.MNU_Main.Items.Add(Me.MNU_Output)
         Me.MNU_Main.Name = "MNU_Main"
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Controls.Add(Me.GraphList)
@@ -49,4 +51,5 @@ Partial Class MDI_Form
     Friend WithEvents MNU_ForceFileTriflex As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MNU_ForceFileRohr2 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MNU_ForceFileAutoPIPE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MNU_Output As System.Windows.Forms.ToolStripMenuItem
 End Class

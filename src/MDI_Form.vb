@@ -19,11 +19,14 @@ Friend Class MDI_Form
     End Sub
 
     ''' <summary>
-    ''' Shows the form as a window of the main window and brings it to the front.
+    ''' Shows the form as a window of the main window and brings it to the front. Mono shows a
+    ''' hidden window again under the others; sending it back and to the front puts it on top.
     ''' </summary>
     Friend Sub SetActiveForm(ByVal Child As Form)
         Child.MdiParent = Me
         Child.Show()
+        Child.SendToBack()
+        Child.BringToFront()
         Child.Activate()
     End Sub
 
@@ -33,6 +36,7 @@ Friend Class MDI_Form
             Case ActiveMdiChild Is FORMVisual : PrimaryWindowActive = PrimaryWindowEnum.VISUAL_REPORT_WINDOW
             Case ActiveMdiChild Is FORMWorkspace : PrimaryWindowActive = PrimaryWindowEnum.WORKSPACE_WINDOW
             Case ActiveMdiChild Is FormGraphTabber : PrimaryWindowActive = PrimaryWindowEnum.GRAPH_RESULTS_WINDOW
+            Case ActiveMdiChild Is FORMOutput : PrimaryWindowActive = PrimaryWindowEnum.OUTPUT_WINDOW
         End Select
     End Sub
 
@@ -53,6 +57,7 @@ Friend Class MDI_Form
         If Not RunSolver() Then Return
         MNU_ForceFiles.Enabled = True
         If UsesPFA Then CheckAPI618()
+        FORMOutput.LoadResults()
         Dim gif As New General_Info_Form
         gif.HideHelp()
         gif.Text = "Run Messages"
@@ -77,6 +82,10 @@ Friend Class MDI_Form
         Using Export As New CaesarIIForceFileForm
             Export.ShowDialog(Me)
         End Using
+    End Sub
+
+    Private Sub MNU_Output_Click(sender As Object, e As EventArgs) Handles MNU_Output.Click
+        SetActiveForm(FORMOutput)
     End Sub
 
     Private Sub MNU_Exit_Click(sender As Object, e As EventArgs) Handles MNU_Exit.Click

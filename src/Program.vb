@@ -14,6 +14,7 @@ Module Program
         FORMInput = New Form With {.Text = "Model Data"}
         FORMVisual = New Form With {.Text = "Visual Report"}
         FormGraphTabber = New GraphTabber_Form
+        FORMOutput = New Output_Form
         Try
             If Not IO.File.Exists(Args(0)) Then Throw New IO.FileNotFoundException("The model file " & Args(0) & " does not exist.")
             LoadModel(Args(0))
