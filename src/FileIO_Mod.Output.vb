@@ -1,7 +1,7 @@
 ''' <summary>
-''' The run's output values, shared by the Output window's grids and the Excel export. The
-''' results file must be open (TransOutFile.OpenFile). Values are in internal units unless units
-''' are asked; times are in TransientControl.TimeUnits; a time step is a 0-based saved step.
+''' The run's output values, shared by the Output window's grids and the Excel export, read from
+''' the results file (TransOutFile opens it when it is closed). Values are in internal units unless
+''' units are asked; times are in TransientControl.TimeUnits; a time step is a 0-based saved step.
 ''' </summary>
 Partial Module FileIO_Mod
 

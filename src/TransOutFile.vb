@@ -16,12 +16,14 @@ Friend Class TransOutFileClass
 
     Friend ReadOnly Property NumTimeSteps As Integer
         Get
+            OpenIfClosed()
             Return Rows.Count
         End Get
     End Property
 
     Friend ReadOnly Property TimeValue(ByVal StepIndex As Integer) As Single
         Get
+            OpenIfClosed()
             Return Rows(StepIndex)(0)
         End Get
     End Property
@@ -76,7 +78,16 @@ Friend Class TransOutFileClass
         End Select
     End Function
 
+    ''' <summary>
+    ''' A read finds the file closed where a reader before it closed it: the Excel export opens it
+    ''' once, and its max/min writers close it after each item.
+    ''' </summary>
+    Private Sub OpenIfClosed()
+        If Not FileIsOpen Then OpenFile(False, -1, False, False)
+    End Sub
+
     Private Function ColumnIndex(ByVal Name As String) As Integer
+        OpenIfClosed()
         If Not Columns.ContainsKey(Name) Then Throw New ArgumentException("The results file " & FileName & " has no column """ & Name & """.")
         Return Columns(Name)
     End Function
