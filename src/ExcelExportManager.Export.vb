@@ -209,9 +209,10 @@ Partial Friend Class ExcelExportManager
 
     ''' <summary>
     ''' From the start cell: a header row (with headers), a units row (with units), then a row per
-    ''' point: its label, then the value of each parameter at that point (GetSingleExcelExportValue's
-    ''' time step argument carries the point's number, from 0), converted from internal units.
-    ''' Types 0 and 1 export the item's parameter, 2 and 3 every parameter of the object kind.
+    ''' point: its label, then the value of each parameter at that point, converted from internal
+    ''' units. A point is a saved time step (at the pipe's inlet), or for a pipe internal item a
+    ''' station at the first saved step, as the pipe and junction tables. Types 0 and 1 export the
+    ''' item's parameter, 2 and 3 every parameter of the object kind.
     ''' </summary>
     Private Sub WriteValueTable(ByVal Sheet As Microsoft.Office.Interop.Excel.Worksheet, ByVal ExportItem As ExcelExportItem, ByVal ExportItemRow As Integer, ByVal LabelHeader As String, ByVal LabelUnits As String, ByVal Labels As List(Of Double))
         Dim ParamIDs As New List(Of Integer), Families As New List(Of Integer), UnitsList As New List(Of String)
@@ -223,6 +224,7 @@ Partial Friend Class ExcelExportManager
             GetListOfOutputParams(ExportItem.SourceObjectType, ParamIDs, Families, UnitsList, 0)
         End If
         Dim IsPipe As Boolean = ExportItem.SourceObjectType <> objtypesEnum.objtypeJctTransient
+        Dim IsStations As Boolean = ExportItem.SourceObjectType = objtypesEnum.objtypePipeInternal
         Dim Index As Integer = If(IsPipe, PipeIndexFromTag(ExportItem.ObjectTag), JctIndexFromTag(Math.Abs(ExportItem.ObjectTag)))
         Dim ObjectName As String = If(IsPipe, PipeObj(Index).NumberAndName(True, 1, False), JctObj(Index).NumberAndName(True, 1, False))
         Dim Row, Col As Integer
@@ -249,7 +251,7 @@ Partial Friend Class ExcelExportManager
             CheckForCellData(ExcelWorkbook.Name, Sheet, WhatDataIsOverwritten.Data, ExportItemRow, Row, Col)
             Sheet.Cells(Row, Col).Value2 = Labels(Point)
             For k As Integer = 0 To ParamIDs.Count - 1
-                Dim Value As Double = GetSingleExcelExportValue(1, ExportItem.SourceObjectType, ExportItem.ObjectTag, Index, ParamIDs(k), Point)
+                Dim Value As Double = GetSingleExcelExportValue(1, ExportItem.SourceObjectType, ExportItem.ObjectTag, Index, ParamIDs(k), If(IsStations, 0, Point), If(IsStations, Point, 0))
                 CheckForCellData(ExcelWorkbook.Name, Sheet, WhatDataIsOverwritten.Data, ExportItemRow, Row, Col + 1 + k)
                 If Value > GetSpecialOutputFlags(0, True) Then
                     Sheet.Cells(Row, Col + 1 + k).Value2 = ConvertUnits(Value, UnitFamily(Families(k)).BaseUnit, UnitsList(k))
