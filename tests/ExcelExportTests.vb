@@ -66,8 +66,8 @@ Public Class ExcelExportTests
     ''' <summary>
     ''' The export's value of a parameter in the given units, or "N/A".
     ''' </summary>
-    Private Shared Function Expected(ByVal Kind As objtypesEnum, ByVal Tag As Integer, ByVal Index As Integer, ByVal Param As (ID As Integer, Family As Integer, Units As String, Header As String), ByVal PointNumber As Integer) As Object
-        Dim Value As Single = GetSingleExcelExportValue(1, Kind, Tag, Index, Param.ID, PointNumber)
+    Private Shared Function Expected(ByVal Kind As objtypesEnum, ByVal Tag As Integer, ByVal Index As Integer, ByVal Param As (ID As Integer, Family As Integer, Units As String, Header As String), ByVal TimeStep As Integer, Optional ByVal Station As Integer = 0) As Object
+        Dim Value As Single = GetSingleExcelExportValue(1, Kind, Tag, Index, Param.ID, TimeStep, Station)
         If Value <= GetSpecialOutputFlags(0, True) Then Return "N/A"
         Return ConvertUnits(Value, UnitFamily(Param.Family).BaseUnit, Param.Units)
     End Function
@@ -94,7 +94,8 @@ Public Class ExcelExportTests
         Dim Forces As ExcelExportItem = Item(objtypesEnum.objtypeForceSet, ExportType.grdExportTypeColumn, "Forces")
         Forces.ExcelHeader = False
         Forces.ExcelUnits = False
-        Export(Item(objtypesEnum.objtypePipe, ExportType.grdExportTypeTable, "Pipes"), Item(objtypesEnum.objtypeJct, ExportType.grdExportTypeTable, "Jcts"), Forces)
+        ' The max/min writer first: it closes the results file when it is done.
+        Export(Item(objtypesEnum.objtypePipeTransientMaxMin, ExportType.grdExportTypeSingleValue, "MaxMin", 1), Item(objtypesEnum.objtypePipe, ExportType.grdExportTypeTable, "Pipes"), Item(objtypesEnum.objtypeJct, ExportType.grdExportTypeTable, "Jcts"), Forces)
         For Each Kind As objtypesEnum In {objtypesEnum.objtypePipe, objtypesEnum.objtypeJct}
             Dim Sheet As String = If(Kind = objtypesEnum.objtypePipe, "Pipes", "Jcts")
             Dim Objects As SortedList(Of Integer, Integer) = GetSortedTagIndexList(Kind)
@@ -141,7 +142,6 @@ Public Class ExcelExportTests
         Assert.Equal("Time", Cell("Series", 1, 1))
         Assert.Equal(TransientControl.TimeUnits, Cell("Series", 2, 1))
         Assert.Equal("Station", Cell("Stations", 1, 1))
-        TransOutFile.OpenFile(False, -1, False, False)
         For k As Integer = 0 To Params(objtypesEnum.objtypePipeTransient).Count - 1
             Dim Param = Params(objtypesEnum.objtypePipeTransient)(k)
             Assert.Equal("P1 " & Param.Header, Cell("Series", 1, 2 + k))
@@ -153,9 +153,8 @@ Public Class ExcelExportTests
         Assert.Null(Cell("Series", 3 + TransOutFile.NumTimeSteps, 1))
         For Station As Integer = 0 To PipeObj(2).NSections
             Assert.Equal(CDbl(Station), Cell("Stations", 3 + Station, 1))
-            AssertValue(Expected(objtypesEnum.objtypePipeInternal, 2, 2, Params(objtypesEnum.objtypePipeInternal)(0), Station), Cell("Stations", 3 + Station, 2))
+            AssertValue(Expected(objtypesEnum.objtypePipeInternal, 2, 2, Params(objtypesEnum.objtypePipeInternal)(0), 0, Station), Cell("Stations", 3 + Station, 2))
         Next
-        TransOutFile.CloseFile(False)
     End Sub
 
     <Theory>
@@ -168,7 +167,6 @@ Public Class ExcelExportTests
         Export(MaxMin)
         Dim Header As String = Params(objtypesEnum.objtypePipeTransientMaxMin).First(Function(p) p.ID = MaxMin.ParameterID).Header
         Dim Station As Integer, Value As Double
-        TransOutFile.OpenFile(False, -1, False, False)
         If Mode = OutputListControl.eRuntimeOrMaxMin.ShowSummary Then
             Assert.Equal({"Max. " & Header, "Max. " & Header & " Time", "Max. " & Header & " Station", "Min. " & Header}, Enumerable.Range(2, 4).Select(Function(c) Cell("MaxMin", 1, c)))
             Assert.Equal(PipeObj(1).NumberAndName(True, 1, False), Cell("MaxMin", 3, 1))
@@ -179,7 +177,6 @@ Public Class ExcelExportTests
             Assert.Equal("1 -- 0", Cell("MaxMin", 3, 1))
             Value = GetMaxMinDetailedExcelValues(1, MaxMin.ParameterID, 1, 0, MaxMinEnum.MaxFlag)
         End If
-        TransOutFile.CloseFile(False)
         Assert.Equal(MaxMin.Units, Cell("MaxMin", 2, 2))
         Assert.InRange(CDbl(Cell("MaxMin", 3, 2)), Value - Math.Abs(Value) * 0.001 - 0.000001, Value + Math.Abs(Value) * 0.001 + 0.000001)
     End Sub
@@ -187,7 +184,13 @@ Public Class ExcelExportTests
     <Fact>
     Public Sub ASavedGraphGoesAsXAndYColumnsPerSeries()
         LoadAndRun()
-        ' Needs a PFA graph drawn and saved in the graph list, as a user saves it in the graph window.
+        ' A PFA graph drawn and saved in the graph list, as a user saves it in the graph window.
+        With FormGraphTabber
+            .Show()
+            .LST_Stations.SetItemChecked(4, True)
+            .BTN_Draw.PerformClick()
+            .BTN_AddToList.PerformClick()
+        End With
         Dim GraphName As String = FORMMDI.GraphList.lst_Current.Nodes.Cast(Of Windows.Forms.TreeNode).First.Text
         Dim Graph As ExcelExportItem = Item(objtypesEnum.objtypePFAGraph, ExportType.grdExportTypeGraph, "Graph")
         Graph.GraphListName = GraphName

@@ -13,6 +13,8 @@ Public Class FoundationTests
         PFAParameters = New PFAParamsStruct
         FORMMDI = New MDI_Form
         FORMOutput = New Output_Form
+        FormGraphTabber = New GraphTabber_Form
+        FORMWorkspace = New Windows.Forms.Form
         TransientControl = New TransientControlData
         GasTranSettings = New SolverGasTranSettings
         SolutionData = New SolutionDataClass
