@@ -317,6 +317,8 @@ Partial Friend Class ExcelExportManager
         Dim ObjectIndex As Integer
         Dim Units As String = CStr(ALL_VALUE)
         GetInfoFromGridClick(QuickGrid, Item.ExportType, Item.SourceObjectType, ObjectIndex, Item.ParameterID, "", Units)
+        ' The table of a grid of one object is that object's.
+        If Item.ExportType = ExportTypeEnum.grdExportTypeTable Then ObjectIndex = CInt(QuickGrid.RowData(0))
         ' A click that names no parameter exports them all.
         If Item.ParameterID = ALL_VALUE AndAlso Item.ExportType < ExportTypeEnum.grdExportTypeRow Then Item.ExportType += 2
         Select Case Units

@@ -16,6 +16,7 @@ Partial Class MDI_Form
         Me.MNU_ForceFileRohr2 = New System.Windows.Forms.ToolStripMenuItem("ROHR2" & Chr(174))
         Me.MNU_ForceFileAutoPIPE = New System.Windows.Forms.ToolStripMenuItem("AutoPIPE" & Chr(174))
         Me.MNU_Output = New System.Windows.Forms.ToolStripMenuItem("&Output")
+        Me.MNU_ExcelExport = New System.Windows.Forms.ToolStripMenuItem("&Excel Export Manager")
         Me.MNU_Main.SuspendLayout()
         Me.SuspendLayout()
         Me.MNU_File.DropDownItems.Add(Me.MNU_Exit)
@@ -27,6 +28,7 @@ Partial Class MDI_Form
         Me.MNU_ForceFiles.Enabled = False
         Me.MNU_Main.Items.Add(Me.MNU_ForceFiles)
         Me.MNU_Main.Items.Add(Me.MNU_Output)
+        Me.MNU_Main.Items.Add(Me.MNU_ExcelExport)
         Me.MNU_Main.Name = "MNU_Main"
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Controls.Add(Me.GraphList)
@@ -52,4 +54,5 @@ Partial Class MDI_Form
     Friend WithEvents MNU_ForceFileRohr2 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MNU_ForceFileAutoPIPE As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MNU_Output As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MNU_ExcelExport As System.Windows.Forms.ToolStripMenuItem
 End Class

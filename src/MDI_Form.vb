@@ -88,6 +88,12 @@ Friend Class MDI_Form
         SetActiveForm(FORMOutput)
     End Sub
 
+    Private Sub MNU_ExcelExport_Click(sender As Object, e As EventArgs) Handles MNU_ExcelExport.Click
+        Using Manager As New ExcelExportManager_Form
+            Manager.ShowDialog(Me)
+        End Using
+    End Sub
+
     Private Sub MNU_Exit_Click(sender As Object, e As EventArgs) Handles MNU_Exit.Click
         Close()
     End Sub

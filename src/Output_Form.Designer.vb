@@ -28,6 +28,8 @@ Partial Class Output_Form
         Me.CMB_InternalPipe = New CodeBase.RENVEVIAComboBox()
         Me.LBL_InternalTime = New System.Windows.Forms.Label()
         Me.CMB_InternalTime = New CodeBase.RENVEVIAComboBox()
+        Me.MNU_GridContext = New System.Windows.Forms.ContextMenuStrip()
+        Me.MNU_AddToExcelExport = New System.Windows.Forms.ToolStripMenuItem("Add to Excel Export Manager")
         Me.TAB_Output.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -125,6 +127,7 @@ Partial Class Output_Form
         Me.GRD_Pipe.Dock = System.Windows.Forms.DockStyle.Fill
         Me.GRD_Pipe.Name = "GRD_Pipe"
         Me.GRD_Pipe.ReadOnly = True
+        Me.GRD_Pipe.ContextMenuStrip = Me.MNU_GridContext
         Me.GRD_Pipe.Tag = GridTagPipe
         Me.TAB_Pipes.Controls.Add(Me.GRD_Pipe)
         '
@@ -133,6 +136,7 @@ Partial Class Output_Form
         Me.GRD_Jct.Dock = System.Windows.Forms.DockStyle.Fill
         Me.GRD_Jct.Name = "GRD_Jct"
         Me.GRD_Jct.ReadOnly = True
+        Me.GRD_Jct.ContextMenuStrip = Me.MNU_GridContext
         Me.GRD_Jct.Tag = GridTagJct
         Me.TAB_Junctions.Controls.Add(Me.GRD_Jct)
         '
@@ -143,6 +147,7 @@ Partial Class Output_Form
         Me.GRD_PipeTransient.Size = New System.Drawing.Size(892, 456)
         Me.GRD_PipeTransient.Name = "GRD_PipeTransient"
         Me.GRD_PipeTransient.ReadOnly = True
+        Me.GRD_PipeTransient.ContextMenuStrip = Me.MNU_GridContext
         Me.GRD_PipeTransient.Tag = GridTagPipeTransient
         Me.TAB_PipeTransient.Controls.Add(Me.GRD_PipeTransient)
         '
@@ -153,6 +158,7 @@ Partial Class Output_Form
         Me.GRD_JctTransient.Size = New System.Drawing.Size(892, 456)
         Me.GRD_JctTransient.Name = "GRD_JctTransient"
         Me.GRD_JctTransient.ReadOnly = True
+        Me.GRD_JctTransient.ContextMenuStrip = Me.MNU_GridContext
         Me.GRD_JctTransient.Tag = GridTagJctTransient
         Me.TAB_JctTransient.Controls.Add(Me.GRD_JctTransient)
         '
@@ -163,6 +169,7 @@ Partial Class Output_Form
         Me.GRD_PipeInternal.Size = New System.Drawing.Size(892, 456)
         Me.GRD_PipeInternal.Name = "GRD_PipeInternal"
         Me.GRD_PipeInternal.ReadOnly = True
+        Me.GRD_PipeInternal.ContextMenuStrip = Me.MNU_GridContext
         Me.GRD_PipeInternal.Tag = GridTagPipeInternal
         Me.TAB_PipeInternal.Controls.Add(Me.GRD_PipeInternal)
         '
@@ -171,6 +178,7 @@ Partial Class Output_Form
         Me.GRD_PipeMaxMin.Dock = System.Windows.Forms.DockStyle.Fill
         Me.GRD_PipeMaxMin.Name = "GRD_PipeMaxMin"
         Me.GRD_PipeMaxMin.ReadOnly = True
+        Me.GRD_PipeMaxMin.ContextMenuStrip = Me.MNU_GridContext
         Me.GRD_PipeMaxMin.Tag = GridTagPipeMaxMinSummary
         Me.TAB_MaxMin.Controls.Add(Me.GRD_PipeMaxMin)
         '
@@ -179,8 +187,14 @@ Partial Class Output_Form
         Me.GRD_ForceSummary.Dock = System.Windows.Forms.DockStyle.Fill
         Me.GRD_ForceSummary.Name = "GRD_ForceSummary"
         Me.GRD_ForceSummary.ReadOnly = True
+        Me.GRD_ForceSummary.ContextMenuStrip = Me.MNU_GridContext
         Me.GRD_ForceSummary.Tag = GridTagForceSummary
         Me.TAB_ForceSets.Controls.Add(Me.GRD_ForceSummary)
+        '
+        'MNU_GridContext
+        '
+        Me.MNU_GridContext.Items.Add(Me.MNU_AddToExcelExport)
+        Me.MNU_GridContext.Name = "MNU_GridContext"
         '
         'Output_Form
         '
@@ -217,4 +231,6 @@ Partial Class Output_Form
     Friend WithEvents CMB_InternalPipe As CodeBase.RENVEVIAComboBox
     Friend WithEvents LBL_InternalTime As System.Windows.Forms.Label
     Friend WithEvents CMB_InternalTime As CodeBase.RENVEVIAComboBox
+    Friend WithEvents MNU_GridContext As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MNU_AddToExcelExport As System.Windows.Forms.ToolStripMenuItem
 End Class

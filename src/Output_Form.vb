@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The Output window: the general output list and the result grids, filled from the results file
 ''' after a run. A grid's Tag is its GridTag value, and the RowData of each row the index of its
-''' pipe, junction or force set.
+''' pipe, junction or force set; in the grids of one object (transient, pipe internal) the header
+''' row's too, for the Excel export of a column or the table.
 ''' </summary>
 Friend Class Output_Form
 
@@ -233,6 +234,7 @@ Friend Class Output_Form
             Rows.Add(New GridRow(TimeText(TimeStep), ObjectIndex, Station, TimeStep))
         Next
         FillGrid(Grid, ObjectType, "Time (" & TransientControl.TimeUnits & ")", Rows)
+        Grid.set_RowData(0, ObjectIndex)
         TransOutFile.CloseFile(False)
     End Sub
 
@@ -259,7 +261,21 @@ Friend Class Output_Form
         Next
         TransOutFile.OpenFile(False, -1, False, False)
         FillGrid(GRD_PipeInternal, objtypesEnum.objtypePipeInternal, "Station", Rows)
+        GRD_PipeInternal.set_RowData(0, PipeIndex)
         TransOutFile.CloseFile(False)
+    End Sub
+
+    ''' <summary>
+    ''' A right click on a result grid's cells offers to add the cell, column (header row), row
+    ''' (first column) or table (corner) to the Excel Export Manager.
+    ''' </summary>
+    Private Sub MNU_GridContext_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MNU_GridContext.Opening
+        Dim Grid As AFTGrid = CType(MNU_GridContext.SourceControl, AFTGrid)
+        e.Cancel = Grid.MouseDownRow < 0 OrElse Grid.MouseDownCol < 0
+    End Sub
+
+    Private Sub MNU_AddToExcelExport_Click(sender As Object, e As EventArgs) Handles MNU_AddToExcelExport.Click
+        ExcelExportMgr.AddItemFromGridClick(CType(MNU_GridContext.SourceControl, AFTGrid))
     End Sub
 
     ''' <summary>
