@@ -34,10 +34,11 @@ Friend Class ExcelExportItem
     End Function
 
     ''' <summary>
-    ''' The last cell the item fills: its start cell moved by its header and units rows, a label
-    ''' column and a column per parameter (six for a max/min summary), and a row per object, time
-    ''' step, station or general output line; a graph's points are known only when it is drawn.
-    ''' "" when the start cell is no cell.
+    ''' The last cell the item fills: from its start cell, the label column (object names with
+    ''' headers; times or stations always), a column per parameter (six for a max/min summary; a
+    ''' single value has its header before it and its units after it), the header and units rows,
+    ''' and a row per object, time step, station or general output line; a graph's points are
+    ''' known only when it is drawn. "" when the start cell is no cell.
     ''' </summary>
     Friend ReadOnly Property EndCell As String
         Get
@@ -45,28 +46,37 @@ Friend Class ExcelExportItem
             ConvertExcelCellReferenceToRC(StartCell, Row, Col, "")
             If Row = 0 OrElse Col = 0 Then Return ""
             Dim AllObjects As Boolean = ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeColumn OrElse ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeTable
-            Dim NumRows As Integer = 1, NumCols As Integer = 2
+            Dim NumRows As Integer = 1, NumCols As Integer = 1
+            Dim LabelCols As Integer = If(ExcelHeader, 1, 0)
+            Dim HeaderRows As Integer = If(ExcelHeader, 1, 0) + If(ExcelUnits, 1, 0)
             Select Case True
                 Case ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeOther
                     If ParameterID = ExcelExportManager.ExcelExportGeneralInformationEnum.AllGeneralAreaInformation Then NumRows = FORMOutput.LST_GeneralOutput.Items.Count
-                    NumCols = 1
+                    LabelCols = 0
+                    HeaderRows = 0
                 Case ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeGraph
+                    NumCols = 2
+                    LabelCols = 0
+                    HeaderRows = If(ExcelHeader, 1, 0)
                 Case SourceObjectType = objtypesEnum.objtypePipeTransient, SourceObjectType = objtypesEnum.objtypeJctTransient
                     NumRows = TransientControl.TotalTimeSteps
+                    LabelCols = 1
                 Case SourceObjectType = objtypesEnum.objtypePipeInternal
                     NumRows = PipeObj.Skip(1).Where(Function(p) p.Tag = ObjectTag).Select(Function(p) p.NSections + 1).FirstOrDefault
+                    LabelCols = 1
                 Case SourceObjectType = objtypesEnum.objtypePipeTransientMaxMin
                     If AllObjects Then NumRows = MaxPipeIndex
-                    NumCols = 7
+                    NumCols = 6
+                Case ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeSingleValue
+                    NumCols = 1 + If(ExcelUnits, 1, 0)
+                    HeaderRows = 0
                 Case AllObjects
                     NumRows = GetSortedTagIndexList(SourceObjectType).Count
             End Select
             If ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeRow OrElse ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeTable Then
-                NumCols = 1 + ExcelExportMgr.GetParameterList(SourceObjectType).Count * If(SourceObjectType = objtypesEnum.objtypePipeTransientMaxMin, 6, 1)
+                NumCols = ExcelExportMgr.GetParameterList(SourceObjectType).Count * If(SourceObjectType = objtypesEnum.objtypePipeTransientMaxMin, 6, 1)
             End If
-            Dim HeaderRows As Integer = If(ExcelHeader, 1, 0) + If(ExcelUnits AndAlso ExportType <> ExcelExportManager.ExportTypeEnum.grdExportTypeGraph, 1, 0)
-            If ExportType = ExcelExportManager.ExportTypeEnum.grdExportTypeOther Then HeaderRows = 0
-            Return BuildExcelA1String(Row + Math.Max(NumRows, 1) - 1 + HeaderRows, Col + NumCols - 1)
+            Return BuildExcelA1String(Row + Math.Max(NumRows, 1) - 1 + HeaderRows, Col + LabelCols + NumCols - 1)
         End Get
     End Property
 

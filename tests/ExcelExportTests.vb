@@ -132,6 +132,7 @@ Public Class ExcelExportTests
         Assert.Equal(Name & " " & Param.Header, Cell("One", 2, 2))
         AssertValue(Expected(objtypesEnum.objtypePipe, 2, PipeIndexFromTag(2), (Param.ID, Param.Family, One.Units, ""), 0), Cell("One", 2, 3))
         Assert.Equal(One.Units, Cell("One", 2, 4))
+        Assert.Equal("D2", One.EndCell)
         Assert.Equal(Name & " in " & One.Units, Book.Sheets("One").Cells(2, 3).Comment.Text)
     End Sub
 
