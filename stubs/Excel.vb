@@ -118,11 +118,27 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
     End Class
 
+    ''' <summary>
+    ''' Workbooks and sheets list their items as they are when the listing starts.
+    ''' </summary>
+    Public MustInherit Class ItemList(Of T)
+        Implements IEnumerable(Of T)
+
+        Friend ReadOnly List As New List(Of T)
+
+        Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
+            Return List.ToList.GetEnumerator
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return GetEnumerator()
+        End Function
+    End Class
+
     Public Class Workbooks
-        Implements IEnumerable(Of Workbook)
+        Inherits ItemList(Of Workbook)
 
         Private ReadOnly Owner As Application
-        Friend ReadOnly List As New List(Of Workbook)
         Private BookNumber As Integer
 
         Friend Sub New(ByVal App As Application)
@@ -167,14 +183,6 @@ Namespace Microsoft.Office.Interop.Excel
             If Book.Sheets.Count = 0 Then Throw New System.Runtime.InteropServices.COMException("'" & Filename & "' holds no sheet.")
             List.Add(Book)
             Return Book
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator(Of Workbook) Implements IEnumerable(Of Workbook).GetEnumerator
-            Return List.ToList.GetEnumerator
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return GetEnumerator()
         End Function
     End Class
 
@@ -223,9 +231,8 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Sheets
-        Implements IEnumerable(Of Worksheet)
+        Inherits ItemList(Of Worksheet)
 
-        Friend ReadOnly List As New List(Of Worksheet)
         Friend ActiveSheet As Worksheet
         Private SheetNumber As Integer
 
@@ -267,14 +274,6 @@ Namespace Microsoft.Office.Interop.Excel
                 List.Insert(Math.Max(List.IndexOf(ActiveSheet), 0), Sheet)
             End If
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator(Of Worksheet) Implements IEnumerable(Of Worksheet).GetEnumerator
-            Return List.ToList.GetEnumerator
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return GetEnumerator()
-        End Function
     End Class
 
     Public Class Worksheet
