@@ -242,6 +242,13 @@ Public Class ExcelExportTests
         Assert.Equal(OutputData.DisplayOrderPipe(1).ParamID, ExcelExportMgr.ExportItems.Single.ParameterID)
         Grid.MouseDownRow = 0
         Assert.False(ExcelExportMgr.ExportItemAlreadyExists(Grid))
+        ' The corner of a grid that shows one pipe: that pipe's table.
+        With FORMOutput.GRD_PipeTransient
+            .MouseDownRow = 0
+            .MouseDownCol = 0
+            ExcelExportMgr.AddItemFromGridClick(FORMOutput.GRD_PipeTransient)
+            Assert.Equal(PipeObj(CInt(.RowData(1))).Tag, ExcelExportMgr.ExportItems.Last.ObjectTag)
+        End With
     End Sub
 
     <Theory>
