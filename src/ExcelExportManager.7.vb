@@ -559,7 +559,7 @@ Friend Class ForceExportObj
             ForceOutputStream.WriteLine("Force Units : " & ForceUnitsWriteText)
             'This is the format for the time units.
 
-            ForceOutputStream.WriteLine("Output interval : " & Format((ScenarioTimeStep * ScenarioFrequency * WriteFrequency), "0.000000e+00") & "    Impulse Simulation Time at Start : " & Format(TimeOffset, "0.0000e+00") & " " & TimeUnits)
+            ForceOutputStream.WriteLine("Output interval : " & Format((ScenarioTimeStep * ScenarioFrequency * WriteFrequency * TimeConverstionFactor), "0.000000e+00") & "    Impulse Simulation Time at Start : " & Format(TimeOffset, "0.0000e+00") & " " & TimeUnits)
             ' Each time history file holds a single force set, so its header always reports
             ' one table.
             If AnalysisType = forceAnalysisTypeEnum.analysisTypeTimeHistory Then

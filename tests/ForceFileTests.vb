@@ -98,7 +98,7 @@ Public Class ForceFileTests
         Assert.Equal("", Create(Export, Path.Combine(Folder, "history.frc")))
         For Each Name As String In {"Elbow A", "Header"}
             Dim Lines() As String = File.ReadAllLines(Path.Combine(Folder, "history - " & Name & ".frc"))
-            Assert.Equal({"Time Units  : milliseconds", "Force Units : LB", "Output interval : 5.000000e-02    Impulse Simulation Time at Start : 5.0000e+01 milliseconds", "Number of forces tabulated : 1", "Number of points per table : 4", "DIFF  : " & Name}, Lines.Skip(1).Take(6))
+            Assert.Equal({"Time Units  : milliseconds", "Force Units : LB", "Output interval : 5.000000e+01    Impulse Simulation Time at Start : 5.0000e+01 milliseconds", "Number of forces tabulated : 1", "Number of points per table : 4", "DIFF  : " & Name}, Lines.Skip(1).Take(6))
             Dim Table As List(Of Double()) = Rows(Lines, 6)
             Assert.Equal({0.0, 50, 100, 150}, Table.Select(Function(r) Math.Round(r(0), 3)))
             Assert.Equal(If(Name = "Elbow A", {501.5, 1001.5, 1501.5, 2001.5}, {-48.0, -98, -148, -198}), Table.Select(Function(r) Math.Round(r(1), 3)))
