@@ -23,11 +23,30 @@ Friend Class ExcelExportItem
     Friend UnitFamily As Integer
     Friend Units As String = ""
     Friend GraphListName As String = ""
+    ''' <summary>
+    ''' The station of a pipe transient item and the saved time step (0-based) of a pipe internal
+    ''' item: those of the Output window's grid that the item came from.
+    ''' </summary>
+    Friend Station As Integer
+    Friend TimeStep As Integer
     Friend SheetName As String = ""
     Friend StartCell As String = "A1"
     Friend ExcelHeader As Boolean = True
     Friend ExcelUnits As Boolean = True
     Friend ExcelComments As Boolean
+
+    ''' <summary>
+    ''' The station or time after the pipe's name, in the manager and the export's labels.
+    ''' </summary>
+    Friend ReadOnly Property PlaceText As String
+        Get
+            Select Case SourceObjectType
+                Case objtypesEnum.objtypePipeTransient : Return " Station " & Station
+                Case objtypesEnum.objtypePipeInternal : Return " at " & FORMOutput.TimeText(TimeStep) & " " & TransientControl.TimeUnits
+            End Select
+            Return ""
+        End Get
+    End Property
 
     Friend Function Copy() As ExcelExportItem
         Return CType(MemberwiseClone(), ExcelExportItem)

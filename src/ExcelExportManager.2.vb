@@ -167,6 +167,8 @@ Partial Friend Class ExcelExportManager
 						With JctObj(TagIndex)
 							StringValue = .NumberAndName(True, 1, False) & ValveNumber
 						End With
+					Case objtypeForceSet
+						StringValue = ForceSetManager(TagIndex).NumberAndName
 					Case Else
 						With JctObj(TagIndex)
 							StringValue = .NumberAndName(True, 1, False)
@@ -398,6 +400,8 @@ Partial Friend Class ExcelExportManager
 							With PipeObj(StartIndex1)
 								ermmm = .NumberAndName(True, 1, False)
 							End With
+						Case objtypeForceSet
+							ermmm = ForceSetManager(StartIndex1).NumberAndName & " " & GetParameterHeaderNoUnits(ExportItem.SourceObjectType, ParamIDList.Item(k))
 						Case Else
 							With JctObj(StartIndex1)
 								ermmm = .NumberAndName(True, 1, False)

@@ -210,9 +210,9 @@ Partial Friend Class ExcelExportManager
     ''' <summary>
     ''' From the start cell: a header row (with headers), a units row (with units), then a row per
     ''' point: its label, then the value of each parameter at that point, converted from internal
-    ''' units. A point is a saved time step (at the pipe's inlet), or for a pipe internal item a
-    ''' station at the first saved step, as the pipe and junction tables. Types 0 and 1 export the
-    ''' item's parameter, 2 and 3 every parameter of the object kind.
+    ''' units. A point is a saved time step (at the item's station), or for a pipe internal item a
+    ''' station at the item's time step. Types 0 and 1 export the item's parameter, 2 and 3 every
+    ''' parameter of the object kind.
     ''' </summary>
     Private Sub WriteValueTable(ByVal Sheet As Microsoft.Office.Interop.Excel.Worksheet, ByVal ExportItem As ExcelExportItem, ByVal ExportItemRow As Integer, ByVal LabelHeader As String, ByVal LabelUnits As String, ByVal Labels As List(Of Double))
         Dim ParamIDs As New List(Of Integer), Families As New List(Of Integer), UnitsList As New List(Of String)
@@ -226,7 +226,7 @@ Partial Friend Class ExcelExportManager
         Dim IsPipe As Boolean = ExportItem.SourceObjectType <> objtypesEnum.objtypeJctTransient
         Dim IsStations As Boolean = ExportItem.SourceObjectType = objtypesEnum.objtypePipeInternal
         Dim Index As Integer = If(IsPipe, PipeIndexFromTag(ExportItem.ObjectTag), JctIndexFromTag(Math.Abs(ExportItem.ObjectTag)))
-        Dim ObjectName As String = If(IsPipe, PipeObj(Index).NumberAndName(True, 1, False), JctObj(Index).NumberAndName(True, 1, False))
+        Dim ObjectName As String = If(IsPipe, PipeObj(Index).NumberAndName(True, 1, False), JctObj(Index).NumberAndName(True, 1, False)) & ExportItem.PlaceText
         Dim Row, Col As Integer
         ConvertExcelCellReferenceToRC(ExportItem.StartCell, Row, Col, "")
         If ExportItem.ExcelHeader Then
@@ -251,7 +251,7 @@ Partial Friend Class ExcelExportManager
             CheckForCellData(ExcelWorkbook.Name, Sheet, WhatDataIsOverwritten.Data, ExportItemRow, Row, Col)
             Sheet.Cells(Row, Col).Value2 = Labels(Point)
             For k As Integer = 0 To ParamIDs.Count - 1
-                Dim Value As Double = GetSingleExcelExportValue(1, ExportItem.SourceObjectType, ExportItem.ObjectTag, Index, ParamIDs(k), If(IsStations, 0, Point), If(IsStations, Point, 0))
+                Dim Value As Double = GetSingleExcelExportValue(1, ExportItem.SourceObjectType, ExportItem.ObjectTag, Index, ParamIDs(k), If(IsStations, ExportItem.TimeStep, Point), If(IsStations, Point, ExportItem.Station))
                 CheckForCellData(ExcelWorkbook.Name, Sheet, WhatDataIsOverwritten.Data, ExportItemRow, Row, Col + 1 + k)
                 If Value > GetSpecialOutputFlags(0, True) Then
                     Sheet.Cells(Row, Col + 1 + k).Value2 = ConvertUnits(Value, UnitFamily(Families(k)).BaseUnit, UnitsList(k))
@@ -332,6 +332,8 @@ Partial Friend Class ExcelExportManager
             Select Case Item.SourceObjectType
                 Case objtypesEnum.objtypePipe, objtypesEnum.objtypePipeTransient, objtypesEnum.objtypePipeInternal, objtypesEnum.objtypePipeTransientMaxMin
                     Item.ObjectTag = PipeObj(ObjectIndex).Tag
+                    If Item.SourceObjectType = objtypesEnum.objtypePipeTransient Then Item.Station = FORMOutput.CMB_TransientStation.SelectedValue.Item2
+                    If Item.SourceObjectType = objtypesEnum.objtypePipeInternal Then Item.TimeStep = FORMOutput.CMB_InternalTime.SelectedValue
                 Case objtypesEnum.objtypeForceSet
                     Item.ObjectTag = ForceSetManager(ObjectIndex).ForceSetID
                 Case Else

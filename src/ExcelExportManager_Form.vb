@@ -87,12 +87,12 @@ Friend Class ExcelExportManager_Form
             Case ExcelExportManager.ExportTypeEnum.grdExportTypeOther : Return "General Information"
             Case ExcelExportManager.ExportTypeEnum.grdExportTypeGraph : Return "Graph"
             Case ExcelExportManager.ExportTypeEnum.grdExportTypeColumn, ExcelExportManager.ExportTypeEnum.grdExportTypeTable
-                Return ConvertObjTypesEnumToString(Item.SourceObjectType) & ": all"
+                If Item.ObjectTag = 0 Then Return ConvertObjTypesEnumToString(Item.SourceObjectType) & ": all"
         End Select
         Dim Name As String = Item.ObjectTag.ToString
         Select Case Item.SourceObjectType
             Case objtypesEnum.objtypePipe, objtypesEnum.objtypePipeTransient, objtypesEnum.objtypePipeInternal, objtypesEnum.objtypePipeTransientMaxMin
-                If PipeIndexFromTag(Item.ObjectTag) > 0 Then Name = PipeObj(PipeIndexFromTag(Item.ObjectTag)).NumberAndName(True, 1, False)
+                If PipeIndexFromTag(Item.ObjectTag) > 0 Then Name = PipeObj(PipeIndexFromTag(Item.ObjectTag)).NumberAndName(True, 1, False) & Item.PlaceText
             Case objtypesEnum.objtypeForceSet
                 If ForceSetManager.GetForceSetIndexFromID(Item.ObjectTag) > 0 Then Name = ForceSetManager(ForceSetManager.GetForceSetIndexFromID(Item.ObjectTag)).ForceSetName
             Case Else

@@ -31,6 +31,15 @@ Friend Class ForceSet
     Friend ForceUnitVectorXCoord As Single = GetSpecialOutputFlags(0, True)
     Friend ForceUnitVectorYCoord As Single = GetSpecialOutputFlags(0, True)
     Friend ForceUnitVectorZCoord As Single = GetSpecialOutputFlags(0, True)
+
+    ''' <summary>
+    ''' The set's label in the Output window and the Excel export: "1 (Elbow A)".
+    ''' </summary>
+    Friend ReadOnly Property NumberAndName As String
+        Get
+            Return ForceSetID & " (" & ForceSetName & ")"
+        End Get
+    End Property
 End Class
 
 ''' <summary>

@@ -117,7 +117,7 @@ Friend Class Output_Form
         Return CStr(RoundNumber(Value, 1, OutputData.Digits))
     End Function
 
-    Private Function TimeText(ByVal TimeStep As Integer) As String
+    Friend Function TimeText(ByVal TimeStep As Integer) As String
         Return CellText(Convert_From_seconds(TransOutFile.TimeValue(TimeStep), TransientControl.TimeUnits))
     End Function
 
@@ -134,7 +134,7 @@ Friend Class Output_Form
             Select Case ObjectType
                 Case objtypesEnum.objtypePipe : Rows.Add(New GridRow(PipeObj(Index).NumberAndName(True, 1, False), Index, 0, 0))
                 Case objtypesEnum.objtypeJct : Rows.Add(New GridRow(JctObj(Index).NumberAndName(True, 1, False), Index, 0, 0))
-                Case Else : Rows.Add(New GridRow(ForceSetManager(Index).ForceSetID & " (" & ForceSetManager(Index).ForceSetName & ")", Index, 0, 0))
+                Case Else : Rows.Add(New GridRow(ForceSetManager(Index).NumberAndName, Index, 0, 0))
             End Select
         Next
         Return Rows

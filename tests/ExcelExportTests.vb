@@ -95,7 +95,7 @@ Public Class ExcelExportTests
         Forces.ExcelHeader = False
         Forces.ExcelUnits = False
         ' The max/min writer first: it closes the results file when it is done.
-        Export(Item(objtypesEnum.objtypePipeTransientMaxMin, ExportType.grdExportTypeSingleValue, "MaxMin", 1), Item(objtypesEnum.objtypePipe, ExportType.grdExportTypeTable, "Pipes"), Item(objtypesEnum.objtypeJct, ExportType.grdExportTypeTable, "Jcts"), Forces)
+        Export(Item(objtypesEnum.objtypePipeTransientMaxMin, ExportType.grdExportTypeSingleValue, "MaxMin", 1), Item(objtypesEnum.objtypePipe, ExportType.grdExportTypeTable, "Pipes"), Item(objtypesEnum.objtypeJct, ExportType.grdExportTypeTable, "Jcts"), Forces, Item(objtypesEnum.objtypeForceSet, ExportType.grdExportTypeTable, "ForceTable"))
         For Each Kind As objtypesEnum In {objtypesEnum.objtypePipe, objtypesEnum.objtypeJct}
             Dim Sheet As String = If(Kind = objtypesEnum.objtypePipe, "Pipes", "Jcts")
             Dim Objects As SortedList(Of Integer, Integer) = GetSortedTagIndexList(Kind)
@@ -118,6 +118,7 @@ Public Class ExcelExportTests
         For j As Integer = 0 To ForceSets.Count - 1
             AssertValue(Expected(objtypesEnum.objtypeForceSet, ForceSets.Keys(j), ForceSets.Values(j), Params(objtypesEnum.objtypeForceSet)(0), 0), Cell("Forces", 1 + j, 1))
         Next
+        Assert.Equal({"1 (Elbow A)", "2 (Header)"}, {Cell("ForceTable", 3, 1), Cell("ForceTable", 4, 1)})
     End Sub
 
     <Fact>
@@ -137,24 +138,39 @@ Public Class ExcelExportTests
     End Sub
 
     <Fact>
-    Public Sub APipeSeriesGoesStepByStepAndItsStationsStationByStation()
+    Public Sub TheTablesOfThePipeTransientAndInternalGridsGoAtTheirStationAndTime()
         LoadAndRun()
-        Export(Item(objtypesEnum.objtypePipeTransient, ExportType.grdExportTypeRow, "Series", 1), Item(objtypesEnum.objtypePipeInternal, ExportType.grdExportTypeRow, "Stations", 2))
+        ExcelExportMgr.OpenWhenAdding = False
+        With FORMOutput
+            .CMB_TransientStation.SelectedIndex = 1
+            .CMB_InternalPipe.SelectedIndex = 1
+            .CMB_InternalTime.SelectedIndex = 10
+            For Each Grid As AFTGrid In {.GRD_PipeTransient, .GRD_PipeInternal}
+                Grid.MouseDownRow = 0
+                Grid.MouseDownCol = 0
+                ExcelExportMgr.AddItemFromGridClick(Grid)
+            Next
+        End With
+        ExcelExportMgr.ExportItems(0).SheetName = "Series"
+        ExcelExportMgr.ExportItems(1).SheetName = "Stations"
+        Export()
         Assert.Equal("Time", Cell("Series", 1, 1))
         Assert.Equal(TransientControl.TimeUnits, Cell("Series", 2, 1))
         Assert.Equal("Station", Cell("Stations", 1, 1))
         For k As Integer = 0 To Params(objtypesEnum.objtypePipeTransient).Count - 1
             Dim Param = Params(objtypesEnum.objtypePipeTransient)(k)
-            Assert.Equal("P1 " & Param.Header, Cell("Series", 1, 2 + k))
+            Assert.Equal("P1 Station 1 " & Param.Header, Cell("Series", 1, 2 + k))
             For Each TimeStep As Integer In {0, 1, TransOutFile.NumTimeSteps - 1}
                 Assert.Equal(TransOutFile.TimeValue(TimeStep), CDbl(Cell("Series", 3 + TimeStep, 1)), 5)
-                AssertValue(Expected(objtypesEnum.objtypePipeTransient, 1, 1, Param, TimeStep), Cell("Series", 3 + TimeStep, 2 + k))
+                AssertValue(Expected(objtypesEnum.objtypePipeTransient, 1, 1, Param, TimeStep, 1), Cell("Series", 3 + TimeStep, 2 + k))
             Next
         Next
         Assert.Null(Cell("Series", 3 + TransOutFile.NumTimeSteps, 1))
+        Dim InternalParam = Params(objtypesEnum.objtypePipeInternal)(0)
+        Assert.Equal("P2 at " & FORMOutput.CMB_InternalTime.Text & " seconds " & InternalParam.Header, Cell("Stations", 1, 2))
         For Station As Integer = 0 To PipeObj(2).NSections
             Assert.Equal(CDbl(Station), Cell("Stations", 3 + Station, 1))
-            AssertValue(Expected(objtypesEnum.objtypePipeInternal, 2, 2, Params(objtypesEnum.objtypePipeInternal)(0), 0, Station), Cell("Stations", 3 + Station, 2))
+            AssertValue(Expected(objtypesEnum.objtypePipeInternal, 2, 2, InternalParam, 10, Station), Cell("Stations", 3 + Station, 2))
         Next
     End Sub
 
