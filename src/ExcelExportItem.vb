@@ -36,13 +36,14 @@ Friend Class ExcelExportItem
     Friend ExcelComments As Boolean
 
     ''' <summary>
-    ''' The station or time after the pipe's name, in the manager and the export's labels.
+    ''' The station or time after the pipe's name, in the manager and the export's labels; the
+    ''' step where the results file holds no such saved step.
     ''' </summary>
     Friend ReadOnly Property PlaceText As String
         Get
             Select Case SourceObjectType
                 Case objtypesEnum.objtypePipeTransient : Return " Station " & Station
-                Case objtypesEnum.objtypePipeInternal : Return " at " & FORMOutput.TimeText(TimeStep) & " " & TransientControl.TimeUnits
+                Case objtypesEnum.objtypePipeInternal : Return If(TimeStep < TransOutFile.NumTimeSteps, " at " & FORMOutput.TimeText(TimeStep) & " " & TransientControl.TimeUnits, " at step " & TimeStep)
             End Select
             Return ""
         End Get

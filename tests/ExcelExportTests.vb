@@ -174,6 +174,18 @@ Public Class ExcelExportTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub TheManagerNamesAPipeInternalItemByItsStepWhenTheResultsFileLacksIt()
+        TransOutFile.CloseFile(False)
+        ExcelExportMgr = New ExcelExportManager
+        FoundationTests.LoadSample("Results = missing_results.csv", "ExcelExportItem 1.ExportType = grdExportTypeTable", "ExcelExportItem 1.SourceObjectType = objtypePipeInternal",
+                                   "ExcelExportItem 1.ObjectTag = 1", "ExcelExportItem 1.ParameterID = -1000", "ExcelExportItem 1.TimeStep = 30")
+        Using Manager As New ExcelExportManager_Form
+            Manager.Show()
+            Assert.Equal("PipeInternal: P1 at step 30", Manager.GRD_ExportItems.Rows(0).Cells(Manager.COL_Object.Index).Value)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(CInt(OutputListControl.eRuntimeOrMaxMin.ShowSummary))>
     <InlineData(CInt(OutputListControl.eRuntimeOrMaxMin.ShowDetailed))>
