@@ -167,7 +167,7 @@ Public Class AS_SimulationDuration_xStreamUC
                 'Read back organization data
                 .SimulationEndType = GlobalDeclarations.simEndTypeEnum.simEndOnTime
                 If ControlDefined(TXT_StartTime) Then .StartTime = Convert.ToSingle(TXT_StartTime.Text) Else .StartTime = -1
-                If ControlDefined(TXT_StopTime) = True AndAlso (Not String.IsNullOrEmpty(TXT_StopTime.Text)) Then .StopTime = CSingle(TXT_StopTime.Text)
+                If ControlDefined(TXT_StopTime) = True AndAlso (Not String.IsNullOrEmpty(TXT_StopTime.Text)) Then .StopTime = CSingle(TXT_StopTime.Text) Else .StopTime = -1 'This equates to an undefined number
                 .TimeUnits = CMB_TimeUnits.Text
 
             ElseIf OPT_EndOnEvent.Checked = True Then

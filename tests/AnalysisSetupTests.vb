@@ -225,7 +225,18 @@ Public Class AnalysisSetupTests
             Setup.BTN_OK.PerformClick()
         End Using
         Assert.Equal(0.2F, TransientControl.StartTime)
-        Assert.Equal(0.996F, TransientControl.StopTime)
+        Assert.Equal(-1.0F, TransientControl.StopTime)
+    End Sub
+
+    <Fact>
+    Public Sub AClearedStopTimeLeavesTheDurationUndefined()
+        Using Setup = OpenSetup(Duration)
+            Setup.DurationPanel.TXT_StopTime.Text = ""
+            Setup.LST_Sections.SelectedIndex = Pulsation
+            Assert.Equal("Simulation Duration (Undefined)", Setup.LST_Sections.Items(Duration))
+            Setup.BTN_OK.PerformClick()
+        End Using
+        Assert.Equal(-1.0F, TransientControl.StopTime)
     End Sub
 
     <Fact>
