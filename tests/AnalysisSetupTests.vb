@@ -150,6 +150,15 @@ Public Class AnalysisSetupTests
     End Sub
 
     <Fact>
+    Public Sub AUnitsOnlyChangeOfTheUserPulseMagnitudeIsAChange()
+        FoundationTests.LoadSample(NaturalFrequency, "PFAParameters.PFAPulseMagnitudeType = UserSpecified", "PFAParameters.PFAUserPulseMagnitudeValue = 5", "PFAParameters.PFAPulseMagnitudeUnits = lbm/sec")
+        Dim Model As New PulsationData, Work As New PulsationData
+        Work.localPFAParameters.PFAPulseMagnitudeUnits = "kg/sec"
+        Assert.Contains("Pulse Magnitude: 5 lbm/sec changed to 5 kg/sec", Work.GetMyDifferencesListRelativeTo(Model).ToString)
+        Assert.False(Work.IsEquivalentTo(Model))
+    End Sub
+
+    <Fact>
     Public Sub OKPlacesThePulseOnTheChosenJunctionAndSaysSo()
         Using Dialogs As New ModalDialogs
             Using Setup = OpenSetup(Pulsation, NaturalFrequency)

@@ -104,6 +104,7 @@ Friend Class PulsationData
                             End If
                             If localPFAParameters.PFAPulseMagnitudeType <> .PFAPulseMagnitudeType Then Return False
                             If localPFAParameters.PFAUserPulseMagnitudeValue <> .PFAUserPulseMagnitudeValue Then Return False
+                            If localPFAParameters.PFAPulseMagnitudeType = PFAParamsStruct.PulseMagnitudeType.UserSpecified AndAlso localPFAParameters.PFAPulseMagnitudeUnits <> .PFAPulseMagnitudeUnits Then Return False
 
                         Case pulsationFreqAnalysisModeEnum.SteadyStatePulsation
                             If localPFAParameters.UsePulsationSteadying <> .UsePulsationSteadying Then Return False
