@@ -226,7 +226,7 @@ Partial Public Class AS_Pulsation
         '
         ' NOTE: currentDuration at this point is in SECONDS
         '
-        If (findCutoffFrequency = True AndAlso findMinSamples = True AndAlso haveEstimatedSonicVelocity = True AndAlso haveDefinedCourantFactor = True AndAlso haveStableSectioning = True) Then
+        If (findCutoffFrequency = True AndAlso findMinSamples = True AndAlso haveEstimatedSonicVelocity = True AndAlso haveDefinedCourantFactor = True AndAlso haveStableSectioning = True AndAlso maxDetectableFreq > 0.0R) Then
             ' Whole samples available in the current run. A 120 s run at 5 Hz gives 600.
             currentMaxFreqSamples = CInt(Math.Floor(currentDuration * maxDetectableFreq))
             LBL_Pulsation_CurrentMaxSamples.Text = "Actual Frequency Samples: " & CStr(currentMaxFreqSamples)
@@ -270,7 +270,7 @@ Partial Public Class AS_Pulsation
         Else
             pulsationRequirementsMet = False
             'Allow users to update the summary information - AND/OR change the sectioning and duration
-            If (findCutoffFrequency = True AndAlso haveEstimatedSonicVelocity = True AndAlso haveDefinedCourantFactor = True AndAlso findCutoffFrequency = True AndAlso findMinSamples = True AndAlso haveStableSectioning = True) Then
+            If (findCutoffFrequency = True AndAlso haveEstimatedSonicVelocity = True AndAlso haveDefinedCourantFactor = True AndAlso findCutoffFrequency = True AndAlso findMinSamples = True AndAlso haveStableSectioning = True AndAlso maxDetectableFreq > 0.0R) Then
                 BTN_Pulsation_UpdateSectionsAndDuration.Enabled = True
                 LBL_Pulsation_UpdateSummaryInfo.Visible = False
             Else

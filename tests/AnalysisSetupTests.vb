@@ -150,6 +150,19 @@ Public Class AnalysisSetupTests
     End Sub
 
     <Fact>
+    Public Sub WithoutThePipeLengthsTheSummaryAsksNoDuration()
+        Using Setup = OpenSetup(Pulsation, "Pipe 3.Defined = False")
+            With Setup.PulsationPanel
+                Assert.Equal("Max Detectable Frequency: ---", .LBL_Pulsation_CurrentMaxFreq.Text)
+                Assert.Equal("Required For Min. Frequency Samples: ---", .LBL_Pulsation_ReqForMinSamples.Text)
+                Assert.False(.BTN_Pulsation_UpdateSectionsAndDuration.Enabled)
+            End With
+            Setup.BTN_OK.PerformClick()
+        End Using
+        Assert.Equal(0.996F, TransientControl.StopTime)
+    End Sub
+
+    <Fact>
     Public Sub AUnitsOnlyChangeOfTheUserPulseMagnitudeIsAChange()
         FoundationTests.LoadSample(NaturalFrequency, "PFAParameters.PFAPulseMagnitudeType = UserSpecified", "PFAParameters.PFAUserPulseMagnitudeValue = 5", "PFAParameters.PFAPulseMagnitudeUnits = lbm/sec")
         Dim Model As New PulsationData, Work As New PulsationData
