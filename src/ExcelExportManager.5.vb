@@ -5,7 +5,7 @@ Imports Microsoft.Office.Interop
 Partial Friend Class ExcelExportManager
 
     ''' <summary>
-    ''' For each pipe station, this writes a label, the optional station and elevation columns, and
+    ''' For each station of a shown pipe, this writes a label, the optional station and elevation columns, and
     ''' then the value and time of the max and the min for each parameter.
     ''' </summary>
     Private Sub ProcessExcelExportItemMaxMinDetailed(ByRef ExcelWorksheet As Excel.Worksheet, ExportItem As ExcelExportItem, ExportItemRow As Integer)
@@ -118,8 +118,8 @@ Partial Friend Class ExcelExportManager
             ' if we are just processing data.  need to advance to new entry between pipes
             For Each ObjIndex In PipeCollection.Values
                 ' There is one row per station, 0 to NSections, so a pipe with 4 sections takes 5
-                ' rows. Pipes hidden from output are counted as well.
-                VectSize = VectSize + (PipeObj(ObjIndex).NSections + 1)
+                ' rows. Pipes hidden from output take none.
+                If PipeObj(ObjIndex).ShowInOutput Then VectSize = VectSize + (PipeObj(ObjIndex).NSections + 1)
             Next
 
         ElseIf ExportItem.ExcelHeader Then
@@ -129,11 +129,12 @@ Partial Friend Class ExcelExportManager
             Dim j As Integer
             j = 0
             For Each ObjIndex In PipeCollection.Values
+                If Not PipeObj(ObjIndex).ShowInOutput Then Continue For
                 nPipeLines = PipeObj(ObjIndex).NSections
                 For PipeLoopIndex = 0 To nPipeLines
                     LabelString = CStr(PipeObj(ObjIndex).Number) & " -- " & CStr(PipeLoopIndex)
-                    ' Labels start below the header and unit rows, with one row per station, in
-                    ' the order of PipeCollection.
+                    ' Labels start below the header and unit rows, with one row per station of a
+                    ' shown pipe, in the order of PipeCollection.
                     CheckForCellData(ExcelWorkbook.Name, ExcelWorksheet, WhatDataIsOverwritten.Header, ExportItemRow, RowField + ParamRowIndex + NewUnitLine + j, ColField)
                     ExcelWorksheet.Cells(RowField + ParamRowIndex + NewUnitLine + j, ColField).Value2 = LabelString
                     j = j + 1
@@ -243,11 +244,12 @@ Partial Friend Class ExcelExportManager
             ColOffsetRevised = PipeIsMaxMinNum
 
             For ParamID = 0 To ExportParamIDList.Count - 1
-                If IsPipeParamMaxMin(ExportParamIDList.Item(ParamID)) Then
+                If IsPipeParamMaxMin(ExportParamIDList.Item(ParamID)) AndAlso (Not IsPipeTransParamSSLOnly(ExportParamIDList.Item(ParamID)) OrElse IsSettlingSlurryMode()) Then
                     Select Case ExportUnitList.Item(ParamID)
-                        ' No unit cells are written for these names.
+                        ' No unit cells are written for these names, but their four columns are
+                        ' stepped over.
                         Case "None", "N/A", "ALL"
-                            ' no units to write
+                            ColOffsetRevised = ColOffsetRevised + 4
                         Case Else
                             For MaxMinLoopIndex = 1 To 2
                                 If MaxMinLoopIndex = 2 Then
@@ -351,7 +353,7 @@ Partial Friend Class ExcelExportManager
         ' PipeCollection Loop Processing starts here.
 
         For ParamID = 0 To ExportParamIDList.Count - 1
-            If IsPipeParamMaxMin(ExportParamIDList.Item(ParamID)) Then
+            If IsPipeParamMaxMin(ExportParamIDList.Item(ParamID)) AndAlso (Not IsPipeTransParamSSLOnly(ExportParamIDList.Item(ParamID)) OrElse IsSettlingSlurryMode()) Then
                 Select Case ExportParamIDList.Item(ParamID)
                     ' This flag selects scientific notation when the values are written.
                     Case 31, 32, 33
@@ -404,11 +406,13 @@ Partial Friend Class ExcelExportManager
 
                     ' For param 14 the second pass reads the maximum again instead of the minimum.
                     ' This is why its header and comments say "Max. Pct." and why its unit cell is
-                    ' left blank.
+                    ' left blank. The percent is taken from the value in base units, so no
+                    ' station of this pass is converted.
                     If ExportParamIDList.Item(ParamID) = 14 And MaxMinLoopIndex = 2 Then
                         ' special case for ParamMaxPctFlag
                         IsOXRD = True
                         MaxMinEnumForData = MaxMinEnum.MaxFlag
+                        ConversionFactor = 1
                     End If
 
                     TempValuesLen = 0
@@ -476,11 +480,6 @@ Partial Friend Class ExcelExportManager
                                         ' ft² and 4 sections has a section volume of 125 ft³, so a
                                         ' value of 25 becomes 20%.
                                         TempValues(TempValuesLen) = ((TempValues(TempValuesLen) / (PipeObj(ObjIndex).LengthTotalFeet * PipeObj(ObjIndex).Area(diaChangeEnum.diaSolverReduced) / PipeObj(ObjIndex).NSections))) * 100.0
-                                        ' Setting the factor to 1 also skips unit conversion for
-                                        ' every later station of this parameter, because the
-                                        ' factor is set only once per parameter, before the
-                                        ' station loop.
-                                        ConversionFactor = 1 ' already converted to %
                                         If PipeLoopIndex = 0 Or PipeLoopIndex = PipeObj(ObjIndex).NSections Then
                                             ' The end stations are doubled for trapezoidal
                                             ' weighting, so 25 at station 0 or at the last station
@@ -515,6 +514,7 @@ Partial Friend Class ExcelExportManager
 
                     ' each station gets two columns: the value and the time it occurs
                     For Each ObjIndex In PipeCollection.Values
+                        If Not PipeObj(ObjIndex).ShowInOutput Then Continue For
                         For PipeLoopIndex = 0 To PipeObj(ObjIndex).NSections
                             For TimeLineLoopIndex = 1 To 2
                                 Dim ScientificFormat As String = ""

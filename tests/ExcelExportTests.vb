@@ -76,6 +76,13 @@ Public Class ExcelExportTests
         If TypeOf Value Is String Then Assert.Equal(Value, Actual) Else Assert.Equal(CDbl(Value), CDbl(Actual), 3)
     End Sub
 
+    ''' <summary>
+    ''' A value written with OutputData.Digits significant figures.
+    ''' </summary>
+    Private Sub AssertNear(ByVal Value As Double, ByVal Actual As Object)
+        Assert.InRange(CDbl(Actual), Value - Math.Abs(Value) * 0.001 - 0.000001, Value + Math.Abs(Value) * 0.001 + 0.000001)
+    End Sub
+
     <Fact>
     Public Sub GeneralInformationGoesToItsCellAndTheGeneralOutputDownAColumn()
         LoadAndRun()
@@ -207,7 +214,27 @@ Public Class ExcelExportTests
             Value = GetMaxMinDetailedExcelValues(1, MaxMin.ParameterID, 1, 0, MaxMinEnum.MaxFlag)
         End If
         Assert.Equal(MaxMin.Units, Cell("MaxMin", 2, 2))
-        Assert.InRange(CDbl(Cell("MaxMin", 3, 2)), Value - Math.Abs(Value) * 0.001 - 0.000001, Value + Math.Abs(Value) * 0.001 + 0.000001)
+        AssertNear(Value, Cell("MaxMin", 3, 2))
+    End Sub
+
+    <Theory>
+    <InlineData(CInt(OutputListControl.eRuntimeOrMaxMin.ShowSummary))>
+    <InlineData(CInt(OutputListControl.eRuntimeOrMaxMin.ShowDetailed))>
+    Public Sub AMaxMinTableLeavesOutHiddenPipesAndKeepsItsColumnsInStep(ByVal Mode As Integer)
+        LoadAndRun("Pipe 2.ShowInOutput = False")
+        OutputData.MaxMinTransientType = Mode
+        ' The first parameter has no units to write, yet keeps its columns.
+        OutputData.DisplayOrderPipeTrans(1).OutputDisplayUnits = "None"
+        Export(Item(objtypesEnum.objtypePipeTransientMaxMin, ExportType.grdExportTypeTable, "MaxMin"))
+        Dim Summary As Boolean = Mode = OutputListControl.eRuntimeOrMaxMin.ShowSummary
+        Dim Last = Params(objtypesEnum.objtypePipeTransientMaxMin).Last
+        Dim Col As Integer = 2 + If(Summary, 6, 4) * (Params(objtypesEnum.objtypePipeTransientMaxMin).Count - 1)
+        Dim Pipe3 As Integer = PipeIndexFromTag(3), Station As Integer
+        ' Pipe 3's rows follow pipe 1's, and nothing follows them.
+        Dim Row As Integer = 3 + If(Summary, 1, PipeObj(1).NSections + 1)
+        Assert.Equal({"Max. " & Last.Header, Last.Units, If(Summary, PipeObj(Pipe3).NumberAndName(True, 1, False), "3 -- 0")}, {Cell("MaxMin", 1, Col), Cell("MaxMin", 2, Col), Cell("MaxMin", Row, 1)})
+        AssertNear(If(Summary, GetMaxMinSummaryExcelValues(1, 1, Last.ID, Pipe3, Station, MaxMinEnum.MaxFlag, Last.Units), GetMaxMinDetailedExcelValues(1, Last.ID, Pipe3, 0, MaxMinEnum.MaxFlag)), Cell("MaxMin", Row, Col))
+        Assert.Null(Cell("MaxMin", Row + If(Summary, 1, PipeObj(Pipe3).NSections + 1), Col))
     End Sub
 
     <Fact>
@@ -296,6 +323,7 @@ Public Class ExcelExportTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If ExcelExportMgr.ExcelApp IsNot Nothing Then ExcelExportMgr.ExcelApp.Quit()
+        OutputData = New OutputDataClass
     End Sub
 
 End Class
