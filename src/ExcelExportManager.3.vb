@@ -286,7 +286,7 @@ Partial Friend Class ExcelExportManager
 
     ''' <summary>
     ''' Returns the cost library block of the general output list. It is the exact header line plus
-    ''' each following line, up to the first empty item. If no item equals the header exactly, it
+    ''' each following line, up to the first empty item or the end of the list. If no item equals the header exactly, it
     ''' returns the header and "None", so the sheet still shows the heading.
     ''' </summary>
     Private Function GetLibrarySourcesList() As List(Of String)
@@ -306,11 +306,11 @@ Partial Friend Class ExcelExportManager
         ' Build the list by reading the output list
         Dim LineCreationString As String = GlobalDeclarations.FORMOutput.LST_GeneralOutput.Items(LibrarySourcesStartLine )
         ' An empty item ends the block. Nothing also compares equal to "" here, so a Nothing item
-        ' ends it too.
+        ' ends it too, as does the end of the list.
         While LineCreationString <> ""                                                                                     ' If the item contains something, then add it to the list
             LibrarySourcesList.Add( LineCreationString)  ' Add the source text to the list
             LibrarySourcesStartLine = LibrarySourcesStartLine  + 1
-            LineCreationString = GlobalDeclarations.FORMOutput.LST_GeneralOutput.Items(LibrarySourcesStartLine )           ' And go to the next string
+            LineCreationString = If(LibrarySourcesStartLine < GlobalDeclarations.FORMOutput.LST_GeneralOutput.Items.Count, GlobalDeclarations.FORMOutput.LST_GeneralOutput.Items(LibrarySourcesStartLine ), "")           ' And go to the next string
         End While
 
         Return LibrarySourcesList

@@ -215,7 +215,7 @@ Partial Friend Class ExcelExportManager
             Case ComponentData.objtypesEnum.objtypeTankSummary
                 Return TankSumOutputParams(ParameterIDToGet).TextOnlyOutput
 
-            Case ComponentData.objtypesEnum.objtypePipeTransient
+            Case ComponentData.objtypesEnum.objtypePipeTransient, ComponentData.objtypesEnum.objtypePipeTransientMaxMin
                 Return PipeTransOutputParams(ParameterIDToGet).TextOnlyOutput
 
             Case ComponentData.objtypesEnum.objtypeSlurryTransient
