@@ -379,6 +379,7 @@ Partial Friend Class ExcelExportManager
                         End If
                     End If
                 End With
+                QuickGeneralRadioButtons.Dispose()
         End Select
     End Sub
 End Class
@@ -513,9 +514,9 @@ Friend Class ForceExportObj
         Dim NewFileName As String
 
         Try
-            ' The last four characters are stripped on the assumption that ".frc" ends the
-            ' path. Every per-set file gets ".frc" added back whatever FileType is.
-            If ExportFilePathName.Contains(".frc") Then
+            ' A path ending in ".frc" loses those four characters. Every per-set file gets
+            ' ".frc" added back whatever FileType is.
+            If ExportFilePathName.EndsWith(".frc") Then
                 NewFileName = ExportFilePathName.Substring(0, ExportFilePathName.Length - 4) 'Strip off the .frc extension, we will insert the force set name and then add it back later.
             Else
                 NewFileName = ExportFilePathName
@@ -569,11 +570,12 @@ Friend Class ForceExportObj
             End If
             ' The point count is the rows written from the first force set, every WriteFrequency-th
             ' sample, so every set is expected to hold the same number. With no force sets this throws, and the
-            ' catch below silently leaves the header incomplete.
+            ' catch below reports the incomplete header as a file failure.
             ForceOutputStream.WriteLine("Number of points per table : " & CStr((ForceSets(0).ForceDataList.Count + WriteFrequency - 1) \ WriteFrequency))
 
         Catch ex As Exception
             'Error on get force, too small or too big?
+            WriteError = 1
         End Try
     End Sub
 
