@@ -264,7 +264,7 @@ Partial Friend Class CaesarIIForceFileForm
 										End If
 								End Select
 
-								UnitVectorString = "(" & CStr(UnitVectorX) & ", " & CStr(UnitVectorY) & ", " & CStr(UnitVectorZ) & ")"
+								UnitVectorString = "(" & UnitVectorX.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & UnitVectorY.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & UnitVectorZ.ToString(Globalization.CultureInfo.InvariantCulture) & ")"
 								PrintLine(FNum, ForceComponentType & "  : " & CurrentSetName & " : " & UnitVectorString)
 							Else
 

@@ -264,11 +264,11 @@ Partial Friend Class CaesarIIForceFileForm
                             LocalForceExportObj.ForceSets(LocalSetID).UnitVectorY = Local_UVY_Dbl
                             LocalForceExportObj.ForceSets(LocalSetID).UnitVectorZ = Local_UVZ_Dbl
                             LocalForceExportObj.ForceSets(LocalSetID).UnitVectorMagnitude = LocalSum
-                            ' Components are turned into text with the current culture's number
-                            ' format.
-                            LocalForceExportObj.ForceSets(LocalSetID).UnitVectorString = "(" & Local_UVX_Dbl & ", " &
-                                                                                         Local_UVY_Dbl & ", " &
-                                                                                         Local_UVZ_Dbl & ")"
+                            ' Components are written with a decimal point whatever the culture, as
+                            ' a decimal comma could not be told from the separators.
+                            LocalForceExportObj.ForceSets(LocalSetID).UnitVectorString = "(" & Local_UVX_Dbl.ToString(Globalization.CultureInfo.InvariantCulture) & ", " &
+                                                                                         Local_UVY_Dbl.ToString(Globalization.CultureInfo.InvariantCulture) & ", " &
+                                                                                         Local_UVZ_Dbl.ToString(Globalization.CultureInfo.InvariantCulture) & ")"
                         End If
 
                     End If

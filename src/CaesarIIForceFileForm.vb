@@ -191,7 +191,7 @@ Partial Friend Class CaesarIIForceFileForm
 												End If
 										End Select
 										Dim UnitVectorOutput As String
-										UnitVectorOutput = "(" & UnitX & ", " & UnitY & ", " & UnitZ & ")"
+										UnitVectorOutput = "(" & UnitX.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & UnitY.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & UnitZ.ToString(Globalization.CultureInfo.InvariantCulture) & ")"
 										PrintLine(K, DiffPoint & "  : " & PairName & " : " & UnitVectorOutput)
 									Else
 										PrintLine(K, DiffPoint & "  : " & PairName)

@@ -105,14 +105,22 @@ Public Class ForceFileTests
         Next
     End Sub
 
-    <Fact>
-    Public Sub AutoPIPEWritesTypeCodesAndNormalisedUnitVectors()
+    <Theory>
+    <InlineData("")>
+    <InlineData("de-DE")>
+    Public Sub AutoPIPEWritesTypeCodesAndNormalisedUnitVectors(ByVal Culture As String)
         Dim Export As CaesarIIForceFileForm = OpenForm("AutoPIPE", "ForceSet 2.ForceSetType = Point", "ForceSet 2.ForceUnitVectorXCoord = 3", "ForceSet 2.ForceUnitVectorYCoord = 4", "ForceSet 2.ForceUnitVectorZCoord = 0")
         Assert.False(Export.FRM_ForceAnalysisType.Visible)
         Export.BTN_SelectGridPair_All.PerformClick()
         Dim FileName As String = Path.Combine(Folder, "autopipe.frc")
         File.Delete(FileName)
-        Assert.Equal("", Create(Export, FileName))
+        Dim Before As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(Culture)
+        Try
+            Assert.Equal("", Create(Export, FileName))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Before
+        End Try
         Dim Lines() As String = File.ReadAllLines(FileName)
         Assert.Equal("DIFF  : Elbow A : (1, 0, 0)", Lines(6))
         Assert.Equal("PNT  : Header : (0.6, 0.8, 0)", Lines(28))
