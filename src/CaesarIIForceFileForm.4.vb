@@ -119,8 +119,9 @@ Partial Friend Class CaesarIIForceFileForm
 				DForm = .ShowDialog
 			End With
 
-			' Cancel_Op tells the caller to stop exporting the remaining sets.
-			If Not DForm = DialogResult.OK Then
+			' Cancel_Op tells the caller to stop exporting the remaining sets. A dialog that failed
+			' is reported below.
+			If Not DForm = DialogResult.OK AndAlso Err.Number = 0 Then
 				Cancel_Op = True
 				Exit Sub
 			End If
@@ -176,6 +177,8 @@ Partial Friend Class CaesarIIForceFileForm
 				UnitString = CMB_OutputForceUnits.Text
 		End Select
 		PrintLine(FNum, "Force Units : " & UnitString)
+		' The start time is that of the first point written, in the output time units.
+		FirstStep = GetNearestTimeStep(StartTimeSeconds, False) * ComponentData.SectioningData.TimeStep * GetConversionFactor(24, "seconds", CMB_OutputTimeUnits.Text)
 
 		' This gives the spacing between output rows in seconds, for example TimeStep 0.001 *
 		' Frequency 2 * ForceFileOutputFrequency 5 = 1.000000e-02.
@@ -342,12 +345,13 @@ Partial Friend Class CaesarIIForceFileForm
 
 		' Successful output complete
 		FileClose(FNum)
+		ComponentData.GeneralPref.NumBackups = -ComponentData.GeneralPref.NumBackups
 		Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
 
 		Exit Sub
 		' Something went terribly wrong and file could not be saved
 CloseFileAndExit:
-		' The file is closed, and Cancel_Op is left unchanged.
+		' The file is closed, the backup count restored, and Cancel_Op is left unchanged.
 		If Err.Number = 0 Then
 			ErrMessage = "An unknown error has occurred during file save to disk."
 		Else
@@ -356,6 +360,7 @@ CloseFileAndExit:
 		End If
 		ShowMessage(ErrMessage, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me, HelpSource.HelpEnum.None, MessageBoxDefaultButton.Button1, Nothing, CType(0, MessageBoxOptions))
 		FileClose(FNum)
+		ComponentData.GeneralPref.NumBackups = -ComponentData.GeneralPref.NumBackups
 
 	End Sub
 

@@ -75,8 +75,8 @@ Partial Friend Class CaesarIIForceFileForm
 			Response = .ShowDialog
 		End With
 		
-		' A cancelled dialog returns before any file is opened.
-		If Response <> System.Windows.Forms.DialogResult.OK Then
+		' A cancelled dialog returns before any file is opened; a failed one is reported below.
+		If Response <> System.Windows.Forms.DialogResult.OK And Err.Number = 0 Then
 			Cancel_Op = True
 			Exit Sub
 		End If
@@ -110,6 +110,8 @@ Partial Friend Class CaesarIIForceFileForm
 				ForceUnits = CMB_OutputForceUnits.Text
 		End Select
 		PrintLine(K, "Force Units : " & ForceUnits)
+		' The start time is that of the first point written, in the output time units.
+		InitTime = GetNearestTimeStep(StartTimeSeconds, False) * ComponentData.SectioningData.TimeStep * GetConversionFactor(24, "seconds", CMB_OutputTimeUnits.Text)
 		' Interval = TimeStep * Frequency * ForceFileOutputFrequency. For example, 0.001 * 2 *
 		' 5 = 0.01.
 		PrintLine(K, "Output interval : " & Format(ComponentData.SectioningData.TimeStep * ComponentData.TransientControl.Frequency * ForceFileOutputFrequency, "0.000000e+00") & _
@@ -262,6 +264,7 @@ Partial Friend Class CaesarIIForceFileForm
 			Next CFN
 		End With
 		FileClose(K)
+		ComponentData.GeneralPref.NumBackups = -ComponentData.GeneralPref.NumBackups
 		
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 		Exit Sub
@@ -276,6 +279,7 @@ ExceptionHandler:
 		
 		Call ShowMessage(Message, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation, Me, HelpSource.HelpEnum.None, System.Windows.Forms.MessageBoxDefaultButton.Button1, Nothing, 0)
 		FileClose(K)
+		ComponentData.GeneralPref.NumBackups = -ComponentData.GeneralPref.NumBackups
 		
 		Exit Sub
 WriteExceptionTrap: 
