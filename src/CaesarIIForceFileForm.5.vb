@@ -33,10 +33,10 @@ Partial Friend Class CaesarIIForceFileForm
     ''' file.
     ''' </summary>
     Private Sub SetupExportObjFromGrid(ByRef LocalForceExportObj As ForceExportObj, ByRef Cancel_Op As Boolean)
+        Dim CancelForm As Cancel_Form = Nothing
         Try
             Dim DI As SaveFileDialog
             Dim MSg As String
-            Dim CancelForm As Cancel_Form
             Dim UpperText As String
 
             DI = FORMMDI.CMDialogSave
@@ -282,10 +282,11 @@ Partial Friend Class CaesarIIForceFileForm
             End With
         Catch ex As Exception
             Cancel_Op = True
-            FormGlobalMesssage.Close()
+            If CancelForm IsNot Nothing Then CancelForm.Close()
             With TransOutFile
                 .CloseFile(False) 'Close the output file. Clean up
             End With
+            ShowMessage("The following error occurred while processing force data:" & vbNewLine & vbNewLine & "".PadLeft(6) & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me)
             Exit Sub
         End Try
 
