@@ -33,10 +33,10 @@ Partial Friend Class CaesarIIForceFileForm
     ''' file.
     ''' </summary>
     Private Sub SetupExportObjFromGrid(ByRef LocalForceExportObj As ForceExportObj, ByRef Cancel_Op As Boolean)
+        Dim CancelForm As Cancel_Form = Nothing
         Try
             Dim DI As SaveFileDialog
             Dim MSg As String
-            Dim CancelForm As Cancel_Form
             Dim UpperText As String
 
             DI = FORMMDI.CMDialogSave
@@ -264,11 +264,11 @@ Partial Friend Class CaesarIIForceFileForm
                             LocalForceExportObj.ForceSets(LocalSetID).UnitVectorY = Local_UVY_Dbl
                             LocalForceExportObj.ForceSets(LocalSetID).UnitVectorZ = Local_UVZ_Dbl
                             LocalForceExportObj.ForceSets(LocalSetID).UnitVectorMagnitude = LocalSum
-                            ' Components are turned into text with the current culture's number
-                            ' format.
-                            LocalForceExportObj.ForceSets(LocalSetID).UnitVectorString = "(" & Local_UVX_Dbl & ", " &
-                                                                                         Local_UVY_Dbl & ", " &
-                                                                                         Local_UVZ_Dbl & ")"
+                            ' Components are written with a decimal point whatever the culture, as
+                            ' a decimal comma could not be told from the separators.
+                            LocalForceExportObj.ForceSets(LocalSetID).UnitVectorString = "(" & Local_UVX_Dbl.ToString(Globalization.CultureInfo.InvariantCulture) & ", " &
+                                                                                         Local_UVY_Dbl.ToString(Globalization.CultureInfo.InvariantCulture) & ", " &
+                                                                                         Local_UVZ_Dbl.ToString(Globalization.CultureInfo.InvariantCulture) & ")"
                         End If
 
                     End If
@@ -282,10 +282,11 @@ Partial Friend Class CaesarIIForceFileForm
             End With
         Catch ex As Exception
             Cancel_Op = True
-            FormGlobalMesssage.Close()
+            If CancelForm IsNot Nothing Then CancelForm.Close()
             With TransOutFile
                 .CloseFile(False) 'Close the output file. Clean up
             End With
+            ShowMessage("The following error occurred while processing force data:" & vbNewLine & vbNewLine & "".PadLeft(6) & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me)
             Exit Sub
         End Try
 
