@@ -214,6 +214,7 @@ Partial Friend Class CaesarIIForceFileForm
                                 GRD_ForcePairData.set_TextMatrix(iRow, 2, GetNodeTypeText(ForceSetType))
                                 GRD_ForcePairData.set_TextMatrix(iRow, 1, TransientForceSetName)
                                 GRD_ForcePairData.set_TextMatrix(iRow, 3, StartPipeTagText)
+                                GRD_ForcePairData.set_TextMatrix(iRow, 4, StartPipeLengthText)
                                 GRD_ForcePairData.set_TextMatrix(iRow, 6, ToPipeTagText)
                                 Dim TempSingle As Single
                                 TempSingle = ForceSetManager.Item(jcount).FromPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
