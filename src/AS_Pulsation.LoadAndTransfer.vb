@@ -61,8 +61,8 @@ Partial Public Class AS_Pulsation
 
             With CMB_PulseLocation
                 .BindStart()
-                For Each JctTag As String In ListOfJctsWithPulsationInfo.Keys
-                    .RENVEVIAListAdd(ListOfJctsWithPulsationInfo.Item(JctTag), JctTag)
+                For Each JctIndex As String In ListOfJctsWithPulsationInfo.Keys
+                    .RENVEVIAListAdd(ListOfJctsWithPulsationInfo.Item(JctIndex), JctIndex)
                 Next
                 .BindEnd()
             End With
@@ -333,7 +333,7 @@ Partial Public Class AS_Pulsation
 
     Friend Sub TransferData()
 
-        Dim tempInteger As Integer
+        Dim PulseJctIndex As Integer
 
         With localPFAData.localPFAParameters
 
@@ -351,11 +351,11 @@ Partial Public Class AS_Pulsation
 
 
                     If Not String.IsNullOrEmpty(CMB_PulseLocation.Text) Then
-                        tempInteger = CMB_PulseLocation.RENVEVIAListSelectedValue()
+                        PulseJctIndex = CMB_PulseLocation.RENVEVIAListSelectedValue()
                         ' The combo value is an index into JctObj, and what gets stored is that
                         ' junction's Number, not the combo value. A blank selection stores 0,
                         ' which LoadData treats as having no pulse location.
-                        .PFAPulseLocationTag = JctObj(tempInteger).Number
+                        .PFAPulseLocationTag = JctObj(PulseJctIndex).Number
                     Else
                         .PFAPulseLocationTag = 0
                     End If

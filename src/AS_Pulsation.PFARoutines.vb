@@ -55,8 +55,8 @@ Partial Public Class AS_Pulsation
         '
         Dim maxDetectableFreq As Double
         Dim courantFactor As Double
-        Dim minSectionsForCutoffFreq As Integer
-        Dim freqRes As Double
+        Dim currentSections As Integer
+        Dim sectionTimeStep As Double
         Dim satisfiesReqSec As Boolean
         Dim haveStableSectioning As Boolean
         Dim haveEstimatedSonicVelocity As Boolean
@@ -130,7 +130,7 @@ Partial Public Class AS_Pulsation
         '
         'GET REAL PIPE LENGTH
         If (ComponentData.AreAllObjDefined() = True) Then
-            ' If any object is undefined the length stays 0. freqRes is then 0 and the max
+            ' If any object is undefined the length stays 0. sectionTimeStep is then 0 and the max
             ' frequency shows "---".
             shortestPipeLengthInFeet = PipeObj(SolverGasTransLoop.FindShortestPipe()).LengthTotalFeet
         End If
@@ -139,7 +139,7 @@ Partial Public Class AS_Pulsation
         'GET COURANT FACTOR LOCALLY
         courantFactor = localAdvancedData.GTS_Advanced_Local.GridCourantFactor
         'GET CURRENT SECTIONS IN SHORTEST PIPE
-        minSectionsForCutoffFreq = localPipeSectioningData.GTS_Sectioning_Local.MinSectionsInShortestPipe
+        currentSections = localPipeSectioningData.GTS_Sectioning_Local.MinSectionsInShortestPipe
         '
         Dim appNameStr As String = ""
         ' App 9 always treats the sonic velocity as available. App 20 needs a nonzero estimate.
@@ -155,19 +155,19 @@ Partial Public Class AS_Pulsation
         End If
         haveDefinedCourantFactor = (courantFactor > 0.0R)
         ' Any positive section count counts as usable sectioning.
-        haveStableSectioning = (minSectionsForCutoffFreq > 0)
-        LBL_Pulsation_CurrentSections.Text = "Current Number of Sections: " & CStr(minSectionsForCutoffFreq)
+        haveStableSectioning = (currentSections > 0)
+        LBL_Pulsation_CurrentSections.Text = "Current Number of Sections: " & CStr(currentSections)
         '
         If (haveEstimatedSonicVelocity = True AndAlso haveDefinedCourantFactor = True AndAlso haveStableSectioning = True) Then
             ' Time step implied by the shortest pipe: its section length (L / N) divided by the
             ' wave speed and scaled by the Courant factor. With L = 1000 ft, N = 10, C = 1 and a =
             ' 1000 ft/s this gives 0.1 s.
-            freqRes = shortestPipeLengthInFeet / (CDbl(minSectionsForCutoffFreq) * courantFactor * estimatedSonicVelocity)
+            sectionTimeStep = shortestPipeLengthInFeet / (CDbl(currentSections) * courantFactor * estimatedSonicVelocity)
 
-            If (freqRes > 0.0R) Then
+            If (sectionTimeStep > 0.0R) Then
                 ' Nyquist limit for that step. A 0.1 s step can resolve at most 1 / (2 * 0.1) = 5
                 ' Hz.
-                maxDetectableFreq = 1.0# / (2.0# * freqRes)
+                maxDetectableFreq = 1.0# / (2.0# * sectionTimeStep)
                 LBL_Pulsation_CurrentMaxFreq.Text = "Max Detectable Frequency: " & CStr(maxDetectableFreq.ToString("F")) & " Hz"
                 allowUseOfPulsationResolutionOption = True
             Else
@@ -185,7 +185,7 @@ Partial Public Class AS_Pulsation
                 LBL_Pulsation_ReqForCutoff.Text = "Required For Cutoff Frequency: " & CStr(localPFAData.MinSectionCount)
 
                 ' Met when the current count is at least the required count. Equal counts pass.
-                If (minSectionsForCutoffFreq >= localPFAData.MinSectionCount) Then
+                If (currentSections >= localPFAData.MinSectionCount) Then
                     satisfiesReqSec = True
                     LBL_Pulsation_ReqForCutoff.ForeColor = Color.DarkGreen
                 Else

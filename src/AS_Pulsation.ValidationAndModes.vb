@@ -461,7 +461,7 @@ Partial Public Class AS_Pulsation
         PNL_Advanced.Top = FRM_ExcitationRPMScenarios.Bottom + 5
     End Sub
 
-    Private Sub OPT_RecipCompressor_CheckedChanged() Handles OPT_RecipCompressor.CheckedChanged, OPT_Other.CheckedChanged
+    Private Sub OPT_ExcitationType_CheckedChanged() Handles OPT_RecipCompressor.CheckedChanged, OPT_Other.CheckedChanged
         ' Only steady-state pulsation depends on the excitation type for the cutoff option.
         If Not OPT_Mode_SSPulsation.Checked Then Return
         'Cut off frequency estimation is turned off if periodic steady state is applied to a user defined compressor.

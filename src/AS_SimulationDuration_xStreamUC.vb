@@ -43,12 +43,12 @@ Public Class AS_SimulationDuration_xStreamUC
         'Get list of Multevent names, add to combo box
         CMB_EventName.BindStart()
 
-        Dim EventCount As Integer
+        Dim EventKey As Integer
         For Each multi As TransientEventMultiCondition In TransientEventMod.TransientEventMultiConditionList.Values
             ' Only the part after the first character is parsed. An EventID with nothing numeric
             ' after its first character makes Convert.ToInt32 throw.
-            EventCount = Convert.ToInt32(multi.EventID.Substring(1))
-            CMB_EventName.RENVEVIAListAdd(multi.Name & " (M)", EventCount)
+            EventKey = Convert.ToInt32(multi.EventID.Substring(1))
+            CMB_EventName.RENVEVIAListAdd(multi.Name & " (M)", EventKey)
         Next
 
         For Each simple As TransientEventSimple In TransientEventMod.TransientEventSimpleList.Values
@@ -56,8 +56,8 @@ Public Class AS_SimulationDuration_xStreamUC
             ' multi-condition events in the same list. For example, an ID whose text after the
             ' first character is "7" is stored as 7 for a multi-condition event and as -7 for a
             ' simple one.
-            EventCount = Convert.ToInt32(simple.EventID.Substring(1)) * -1
-            CMB_EventName.RENVEVIAListAdd(simple.Name & " (S)", EventCount)
+            EventKey = Convert.ToInt32(simple.EventID.Substring(1)) * -1
+            CMB_EventName.RENVEVIAListAdd(simple.Name & " (S)", EventKey)
         Next
         CMB_EventName.BindEnd()
 

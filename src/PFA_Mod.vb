@@ -864,7 +864,7 @@ Module PFA_Mod
         Dim avgPressure As Single
         Dim highValue As Single
         Dim lowValue As Single
-        Dim Amplitude As Single
+        Dim PercentOfLimit As Single
         Dim maxPercentOfLimit As Single
 
         Dim currentPipeSectionMaxViolationInfo As maxAPIViolationForPipeSection
@@ -914,15 +914,15 @@ Module PFA_Mod
                     If PipeSectionTemp(timeStepIndex) > highValue Then highValue = PipeSectionTemp(timeStepIndex)
                     If PipeSectionTemp(timeStepIndex) < lowValue Then lowValue = PipeSectionTemp(timeStepIndex)
                 Next
-                Dim tempDoubleList1 As New List(Of Double)
-                Dim tempDoubleList2 As New List(Of Double)
-                FFTData(PipeSectionTemp, TransientControl.TotalTimeSteps, 1 / TransientControl.TimeStepSeconds, tempDoubleList1, tempDoubleList2, , False, True)
+                Dim FFTFrequencies As New List(Of Double)
+                Dim FFTMagnitudes As New List(Of Double)
+                FFTData(PipeSectionTemp, TransientControl.TotalTimeSteps, 1 / TransientControl.TimeStepSeconds, FFTFrequencies, FFTMagnitudes, , False, True)
 
                 ' Bin 0 was scaled by 4/N for peak-to-peak output, so dividing by 4 leaves the
                 ' magnitude of the sample mean. For example, 1000 samples all at 100 give a bin-0
                 ' sum of 100000, scaled to 400, divided to 100. The result is then used in place
                 ' of a frequency in the checks below.
-                Dim frequency As Single = CSng(tempDoubleList2(0) / 4)
+                Dim frequency As Single = CSng(FFTMagnitudes(0) / 4)
 
                 'if frequency is above 5000 recommend vendor consultation
                 If frequency > 5000 Then
@@ -951,30 +951,30 @@ Module PFA_Mod
                     currentPipeSectionMaxViolationInfo = New maxAPIViolationForPipeSection(PipeIndex, PipeSection)
 
                     'go through fft data list and see if peak value is above the calculated rule 618 value
-                    For i As Integer = 1 To tempDoubleList1.Count - 1
+                    For i As Integer = 1 To FFTFrequencies.Count - 1
                         ' Bin 0, the mean, is never checked. Scanning stops at the first bin at or
                         ' above the cutoff, so a cutoff of zero or below checks nothing for this
                         ' section.
-                        If tempDoubleList1(i) >= ComponentData.PFAParameters.PFACutoffFrequency Then
+                        If FFTFrequencies(i) >= ComponentData.PFAParameters.PFACutoffFrequency Then
                             Exit For
                         End If
 
                         'allowed amplitude calc (for peak to peak data)
-                        AllowedAmplitude = CSng(threshold / Math.Sqrt(tempDoubleList1(i) / Flowrate))
+                        AllowedAmplitude = CSng(threshold / Math.Sqrt(FFTFrequencies(i) / Flowrate))
 
                         ' This is the spectrum value as a percent of its allowed amplitude. For
                         ' example, 3 against an allowance of 2 gives 150, which is a violation.
-                        Amplitude = tempDoubleList2(i) / AllowedAmplitude * 100
+                        PercentOfLimit = FFTMagnitudes(i) / AllowedAmplitude * 100
 
                         'first task: set the max percent of limit value for the pipe
-                        If Amplitude > maxPercentOfLimit Then maxPercentOfLimit = Amplitude
+                        If PercentOfLimit > maxPercentOfLimit Then maxPercentOfLimit = PercentOfLimit
 
                         'second task: determine if a limit violation occurred and update the max violation data if a new max has been found
-                        If Amplitude > 100 Then
+                        If PercentOfLimit > 100 Then
                             currentPipeSectionMaxViolationInfo.violatedAPILimitation = True
                             ' The section record starts at 0 percent, so the first value over 100
                             ' is always stored and later ones replace it only when larger.
-                            If Amplitude > currentPipeSectionMaxViolationInfo.maxPercentOfLimit Then currentPipeSectionMaxViolationInfo.UpdateMaxViolationData(CSng(tempDoubleList1(i)), CSng(tempDoubleList2(i)), AllowedAmplitude, Amplitude)
+                            If PercentOfLimit > currentPipeSectionMaxViolationInfo.maxPercentOfLimit Then currentPipeSectionMaxViolationInfo.UpdateMaxViolationData(CSng(FFTFrequencies(i)), CSng(FFTMagnitudes(i)), AllowedAmplitude, PercentOfLimit)
                         End If
                     Next
 
@@ -1070,8 +1070,8 @@ Module PFA_Mod
         Dim PeakY_Values As New List(Of Single)
         Dim PipeSectionTemp() As Single
         Dim LastPeakX As Integer
-        Dim startTStep As Single = TransientControl.StartTimeSeconds
-        Dim stopTStep As Single = TransientControl.StopTimeSeconds
+        Dim startTimeSeconds As Single = TransientControl.StartTimeSeconds
+        Dim stopTimeSeconds As Single = TransientControl.StopTimeSeconds
 
         TransOutFile.OpenFile(False, -1, False, False)
 
@@ -1081,18 +1081,18 @@ Module PFA_Mod
         'get the pipe section data
         PipeIndex = Workspace_Mod.PipeIndexFromTag(pipeTag)
         TransOutFile.GetRangePipeXStreamValues(transFilePipeEnum.transFilePipePressureStatic, PipeObj(PipeIndex).Number, pipeSection, LastPeakX, PipeSectionTemp,
-                                         startTStep, stopTStep, -1, -1, "psia", False, False, Nothing)
+                                         startTimeSeconds, stopTimeSeconds, -1, -1, "psia", False, False, Nothing)
 
-        Dim PipeSectionOutput As New List(Of Double)
-        Dim FFTFrequencyOutput As New List(Of Double)
+        Dim FFTFrequencies As New List(Of Double)
+        Dim FFTMagnitudes As New List(Of Double)
 
-        FFTData(PipeSectionTemp, TransientControl.TotalTimeSteps, 1 / TransientControl.TimeStepSeconds, PipeSectionOutput, FFTFrequencyOutput)
+        FFTData(PipeSectionTemp, TransientControl.TotalTimeSteps, 1 / TransientControl.TimeStepSeconds, FFTFrequencies, FFTMagnitudes)
 
         ' FFTData fills its fourth argument with frequencies and its fifth with magnitudes, so
-        ' FFTFrequencyOutput(0) is the bin-0 magnitude scaled by 2/N. Halving it gives the
+        ' FFTMagnitudes(0) is the bin-0 magnitude scaled by 2/N. Halving it gives the
         ' magnitude of the sample mean, the same quantity CheckAPI618 gets by dividing its 4/N bin
         ' by 4.
-        aliFreq = FFTFrequencyOutput(0) / 2
+        aliFreq = FFTMagnitudes(0) / 2
 
         'Flowrate calc
         Flowrate = ComponentData.PFAParameters.PFAPumpSpeed / 60

@@ -355,59 +355,59 @@ Namespace AnalysisSetup
         Private Function xStreamAdvancedParamsStatus() As Status
             ' This flag stays True only while every checked value is above its marker. A value of
             ' -1 or less marks that setting as unset.
-            Dim undefined As Boolean = True
+            Dim allDefined As Boolean = True
 
             With GTS_Advanced_Local
 
-                If .MachChoke <= -1 Then undefined = False
-                If .FiniteTank_PSI <= -1 Then undefined = False
-                If .Warn_ExcessivePipeMach_Amount <= -1 Then undefined = False
-                If .Warn_Substantial_MachIncrease_Amount <= -1 Then undefined = False
+                If .MachChoke <= -1 Then allDefined = False
+                If .FiniteTank_PSI <= -1 Then allDefined = False
+                If .Warn_ExcessivePipeMach_Amount <= -1 Then allDefined = False
+                If .Warn_Substantial_MachIncrease_Amount <= -1 Then allDefined = False
                 ' This margin counts as unset only at -Single.MaxValue. Negative margins above
                 ' that still count as set, for example -50 is set but -Single.MaxValue is not.
-                If .Warn_MaxTempLowerMargin_Rankine <= -Single.MaxValue Then undefined = False
-                If .Warn_Condensation_Margin_Amount <= -1 Then undefined = False
+                If .Warn_MaxTempLowerMargin_Rankine <= -Single.MaxValue Then allDefined = False
+                If .Warn_Condensation_Margin_Amount <= -1 Then allDefined = False
 
-                If .GeneralInternalIterationLimit <= -1 Then undefined = False
-                If .BranchMass_Tol <= -1 Then undefined = False
-                If .CompCurve_Tol <= -1 Then undefined = False
-                If .CompCurveEnergy_Tol <= -1 Then undefined = False
-                If .CompFixed_Tol <= -1 Then undefined = False
-                If .CompFixedEnergy_Tol <= -1 Then undefined = False
-                If .ControlValveParam_Tol <= -1 Then undefined = False
-                If .CvFromFlow_Tol <= -1 Then undefined = False
-                If .ExitCdSubsonic_Tol <= -1 Then undefined = False
-                If .ExitCdA_Tol <= -1 Then undefined = False
-                If .ExitCv_Tol <= -1 Then undefined = False
+                If .GeneralInternalIterationLimit <= -1 Then allDefined = False
+                If .BranchMass_Tol <= -1 Then allDefined = False
+                If .CompCurve_Tol <= -1 Then allDefined = False
+                If .CompCurveEnergy_Tol <= -1 Then allDefined = False
+                If .CompFixed_Tol <= -1 Then allDefined = False
+                If .CompFixedEnergy_Tol <= -1 Then allDefined = False
+                If .ControlValveParam_Tol <= -1 Then allDefined = False
+                If .CvFromFlow_Tol <= -1 Then allDefined = False
+                If .ExitCdSubsonic_Tol <= -1 Then allDefined = False
+                If .ExitCdA_Tol <= -1 Then allDefined = False
+                If .ExitCv_Tol <= -1 Then allDefined = False
 
-                If .FiniteTankPStag_Tol <= -1 Then undefined = False
-                If .FiniteTankTStag_Tol <= -1 Then undefined = False
+                If .FiniteTankPStag_Tol <= -1 Then allDefined = False
+                If .FiniteTankTStag_Tol <= -1 Then allDefined = False
 
-                If .InlineCdSubsonic_Tol <= -1 Then undefined = False
-                If .InlineCdA_Tol <= -1 Then undefined = False
-                If .InlineCv_Tol <= -1 Then undefined = False
-                If .InlineKFactor_Tol <= -1 Then undefined = False
-                If .InlineResistCurve_Tol <= -1 Then undefined = False
+                If .InlineCdSubsonic_Tol <= -1 Then allDefined = False
+                If .InlineCdA_Tol <= -1 Then allDefined = False
+                If .InlineCv_Tol <= -1 Then allDefined = False
+                If .InlineKFactor_Tol <= -1 Then allDefined = False
+                If .InlineResistCurve_Tol <= -1 Then allDefined = False
 
-                If .KnownMassFlow_Tol <= -1 Then undefined = False
-                If .KnownSonic_Tol <= -1 Then undefined = False
-                If .SonicAreaKnownMassFlow_Tol <= -1 Then undefined = False
+                If .KnownMassFlow_Tol <= -1 Then allDefined = False
+                If .KnownSonic_Tol <= -1 Then allDefined = False
+                If .SonicAreaKnownMassFlow_Tol <= -1 Then allDefined = False
 
-                If .StagPressInflow_Tol <= -1 Then undefined = False
-                If .StagPressInflowKFactor_Tol <= -1 Then undefined = False
-                If .StagPressOutflow_Tol <= -1 Then undefined = False
-                If .StagPressOutflowKFactor_Tol <= -1 Then undefined = False
-                If .StaticPressInflowKFactor_Tol <= -1 Then undefined = False
-                If .StaticPressOutflowKFactor_Tol <= -1 Then undefined = False
+                If .StagPressInflow_Tol <= -1 Then allDefined = False
+                If .StagPressInflowKFactor_Tol <= -1 Then allDefined = False
+                If .StagPressOutflow_Tol <= -1 Then allDefined = False
+                If .StagPressOutflowKFactor_Tol <= -1 Then allDefined = False
+                If .StaticPressInflowKFactor_Tol <= -1 Then allDefined = False
+                If .StaticPressOutflowKFactor_Tol <= -1 Then allDefined = False
 
-                If .BranchAbsolutePressureBand <= -1 Then undefined = False
-                If .BypassArrowInitialPressure_psia <= -1 Then undefined = False
-                If .BypassArrowInitialVelocity_fps <= -1 Then undefined = False
-                If .BypassArrowInitialTemperature_rankine <= -1 Then undefined = False
+                If .BranchAbsolutePressureBand <= -1 Then allDefined = False
+                If .BypassArrowInitialPressure_psia <= -1 Then allDefined = False
+                If .BypassArrowInitialVelocity_fps <= -1 Then allDefined = False
+                If .BypassArrowInitialTemperature_rankine <= -1 Then allDefined = False
             End With
 
 
-            If undefined Then
+            If allDefined Then
                 ' check if the values are defaults
                 Dim defaultSolverGasTranSettings As New SolverGasTranSettings
                 defaultSolverGasTranSettings.LoadDefaults()

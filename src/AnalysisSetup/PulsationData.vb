@@ -65,9 +65,9 @@ Friend Class PulsationData
     ''' MinDurationSeconds are not copied.
     ''' </summary>
     Friend Overrides Sub CopyMeFrom(PulsationDataIn As DataSection, Optional SubSection As Section = Section.ALL_SECTIONS_IN_GROUP)
-        Dim UsesData As PulsationData = TryCast(PulsationDataIn, PulsationData)
-        If UsesData IsNot Nothing Then
-            With UsesData
+        Dim DataIn As PulsationData = TryCast(PulsationDataIn, PulsationData)
+        If DataIn IsNot Nothing Then
+            With DataIn
                 localPFAParameters.CopyMeFrom(.localPFAParameters)
             End With
         End If
@@ -79,9 +79,9 @@ Friend Class PulsationData
     ''' matter for the current mode are compared.
     ''' </summary>
     Friend Overrides Function IsEquivalentTo(PulsationDataIn As DataSection, Optional SubSection As Section = Section.ALL_SECTIONS_IN_GROUP) As Boolean
-        Dim UsesData As PulsationData = TryCast(PulsationDataIn, PulsationData)
-        If UsesData IsNot Nothing Then
-            With UsesData.localPFAParameters
+        Dim DataIn As PulsationData = TryCast(PulsationDataIn, PulsationData)
+        If DataIn IsNot Nothing Then
+            With DataIn.localPFAParameters
                 If SubSection = Section.PFA_PulseSetup Or SubSection = Section.ALL_SECTIONS_IN_GROUP Then
                     ' Modes are compared first. The Select below goes by this object's mode, which
                     ' is valid only because both modes are equal at this point.
@@ -152,9 +152,9 @@ Friend Class PulsationData
     ''' </summary>
     Friend Overrides Function GetMyDifferencesListRelativeTo(PulsationDataIn As DataSection, Optional SubSection As Section = Section.ALL_SECTIONS_IN_GROUP) As Text.StringBuilder
         Dim DifferencesList As New Text.StringBuilder
-        Dim UsesData As PulsationData = TryCast(PulsationDataIn, PulsationData)
-        If UsesData IsNot Nothing Then
-            With UsesData
+        Dim DataIn As PulsationData = TryCast(PulsationDataIn, PulsationData)
+        If DataIn IsNot Nothing Then
+            With DataIn
                 If SubSection = Section.PFA_PulseSetup Or SubSection = Section.ALL_SECTIONS_IN_GROUP Then
 
                     If localPFAParameters.PulsationFrequencyAnalysisMode <> .localPFAParameters.PulsationFrequencyAnalysisMode Then
