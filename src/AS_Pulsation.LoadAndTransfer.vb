@@ -105,7 +105,7 @@ Partial Public Class AS_Pulsation
                 .RENVEVIAListAdd("Relative Only", ComponentData.PFAParamsStruct.ToleranceType.RelativeOnly)
                 .BindEnd()
             End With
-            Units_Mod.LoadUnitsInCombo(CMB_ToleranceAvgPressure_Absolute_Units, 11)
+            Units_Mod.LoadUnitsInCombo(CMB_ToleranceAvgPressure_Absolute_Units, UnitID.Pressure)
 
             LBL_Pulsation_NoFlowJct.Text = "Pulse can only be applied at Positive Displacement Compressors with a fixed mass flow rate or Assigned Flow junctions with a fixed mass flow rate."
 
@@ -116,8 +116,7 @@ Partial Public Class AS_Pulsation
             ' The 0.1 psia default is converted into the unit the combo shows after loading, and
             ' it only fills an empty textbox.
             If TXT_ToleranceAvgPressure_Absolute.Text = "" Then
-                Dim tmp = Units_Mod.ConvertPressure(0.1, "psia", CMB_ToleranceAvgPressure_Absolute_Units.Text, -1)
-                TXT_ToleranceAvgPressure_Absolute.Text = tmp.ToString
+                TXT_ToleranceAvgPressure_Absolute.Text = Units_Mod.ConvertPressure(0.1, "psia", CMB_ToleranceAvgPressure_Absolute_Units.Text, -1).ToString
             End If
             ' Defaults are written before the mode switch. The steady-state branch replaces each
             ' one only with a stored value above zero, so a zero or negative stored value shows

@@ -168,7 +168,7 @@ Partial Public Class AS_Pulsation
                 ' Nyquist limit for that step. A 0.1 s step can resolve at most 1 / (2 * 0.1) = 5
                 ' Hz.
                 maxDetectableFreq = 1.0# / (2.0# * sectionTimeStep)
-                LBL_Pulsation_CurrentMaxFreq.Text = "Max Detectable Frequency: " & CStr(maxDetectableFreq.ToString("F")) & " Hz"
+                LBL_Pulsation_CurrentMaxFreq.Text = "Max Detectable Frequency: " & maxDetectableFreq.ToString("F") & " Hz"
                 allowUseOfPulsationResolutionOption = True
             Else
                 LBL_Pulsation_CurrentMaxFreq.Text = "Max Detectable Frequency: ---"
@@ -214,7 +214,7 @@ Partial Public Class AS_Pulsation
         useTimeUnits = localTransientData.bjr.TimeUnits
 
         'CHANGED - 2021-09-03
-        If (localTransientData.Status(AnalysisSetup.Section.SimulationDuration) = 0 OrElse localTransientData.Status(AnalysisSetup.Section.SimulationDuration) = AnalysisSetup.Status.OptionalDefault) Then
+        If (localTransientData.Status(AnalysisSetup.Section.SimulationDuration) = AnalysisSetup.Status.Defined OrElse localTransientData.Status(AnalysisSetup.Section.SimulationDuration) = AnalysisSetup.Status.OptionalDefault) Then
             ' Converted to seconds. A start of 0 and stop of 2 with a factor of 60 gives 120 s.
             currentDuration = ((stopTime - startTime) * Convert_To_seconds(useTimeUnits))
         Else
@@ -364,10 +364,10 @@ Partial Public Class AS_Pulsation
                     Select Case .JctType
                         ' Only known-flow (3) and pump (17) junctions supply a base flow. For
                         ' other types the units stay empty, so the labels below are not updated.
-                        Case 3 ' Known flow junction
+                        Case JunctionType.Flow ' Known flow junction
                             ff_flow = .JFlowKnown.Flow
                             ff_flowUnits = .JFlowKnown.FlowUnits
-                        Case 17 ' Pump junction
+                        Case JunctionType.Pump ' Pump junction
                             ff_flow = .JPump.DesignFlowHead
                             ff_flowUnits = .JPump.DesignFlowHeadUnits
                     End Select
@@ -412,21 +412,21 @@ Partial Public Class AS_Pulsation
             Dim pfaPulseLocationIndex As Integer = JctIndexFromTag(localPFAData.localPFAParameters.PFAPulseLocationTag)
             If (pfaPulseLocationIndex > 0) Then
                 With JctObj(pfaPulseLocationIndex)
-                    If (.JctType <> 3 AndAlso .JctType <> 17) Then
+                    If (.JctType <> JunctionType.Flow AndAlso .JctType <> JunctionType.Pump) Then
                         localPFAData.localPFAParameters.PFAPulseLocationTag = 0
                         Return
                     End If
                     ' With the check above, this means a pump junction qualifies only when
                     ' IsFixedFlowPump is True.
-                    If (.JctType <> 3 And (.JctType <> 17 OrElse .JPump.IsFixedFlowPump = False)) Then
+                    If (.JctType <> JunctionType.Flow And (.JctType <> JunctionType.Pump OrElse .JPump.IsFixedFlowPump = False)) Then
                         localPFAData.localPFAParameters.PFAPulseLocationTag = 0
                         Return
                     End If
-                    If (.JctType = 3 AndAlso .JFlowKnown.FlowType <> 1) Then
+                    If (.JctType = JunctionType.Flow AndAlso .JFlowKnown.FlowType <> 1) Then
                         localPFAData.localPFAParameters.PFAPulseLocationTag = 0
                         Return
                     End If
-                    If (.JctType = 17 AndAlso .JPump.FlowType <> 1) Then
+                    If (.JctType = JunctionType.Pump AndAlso .JPump.FlowType <> 1) Then
                         localPFAData.localPFAParameters.PFAPulseLocationTag = 0
                         Return
                     End If

@@ -536,8 +536,7 @@ Module PFA_Mod
 
             'write out data
             For k As Integer = 0 To FrequencyList.Count - 1
-                Dim pt As Double = FrequencyList(k)
-                AddRowToForceVsFrequencyTable(ForceSetName, chartXPoint, pt, MagnitudeList(k))
+                AddRowToForceVsFrequencyTable(ForceSetName, chartXPoint, FrequencyList(k), MagnitudeList(k))
                 ' Keeps counting across force sets so the ForceSetName/PointIndex key never
                 ' repeats within a set.
                 chartXPoint += 1

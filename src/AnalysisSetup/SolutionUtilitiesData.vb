@@ -21,26 +21,24 @@ Namespace AnalysisSetup
             Dim dataIn As SolutionUtilitiesData = TryCast(DataSection, SolutionUtilitiesData)
             If dataIn IsNot Nothing Then
                 With dataIn
-                    ' For an enum, Nothing is its zero value. This branch therefore runs when
-                    ' SubSection has underlying value 0, or when it is ParametricStudy.
-                    If SubSection = Nothing OrElse SubSection = Section.ParametricStudy Then
+                    If SubSection = Section.ALL_SECTIONS_IN_GROUP OrElse SubSection = Section.ParametricStudy Then
                         ParametricStudyManager.CopyMeFrom(.ParametricStudyManager)
                     End If
 
-                    If SubSection = Nothing OrElse SubSection = Section.ThermalLink Then
+                    If SubSection = Section.ALL_SECTIONS_IN_GROUP OrElse SubSection = Section.ThermalLink Then
                     End If
                 End With
             End If
         End Sub
 
         Friend Overrides Sub TransferDataToExternalObjects(Optional ByVal SubSection As Section = Section.ALL_SECTIONS_IN_GROUP)
-            If SubSection = Nothing OrElse SubSection = Section.ParametricStudy Then
+            If SubSection = Section.ALL_SECTIONS_IN_GROUP OrElse SubSection = Section.ParametricStudy Then
                 ' This copies values into the existing global manager instead of replacing it, so
                 ' other holders of that object see the update.
                 ComponentData.SolutionUtilitiesData.ParametricStudyManager.CopyMeFrom(ParametricStudyManager)
             End If
 
-            If SubSection = Nothing OrElse SubSection = Section.ThermalLink Then
+            If SubSection = Section.ALL_SECTIONS_IN_GROUP OrElse SubSection = Section.ThermalLink Then
             End If
         End Sub
 
@@ -48,11 +46,11 @@ Namespace AnalysisSetup
             Dim dataIn As SolutionUtilitiesData = TryCast(DataSection, SolutionUtilitiesData)
             If dataIn IsNot Nothing Then
                 With dataIn
-                    If SubSection = Nothing OrElse SubSection = Section.ParametricStudy Then
+                    If SubSection = Section.ALL_SECTIONS_IN_GROUP OrElse SubSection = Section.ParametricStudy Then
                         If ParametricStudyManager.IsEquivalentTo(.ParametricStudyManager) = False Then Return False
                     End If
 
-                    If SubSection = Nothing OrElse SubSection = Section.ThermalLink Then
+                    If SubSection = Section.ALL_SECTIONS_IN_GROUP OrElse SubSection = Section.ThermalLink Then
                     End If
                 End With
             Else
@@ -66,11 +64,11 @@ Namespace AnalysisSetup
             Dim dataIn As SolutionUtilitiesData = TryCast(DataSection, SolutionUtilitiesData)
             If dataIn IsNot Nothing Then
                 With dataIn
-                    If SubSection = Nothing OrElse SubSection = Section.ParametricStudy Then
+                    If SubSection = Section.ALL_SECTIONS_IN_GROUP OrElse SubSection = Section.ParametricStudy Then
                         differences.Append(ParametricStudyManager.GetMyDifferencesListRelativeTo(.ParametricStudyManager))
                     End If
 
-                    If SubSection = Nothing OrElse SubSection = Section.ThermalLink Then
+                    If SubSection = Section.ALL_SECTIONS_IN_GROUP OrElse SubSection = Section.ThermalLink Then
                     End If
                 End With
             End If
