@@ -61,8 +61,8 @@ Partial Public Class AS_Pulsation
 
             With CMB_PulseLocation
                 .BindStart()
-                For Each JctTag As String In ListOfJctsWithPulsationInfo.Keys
-                    .RENVEVIAListAdd(ListOfJctsWithPulsationInfo.Item(JctTag), JctTag)
+                For Each JctIndex As String In ListOfJctsWithPulsationInfo.Keys
+                    .RENVEVIAListAdd(ListOfJctsWithPulsationInfo.Item(JctIndex), JctIndex)
                 Next
                 .BindEnd()
             End With
@@ -105,7 +105,7 @@ Partial Public Class AS_Pulsation
                 .RENVEVIAListAdd("Relative Only", ComponentData.PFAParamsStruct.ToleranceType.RelativeOnly)
                 .BindEnd()
             End With
-            Units_Mod.LoadUnitsInCombo(CMB_ToleranceAvgPressure_Absolute_Units, 11)
+            Units_Mod.LoadUnitsInCombo(CMB_ToleranceAvgPressure_Absolute_Units, UnitID.Pressure)
 
             LBL_Pulsation_NoFlowJct.Text = "Pulse can only be applied at Positive Displacement Compressors with a fixed mass flow rate or Assigned Flow junctions with a fixed mass flow rate."
 
@@ -116,8 +116,7 @@ Partial Public Class AS_Pulsation
             ' The 0.1 psia default is converted into the unit the combo shows after loading, and
             ' it only fills an empty textbox.
             If TXT_ToleranceAvgPressure_Absolute.Text = "" Then
-                Dim tmp = Units_Mod.ConvertPressure(0.1, "psia", CMB_ToleranceAvgPressure_Absolute_Units.Text, -1)
-                TXT_ToleranceAvgPressure_Absolute.Text = tmp.ToString
+                TXT_ToleranceAvgPressure_Absolute.Text = Units_Mod.ConvertPressure(0.1, "psia", CMB_ToleranceAvgPressure_Absolute_Units.Text, -1).ToString
             End If
             ' Defaults are written before the mode switch. The steady-state branch replaces each
             ' one only with a stored value above zero, so a zero or negative stored value shows
@@ -333,7 +332,7 @@ Partial Public Class AS_Pulsation
 
     Friend Sub TransferData()
 
-        Dim tempInteger As Integer
+        Dim PulseJctIndex As Integer
 
         With localPFAData.localPFAParameters
 
@@ -351,11 +350,11 @@ Partial Public Class AS_Pulsation
 
 
                     If Not String.IsNullOrEmpty(CMB_PulseLocation.Text) Then
-                        tempInteger = CMB_PulseLocation.RENVEVIAListSelectedValue()
+                        PulseJctIndex = CMB_PulseLocation.RENVEVIAListSelectedValue()
                         ' The combo value is an index into JctObj, and what gets stored is that
                         ' junction's Number, not the combo value. A blank selection stores 0,
                         ' which LoadData treats as having no pulse location.
-                        .PFAPulseLocationTag = JctObj(tempInteger).Number
+                        .PFAPulseLocationTag = JctObj(PulseJctIndex).Number
                     Else
                         .PFAPulseLocationTag = 0
                     End If
