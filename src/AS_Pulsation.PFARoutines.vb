@@ -209,9 +209,9 @@ Partial Public Class AS_Pulsation
         '====================================================================================
         '
         'GET START AND STOP TIME FROM TRANSIENT SCREEN
-        startTime = localTransientData.bjr.StartTime
-        stopTime = localTransientData.bjr.StopTime
-        useTimeUnits = localTransientData.bjr.TimeUnits
+        startTime = localTransientData.TimeSettings_Local.StartTime
+        stopTime = localTransientData.TimeSettings_Local.StopTime
+        useTimeUnits = localTransientData.TimeSettings_Local.TimeUnits
 
         'CHANGED - 2021-09-03
         If (localTransientData.Status(AnalysisSetup.Section.SimulationDuration) = AnalysisSetup.Status.Defined OrElse localTransientData.Status(AnalysisSetup.Section.SimulationDuration) = AnalysisSetup.Status.OptionalDefault) Then
@@ -321,8 +321,8 @@ Partial Public Class AS_Pulsation
         ' Only a Defined duration is read here. Any other status gives -1 and -2 s, a duration of
         ' -1 s. That counts as too short, so a stop time is written.
         If (localTransientData.Status(AnalysisSetup.Section.SimulationDuration) = AnalysisSetup.Status.Defined) Then
-            startTime = (localTransientData.bjr.StartTime * Convert_To_seconds(localTransientData.bjr.TimeUnits))
-            stopTime = (localTransientData.bjr.StopTime * Convert_To_seconds(localTransientData.bjr.TimeUnits))
+            startTime = (localTransientData.TimeSettings_Local.StartTime * Convert_To_seconds(localTransientData.TimeSettings_Local.TimeUnits))
+            stopTime = (localTransientData.TimeSettings_Local.StopTime * Convert_To_seconds(localTransientData.TimeSettings_Local.TimeUnits))
         Else
             startTime = -1.0F
             stopTime = -2.0F
@@ -332,10 +332,10 @@ Partial Public Class AS_Pulsation
         If (duration < localPFAData.MinDurationSeconds) Then
             'Give one additional significant figure for rounding
             Dim adjStopTime As Single = CSng(Math.Ceiling((startTime + localPFAData.MinDurationSeconds) * 100.0F) / 100.0#)
-            Dim uAdj As Single = adjStopTime * Convert_From_seconds(localTransientData.bjr.TimeUnits)
+            Dim uAdj As Single = adjStopTime * Convert_From_seconds(localTransientData.TimeSettings_Local.TimeUnits)
             ' The stop time is stored back in the transient screen's own units, rounded to two
             ' decimals.
-            localTransientData.bjr.StopTime = CSng(Math.Round(uAdj, 2, MidpointRounding.AwayFromZero))
+            localTransientData.TimeSettings_Local.StopTime = CSng(Math.Round(uAdj, 2, MidpointRounding.AwayFromZero))
         End If
 
 
@@ -467,7 +467,7 @@ Partial Public Class AS_Pulsation
                 'Place the pulse if enabled - as if it were transient data
                 Try
                     Dim wasAppliedAlready As Boolean
-                    PFA_Mod.ApplyPulse(localPFAData.localPFAParameters, localTransientData.bjr.TimeStep, wasAppliedAlready)
+                    PFA_Mod.ApplyPulse(localPFAData.localPFAParameters, localTransientData.TimeSettings_Local.TimeStep, wasAppliedAlready)
                     If (wasAppliedAlready = True) Then
                         ShowMessage("The PFA Module has placed the forcing function onto the junction you selected (" & JctObj(pulseLocationJctIndex).NumberAndName(True, 1, False) & ") as transient data.", MessageBoxButtons.OK, MessageBoxIcon.Information, Me)
                     End If

@@ -16,12 +16,12 @@ Namespace AnalysisSetup
             Friend EventOrDesignAlertName As String
         End Structure
 
-        Friend bjr As TimeSettings
+        Friend TimeSettings_Local As TimeSettings
         Friend SimulationMode As SolverGasTranSettings.SimulationModeEnum
 
         Sub New()
             SyncInternalData()
-            bjr.TimeStep = GasTranSettings.GasTranBaseTimeStep
+            TimeSettings_Local.TimeStep = GasTranSettings.GasTranBaseTimeStep
             SimulationMode = If(FORMMDI.AnalysisType = analysisTypeEnum.analysisTypeSteady, SolverGasTranSettings.SimulationModeEnum.ArrowSteady, SolverGasTranSettings.SimulationModeEnum.MOCTransient)
         End Sub
 
@@ -30,35 +30,35 @@ Namespace AnalysisSetup
         ''' </summary>
         Friend Sub SyncInternalData()
             With TransientControl
-                bjr.StartTime = .StartTime
-                bjr.StopTime = .StopTime
-                bjr.TimeUnits = .TimeUnits
-                bjr.SimulationEndType = .SimulationEndType
-                bjr.EventOrDesignAlertID = .EventOrDesignAlertID
-                bjr.EventOrDesignAlertName = .EventOrDesignAlertName
+                TimeSettings_Local.StartTime = .StartTime
+                TimeSettings_Local.StopTime = .StopTime
+                TimeSettings_Local.TimeUnits = .TimeUnits
+                TimeSettings_Local.SimulationEndType = .SimulationEndType
+                TimeSettings_Local.EventOrDesignAlertID = .EventOrDesignAlertID
+                TimeSettings_Local.EventOrDesignAlertName = .EventOrDesignAlertName
             End With
         End Sub
 
         Friend Overrides Sub CopyMeFrom(ByVal DataIn As DataSection, Optional ByVal SubSection As Section = Section.ALL_SECTIONS_IN_GROUP)
             Dim Other As TransientData = TryCast(DataIn, TransientData)
             If Other Is Nothing Then Return
-            bjr = Other.bjr
+            TimeSettings_Local = Other.TimeSettings_Local
             SimulationMode = Other.SimulationMode
         End Sub
 
         Friend Overrides Function IsEquivalentTo(ByVal DataIn As DataSection, Optional ByVal SubSection As Section = Section.ALL_SECTIONS_IN_GROUP) As Boolean
             Dim Other As TransientData = TryCast(DataIn, TransientData)
-            Return Other IsNot Nothing AndAlso bjr.Equals(Other.bjr) AndAlso SimulationMode = Other.SimulationMode
+            Return Other IsNot Nothing AndAlso TimeSettings_Local.Equals(Other.TimeSettings_Local) AndAlso SimulationMode = Other.SimulationMode
         End Function
 
         Friend Overrides Function GetMyDifferencesListRelativeTo(ByVal DataIn As DataSection, Optional ByVal SubSection As Section = Section.ALL_SECTIONS_IN_GROUP) As Text.StringBuilder
             Dim Differences As New Text.StringBuilder
             Dim Other As TransientData = TryCast(DataIn, TransientData)
             If Other IsNot Nothing Then
-                With Other.bjr
-                    If bjr.StartTime <> .StartTime OrElse bjr.TimeUnits <> .TimeUnits Then Differences.AppendLine(GetDifferenceStringForInput("Start Time", .StartTime & " " & .TimeUnits, bjr.StartTime & " " & bjr.TimeUnits))
-                    If bjr.StopTime <> .StopTime OrElse bjr.TimeUnits <> .TimeUnits Then Differences.AppendLine(GetDifferenceStringForInput("Stop Time", .StopTime & " " & .TimeUnits, bjr.StopTime & " " & bjr.TimeUnits))
-                    If bjr.SimulationEndType <> .SimulationEndType OrElse bjr.EventOrDesignAlertID <> .EventOrDesignAlertID Then Differences.AppendLine(GetDifferenceStringForInput("Simulation Ends On", EndText(Other.bjr), EndText(bjr)))
+                With Other.TimeSettings_Local
+                    If TimeSettings_Local.StartTime <> .StartTime OrElse TimeSettings_Local.TimeUnits <> .TimeUnits Then Differences.AppendLine(GetDifferenceStringForInput("Start Time", .StartTime & " " & .TimeUnits, TimeSettings_Local.StartTime & " " & TimeSettings_Local.TimeUnits))
+                    If TimeSettings_Local.StopTime <> .StopTime OrElse TimeSettings_Local.TimeUnits <> .TimeUnits Then Differences.AppendLine(GetDifferenceStringForInput("Stop Time", .StopTime & " " & .TimeUnits, TimeSettings_Local.StopTime & " " & TimeSettings_Local.TimeUnits))
+                    If TimeSettings_Local.SimulationEndType <> .SimulationEndType OrElse TimeSettings_Local.EventOrDesignAlertID <> .EventOrDesignAlertID Then Differences.AppendLine(GetDifferenceStringForInput("Simulation Ends On", EndText(Other.TimeSettings_Local), EndText(TimeSettings_Local)))
                 End With
                 If SimulationMode <> Other.SimulationMode Then Differences.AppendLine(GetDifferenceStringForInput("Simulation Mode", Other.SimulationMode.ToString, SimulationMode.ToString))
             End If
@@ -78,12 +78,12 @@ Namespace AnalysisSetup
 
         Friend Overrides Sub TransferDataToExternalObjects(Optional ByVal SubSection As Section = Section.ALL_SECTIONS_IN_GROUP)
             With TransientControl
-                .StartTime = bjr.StartTime
-                .StopTime = bjr.StopTime
-                .TimeUnits = bjr.TimeUnits
-                .SimulationEndType = bjr.SimulationEndType
-                .EventOrDesignAlertID = bjr.EventOrDesignAlertID
-                .EventOrDesignAlertName = bjr.EventOrDesignAlertName
+                .StartTime = TimeSettings_Local.StartTime
+                .StopTime = TimeSettings_Local.StopTime
+                .TimeUnits = TimeSettings_Local.TimeUnits
+                .SimulationEndType = TimeSettings_Local.SimulationEndType
+                .EventOrDesignAlertID = TimeSettings_Local.EventOrDesignAlertID
+                .EventOrDesignAlertName = TimeSettings_Local.EventOrDesignAlertName
             End With
             FORMMDI.AnalysisType = If(SimulationMode = SolverGasTranSettings.SimulationModeEnum.ArrowSteady, analysisTypeEnum.analysisTypeSteady, analysisTypeEnum.analysisTypeTransientWH)
         End Sub
@@ -93,9 +93,9 @@ Namespace AnalysisSetup
         ''' alert needs one chosen.
         ''' </summary>
         Friend Overrides Function Status(Optional ByVal SubSection As Section = Section.ALL_SECTIONS_IN_GROUP) As Status
-            If bjr.SimulationEndType = simEndTypeEnum.simEndOnTime Then
-                If bjr.StopTime > bjr.StartTime Then Return AnalysisSetup.Status.Defined
-            ElseIf Not String.IsNullOrEmpty(bjr.EventOrDesignAlertName) Then
+            If TimeSettings_Local.SimulationEndType = simEndTypeEnum.simEndOnTime Then
+                If TimeSettings_Local.StopTime > TimeSettings_Local.StartTime Then Return AnalysisSetup.Status.Defined
+            ElseIf Not String.IsNullOrEmpty(TimeSettings_Local.EventOrDesignAlertName) Then
                 Return AnalysisSetup.Status.Defined
             End If
             Return AnalysisSetup.Status.Undefined
