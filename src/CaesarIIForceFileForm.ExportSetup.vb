@@ -146,13 +146,13 @@ Partial Friend Class CaesarIIForceFileForm
             CancelForm.ShowGenericMessage(RENVEVIAAppName, "Processing Force Data for exporting. Please wait...", True)
 
             'First: Number of force sets to export:
-            Dim NumForceSetsStrRemainder As String = (GRD_ForcePairData.Rows - 1.ToString)
+            Dim NumForceSetsStr As String = (GRD_ForcePairData.Rows - 1.ToString)
 
             With GRD_ForcePairData
                 For i = 1 To .Rows - 1
                     If .Cell(CellPropertySettings.flexcpChecked, i, grdForceSetColEnum.grdForceSetWrite) = CellCheckedSettings.flexChecked Then
                         'Update the Cancel form to show that we are processing our data for exporting
-                        UpperText = "Processing Force Data " & i.ToString & " of " & NumForceSetsStrRemainder &
+                        UpperText = "Processing Force Data " & i.ToString & " of " & NumForceSetsStr &
                             " for exporting. Please wait..."
                         CancelForm.SetLabel(UpperText)
                         ' Lets the cancel form repaint and register its Cancel button. Cancel is
@@ -171,26 +171,26 @@ Partial Friend Class CaesarIIForceFileForm
 
                         ' RowData holds the force set ID, not the grid row index. It is used both
                         ' to read the output file and to look up the set name.
-                        Dim CurrentForceSetVectorIndex As Integer = .RowData(i)
+                        Dim CurrentForceSetID As Integer = .RowData(i)
                         Dim TmpForceList As New List(Of Single)
 
                         With TransOutFile
                             'Get our list of time and force values and units from T.O. file
-                            .GetRangeForceValuesInList(CHK_Momentum.CheckState, CHK_Friction.CheckState, CurrentForceSetVectorIndex, TmpForceList, StartTimeSeconds, StopTimeSeconds, False, Nothing)
+                            .GetRangeForceValuesInList(CHK_Momentum.CheckState, CHK_Friction.CheckState, CurrentForceSetID, TmpForceList, StartTimeSeconds, StopTimeSeconds, False, Nothing)
                         End With
 
                         'Now create a new force set and update it with our values
                         LocalForceExportObj.CreateNewForceSetWriteObject()
                         'Store the force data vector list in the write object
-                        Dim LocalSetID As Integer = LocalForceExportObj.ForceSets.Count - 1
+                        Dim LocalSetIndex As Integer = LocalForceExportObj.ForceSets.Count - 1
                         ' ToList stores a separate list, so the write object does not share
                         ' TmpForceList.
-                        LocalForceExportObj.ForceSets(LocalSetID).ForceDataList = TmpForceList.ToList
-                        LocalForceExportObj.ForceSets(LocalSetID).ForceSetID = CurrentForceSetVectorIndex
+                        LocalForceExportObj.ForceSets(LocalSetIndex).ForceDataList = TmpForceList.ToList
+                        LocalForceExportObj.ForceSets(LocalSetIndex).ForceSetID = CurrentForceSetID
 
                         'Also get the force set name
-                        Dim ForceDataSetIndex As Integer = ForceSetManager.GetForceSetIndexFromID(CurrentForceSetVectorIndex)
-                        LocalForceExportObj.ForceSets(LocalSetID).ForceSetName = ForceSetManager(ForceDataSetIndex).ForceSetName
+                        Dim ForceDataSetIndex As Integer = ForceSetManager.GetForceSetIndexFromID(CurrentForceSetID)
+                        LocalForceExportObj.ForceSets(LocalSetIndex).ForceSetName = ForceSetManager(ForceDataSetIndex).ForceSetName
 
 
                         'Determine what kind of force set type this pair is and record it for the exporter:
@@ -201,11 +201,11 @@ Partial Friend Class CaesarIIForceFileForm
                                 Select Case .TextMatrix(i, grdForceSetColEnum.grdForceSetColForceSetType)
                                     Case "Point"
                                         'Pair of points only. ie Point Force
-                                        LocalForceExportObj.ForceSets(LocalSetID).ForceTypeCode = "PNT"
+                                        LocalForceExportObj.ForceSets(LocalSetIndex).ForceTypeCode = "PNT"
                                     Case "Difference", "Difference Exit",
                                          "Difference (3+ Pipes)", "Difference Exit (3+ Pipes)"
                                         'From & to point pairs
-                                        LocalForceExportObj.ForceSets(LocalSetID).ForceTypeCode = "DIFF"
+                                        LocalForceExportObj.ForceSets(LocalSetIndex).ForceTypeCode = "DIFF"
                                 End Select
 
                             ' These formats always get DIFF, whatever type is shown in the grid.
@@ -213,7 +213,7 @@ Partial Friend Class CaesarIIForceFileForm
                                  forceExportFileTypeEnum.forceExportFileTypeTRIFLEX,
                                  forceExportFileTypeEnum.forceExportFileTypeROHR2
                                 'From & to point pairs
-                                LocalForceExportObj.ForceSets(LocalSetID).ForceTypeCode = "DIFF"
+                                LocalForceExportObj.ForceSets(LocalSetIndex).ForceTypeCode = "DIFF"
 
                         End Select
                         'UVCX UVCY UVCZ: Unit direction vector (x,y,z) of force at force set
@@ -226,29 +226,29 @@ Partial Friend Class CaesarIIForceFileForm
                             Local_UVY_Dbl = CDbl(.TextMatrix(i, grdForceSetColEnum.grdForceSetColUnitVectorYCoord))
                             Local_UVZ_Dbl = CDbl(.TextMatrix(i, grdForceSetColEnum.grdForceSetColUnitVectorZCoord))
 
-                            Dim LocalSum As Double = 0.0
+                            Dim Magnitude As Double = 0.0
 
                             Select Case LocalForceExportObj.FileType
                                 Case forceExportFileTypeEnum.forceExportFileTypeAutoPIPE
 
-                                    LocalSum = CommonNumbers.Sqrt(Math.Pow(Local_UVX_Dbl, 2) + Math.Pow(Local_UVY_Dbl, 2) + Math.Pow(Local_UVZ_Dbl, 2))
+                                    Magnitude = CommonNumbers.Sqrt(Math.Pow(Local_UVX_Dbl, 2) + Math.Pow(Local_UVY_Dbl, 2) + Math.Pow(Local_UVZ_Dbl, 2))
 
 
                                     ' AutoPIPE vectors are rescaled only when the magnitude is
                                     ' outside 0.99 to 1.01. For example, (3, 4, 0) has magnitude 5
                                     ' and becomes (0.6, 0.8, 0). A zero vector, or one already
                                     ' within tolerance, is kept as read and not rounded.
-                                    If (LocalSum <> 0.0) AndAlso (LocalSum < 0.99 OrElse LocalSum > 1.01) Then
+                                    If (Magnitude <> 0.0) AndAlso (Magnitude < 0.99 OrElse Magnitude > 1.01) Then
                                         ' Divides each component by the magnitude, then rounds to
                                         ' 3 decimals away from zero, so the result may miss unit
                                         ' length slightly.
-                                        Local_UVX_Dbl = Convert.ToDouble(Decimal.Round(CDec(Local_UVX_Dbl / LocalSum), 3, MidpointRounding.AwayFromZero))
-                                        Local_UVY_Dbl = Convert.ToDouble(Decimal.Round(CDec(Local_UVY_Dbl / LocalSum), 3, MidpointRounding.AwayFromZero))
-                                        Local_UVZ_Dbl = Convert.ToDouble(Decimal.Round(CDec(Local_UVZ_Dbl / LocalSum), 3, MidpointRounding.AwayFromZero))
+                                        Local_UVX_Dbl = Convert.ToDouble(Decimal.Round(CDec(Local_UVX_Dbl / Magnitude), 3, MidpointRounding.AwayFromZero))
+                                        Local_UVY_Dbl = Convert.ToDouble(Decimal.Round(CDec(Local_UVY_Dbl / Magnitude), 3, MidpointRounding.AwayFromZero))
+                                        Local_UVZ_Dbl = Convert.ToDouble(Decimal.Round(CDec(Local_UVZ_Dbl / Magnitude), 3, MidpointRounding.AwayFromZero))
                                     End If
 
                                 ' These formats round each component to 3 decimals but never
-                                ' rescale, so LocalSum stays 0 and UnitVectorMagnitude is written
+                                ' rescale, so Magnitude stays 0 and UnitVectorMagnitude is written
                                 ' as 0.
                                 Case forceExportFileTypeEnum.forceExportFileTypeCAESARII,
                                      forceExportFileTypeEnum.forceExportFileTypeTRIFLEX,
@@ -260,13 +260,13 @@ Partial Friend Class CaesarIIForceFileForm
                             End Select
 
 
-                            LocalForceExportObj.ForceSets(LocalSetID).UnitVectorX = Local_UVX_Dbl
-                            LocalForceExportObj.ForceSets(LocalSetID).UnitVectorY = Local_UVY_Dbl
-                            LocalForceExportObj.ForceSets(LocalSetID).UnitVectorZ = Local_UVZ_Dbl
-                            LocalForceExportObj.ForceSets(LocalSetID).UnitVectorMagnitude = LocalSum
+                            LocalForceExportObj.ForceSets(LocalSetIndex).UnitVectorX = Local_UVX_Dbl
+                            LocalForceExportObj.ForceSets(LocalSetIndex).UnitVectorY = Local_UVY_Dbl
+                            LocalForceExportObj.ForceSets(LocalSetIndex).UnitVectorZ = Local_UVZ_Dbl
+                            LocalForceExportObj.ForceSets(LocalSetIndex).UnitVectorMagnitude = Magnitude
                             ' Components are written with a decimal point whatever the culture, as
                             ' a decimal comma could not be told from the separators.
-                            LocalForceExportObj.ForceSets(LocalSetID).UnitVectorString = "(" & Local_UVX_Dbl.ToString(Globalization.CultureInfo.InvariantCulture) & ", " &
+                            LocalForceExportObj.ForceSets(LocalSetIndex).UnitVectorString = "(" & Local_UVX_Dbl.ToString(Globalization.CultureInfo.InvariantCulture) & ", " &
                                                                                          Local_UVY_Dbl.ToString(Globalization.CultureInfo.InvariantCulture) & ", " &
                                                                                          Local_UVZ_Dbl.ToString(Globalization.CultureInfo.InvariantCulture) & ")"
                         End If

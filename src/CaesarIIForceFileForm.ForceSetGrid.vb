@@ -27,12 +27,12 @@ Partial Friend Class CaesarIIForceFileForm
         On Error Resume Next
 
         Dim iRow As Integer
-        Dim NCRC As Integer 'Number of Force Pairs
+        Dim NumForceSets As Integer 'Number of Force Pairs
         Dim jcount As Short
 
         'preliminary definitions
 
-        NCRC = ForceSetManager.NumberofForceSets
+        NumForceSets = ForceSetManager.NumberofForceSets
 
         With ForceSetManager
             ' Cutting back to the header row lets the routine rebuild the grid from scratch each
@@ -67,7 +67,7 @@ Partial Friend Class CaesarIIForceFileForm
 
             ' A nonzero count is True here. Zero sets take the Else branch, which disables the
             ' grid and lists the no-data warning.
-            If NCRC Then
+            If NumForceSets Then
 
 
                 'NODE Warnings
@@ -93,7 +93,7 @@ Partial Friend Class CaesarIIForceFileForm
                 GRD_ForcePairData.Enabled = True
 
                 ' Fill the Transient Grid with Transient Data
-                For jcount = 1 To NCRC
+                For jcount = 1 To NumForceSets
                     ' Only sets marked Apply get a row, so grid row numbers do not match jcount.
                     ' RowData stores the ForceSetID so each row can be traced back to its set.
                     If (ForceSetManager.Item(jcount).Apply) Then
@@ -181,18 +181,18 @@ Partial Friend Class CaesarIIForceFileForm
                                 GRD_ForcePairData.set_TextMatrix(iRow, 3, StartPipeTagText)
                                 GRD_ForcePairData.set_TextMatrix(iRow, 6, ToPipeTagText)
 
-                                Dim TempSingle As Single
+                                Dim StationLength As Single
 
                                 ' The station length is stored in feet and shown in the force-set
                                 ' length units. For example, if the factor to metres is 0.3048,
                                 ' station 3 at 10 ft reads "3 (3.048)" before FormatStandard
                                 ' formatting.
-                                TempSingle = ForceSetManager.Item(jcount).FromPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
-                                GRD_ForcePairData.set_TextMatrix(iRow, 5, (CStr(ForceSetManager.Item(jcount).FromPipeStation) & " (" & CommonStrings.FormatStandard(CStr(TempSingle), False) & ")"))
+                                StationLength = ForceSetManager.Item(jcount).FromPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
+                                GRD_ForcePairData.set_TextMatrix(iRow, 5, (CStr(ForceSetManager.Item(jcount).FromPipeStation) & " (" & CommonStrings.FormatStandard(CStr(StationLength), False) & ")"))
 
-                                TempSingle = ForceSetManager.Item(jcount).ToPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
+                                StationLength = ForceSetManager.Item(jcount).ToPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
 
-                                GRD_ForcePairData.set_TextMatrix(iRow, 8, (CStr(ForceSetManager.Item(jcount).ToPipeStation) & " (" & CommonStrings.FormatStandard(CStr(TempSingle), False) & ")"))
+                                GRD_ForcePairData.set_TextMatrix(iRow, 8, (CStr(ForceSetManager.Item(jcount).ToPipeStation) & " (" & CommonStrings.FormatStandard(CStr(StationLength), False) & ")"))
                             Case NodeType.Point
                                 GRD_ForcePairData.Cell(CellPropertySettings.flexcpChecked, iRow, 0, iRow, 0) = CellCheckedSettings.flexUnchecked
                                 GRD_ForcePairData.Cell(CellPropertySettings.flexcpData, iRow, 0, iRow, 0) = 1
@@ -200,9 +200,9 @@ Partial Friend Class CaesarIIForceFileForm
                                 GRD_ForcePairData.set_TextMatrix(iRow, 2, GetNodeTypeText(ForceSetType))
                                 GRD_ForcePairData.set_TextMatrix(iRow, 1, TransientForceSetName)
                                 GRD_ForcePairData.set_TextMatrix(iRow, 3, StartPipeTagText)
-                                Dim TempSingle As Single
-                                TempSingle = ForceSetManager.Item(jcount).FromPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
-                                GRD_ForcePairData.set_TextMatrix(iRow, 5, (CStr(ForceSetManager.Item(jcount).FromPipeStation) & " (" & CommonStrings.FormatStandard(CStr(TempSingle), False) & ")"))
+                                Dim StationLength As Single
+                                StationLength = ForceSetManager.Item(jcount).FromPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
+                                GRD_ForcePairData.set_TextMatrix(iRow, 5, (CStr(ForceSetManager.Item(jcount).FromPipeStation) & " (" & CommonStrings.FormatStandard(CStr(StationLength), False) & ")"))
                                 GRD_ForcePairData.set_TextMatrix(iRow, 9, AmbientPressureText)
 
                             ' These types are matched by number. GetNodeTypeText maps the same
@@ -216,11 +216,11 @@ Partial Friend Class CaesarIIForceFileForm
                                 GRD_ForcePairData.set_TextMatrix(iRow, 3, StartPipeTagText)
                                 GRD_ForcePairData.set_TextMatrix(iRow, 4, StartPipeLengthText)
                                 GRD_ForcePairData.set_TextMatrix(iRow, 6, ToPipeTagText)
-                                Dim TempSingle As Single
-                                TempSingle = ForceSetManager.Item(jcount).FromPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
-                                GRD_ForcePairData.set_TextMatrix(iRow, 5, (CStr(ForceSetManager.Item(jcount).FromPipeStation) & " (" & CommonStrings.FormatStandard(CStr(TempSingle), False) & ")"))
-                                TempSingle = ForceSetManager.Item(jcount).ToPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
-                                GRD_ForcePairData.set_TextMatrix(iRow, 8, (CStr(ForceSetManager.Item(jcount).ToPipeStation) & " (" & CommonStrings.FormatStandard(CStr(TempSingle), False) & ")"))
+                                Dim StationLength As Single
+                                StationLength = ForceSetManager.Item(jcount).FromPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
+                                GRD_ForcePairData.set_TextMatrix(iRow, 5, (CStr(ForceSetManager.Item(jcount).FromPipeStation) & " (" & CommonStrings.FormatStandard(CStr(StationLength), False) & ")"))
+                                StationLength = ForceSetManager.Item(jcount).ToPipeStationLengthFeet * GetConversionFactor(0, "feet", ForceSetManager.ForceSetLengthUnits)
+                                GRD_ForcePairData.set_TextMatrix(iRow, 8, (CStr(ForceSetManager.Item(jcount).ToPipeStation) & " (" & CommonStrings.FormatStandard(CStr(StationLength), False) & ")"))
 
                         End Select
 

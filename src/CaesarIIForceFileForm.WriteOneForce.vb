@@ -77,7 +77,7 @@ Partial Friend Class CaesarIIForceFileForm
 		Dim OutputString As String
 		Dim OneStepString As String
 		Dim OneStepForceString As String
-		Dim NumSpaceNeeded As Integer
+		Dim TextLength As Integer
 		Dim FNum As Integer
 		Dim CurrentSetName As String
 		Dim ErrMessage As String
@@ -86,15 +86,15 @@ Partial Friend Class CaesarIIForceFileForm
 		Dim StepTime As Double
 		Dim OutputForce As Double
 		Dim StepNumber As Double
-		Dim UnitColumn As String
+		Dim PadSpaces As String
 		Dim OutputFileName As String = ""
-		Dim DForm As DialogResult
+		Dim Response As DialogResult
 		Dim UnitVectorX As Double
 		Dim UnitVectorY As Double
 		Dim UnitVectorZ As Double
 		Dim ForceComponentType As String
 		Dim UnitVectorString As String
-		Dim MagnifiedMotion As Double
+		Dim VectorLength As Double
 
 		' SetVariables
 
@@ -116,12 +116,12 @@ Partial Friend Class CaesarIIForceFileForm
 				.DefaultExt = "frc"
 				.FileName = GRD_ForcePairData.TextMatrix(RowInGRD_ForcePairData, 1) & ".frc"
 				.InitialDirectory = CurDir()
-				DForm = .ShowDialog
+				Response = .ShowDialog
 			End With
 
 			' Cancel_Op tells the caller to stop exporting the remaining sets. A dialog that failed
 			' is reported below.
-			If Not DForm = DialogResult.OK AndAlso Err.Number = 0 Then
+			If Not Response = DialogResult.OK AndAlso Err.Number = 0 Then
 				Cancel_Op = True
 				Exit Sub
 			End If
@@ -255,14 +255,14 @@ Partial Friend Class CaesarIIForceFileForm
 									Case "AutoPIPE" & Convert.ToChar(&HAE)
 										If ForceFilePipeStressSoftwareName = "AutoPIPE" & Convert.ToChar(&HAE) Then
 
-											MagnifiedMotion = CommonNumbers.Sqrt(UnitVectorX ^ 2 + UnitVectorY ^ 2 + UnitVectorZ ^ 2)
+											VectorLength = CommonNumbers.Sqrt(UnitVectorX ^ 2 + UnitVectorY ^ 2 + UnitVectorZ ^ 2)
 											' Vectors of near-unit length, or of zero length, are
 											' left as they are. Any other vector is scaled to unit
 											' length, so (3, 4, 0) becomes (0.6, 0.8, 0).
-											If MagnifiedMotion <> 0 AndAlso (MagnifiedMotion < 0.99 OrElse MagnifiedMotion > 1.01) Then
-												UnitVectorX = Decimal.Round(CDec(UnitVectorX / MagnifiedMotion), 3, MidpointRounding.AwayFromZero)
-												UnitVectorY = Decimal.Round(CDec(UnitVectorY / MagnifiedMotion), 3, MidpointRounding.AwayFromZero)
-												UnitVectorZ = Decimal.Round(CDec(UnitVectorZ / MagnifiedMotion), 3, MidpointRounding.AwayFromZero)
+											If VectorLength <> 0 AndAlso (VectorLength < 0.99 OrElse VectorLength > 1.01) Then
+												UnitVectorX = Decimal.Round(CDec(UnitVectorX / VectorLength), 3, MidpointRounding.AwayFromZero)
+												UnitVectorY = Decimal.Round(CDec(UnitVectorY / VectorLength), 3, MidpointRounding.AwayFromZero)
+												UnitVectorZ = Decimal.Round(CDec(UnitVectorZ / VectorLength), 3, MidpointRounding.AwayFromZero)
 											End If
 										End If
 								End Select
@@ -282,16 +282,16 @@ Partial Friend Class CaesarIIForceFileForm
 
 						OneStepString = Format(StepTime, "0.0000e+00")
 
-						NumSpaceNeeded = OneStepString.Length
+						TextLength = OneStepString.Length
 
 						' Times are right-aligned in a 10-character column.
-						If NumSpaceNeeded < 10 Then
-							If NumSpaceNeeded > 0 Then
-								UnitColumn = Space(10 - NumSpaceNeeded)
+						If TextLength < 10 Then
+							If TextLength > 0 Then
+								PadSpaces = Space(10 - TextLength)
 							Else
-								UnitColumn = ""
+								PadSpaces = ""
 							End If
-							OneStepString = UnitColumn & OneStepString
+							OneStepString = PadSpaces & OneStepString
 						End If
 
 						OutputString = OneStepString
@@ -314,17 +314,17 @@ Partial Friend Class CaesarIIForceFileForm
 							OneStepForceString = Format(OutputForce, "0.00000000e+00")
 						End If
 
-						NumSpaceNeeded = OneStepForceString.Length
+						TextLength = OneStepForceString.Length
 
 						' Forces are right-aligned to 15 characters. The space check below still
 						' separates the two columns when a value fills the full width.
-						If NumSpaceNeeded < 15 Then
-							If NumSpaceNeeded > 0 Then
-								UnitColumn = Space(15 - NumSpaceNeeded)
+						If TextLength < 15 Then
+							If TextLength > 0 Then
+								PadSpaces = Space(15 - TextLength)
 							Else
-								UnitColumn = ""
+								PadSpaces = ""
 							End If
-							OneStepForceString = UnitColumn & OneStepForceString
+							OneStepForceString = PadSpaces & OneStepForceString
 						End If
 
 						If OneStepForceString.StartsWith(" ") Then

@@ -28,13 +28,13 @@ Partial Friend Class CaesarIIForceFileForm
 	
 	Private Sub WriteCaesarIIForceFile_AFT(ByRef TransientForceArray(,) As Single, ByRef Cancel_Op As Boolean)
 		Dim Message As String
-		Dim AxialTime As String ' - 9.1153e-02
+		Dim OutputLine As String ' - 9.1153e-02
 		Dim SpaceStr As String
 		Dim i, J, K, CFN, PairNum As Integer
 		Dim CurPath As String
 		Dim AxialValue, TimeSoFar As Double
-		Dim CaesarTime As String
-		Dim NumToInclude As Integer
+		Dim ColumnText As String
+		Dim TextLength As Integer
 		Dim DiffPoint As String
 		Dim PairName As String
 		Dim InitTime As Double
@@ -44,7 +44,7 @@ Partial Friend Class CaesarIIForceFileForm
 		Dim UnitX As Double
 		Dim UnitY As Double
 		Dim UnitZ As Double
-		Dim Delta As Double
+		Dim VectorLength As Double
 		Dim TimeStepToNow As Double
 		
 		CurPath = ""
@@ -182,12 +182,12 @@ Partial Friend Class CaesarIIForceFileForm
 													' length falls outside 0.99 to 1.01. For example,
 													' (3, 4, 0) has length 5 and becomes (0.6, 0.8, 0).
 													' A zero-length vector is left unchanged.
-													Delta = CommonNumbers.Sqrt(System.Math.Pow(UnitX, 2) + System.Math.Pow(UnitY, 2) + System.Math.Pow(UnitZ, 2))
-													If Delta <> 0 Then
-														If Delta < 0.99 OrElse Delta > 1.01 Then
-															UnitX = CDbl(Decimal.Round(CDec(UnitX / Delta), 3, System.MidpointRounding.AwayFromZero))
-															UnitY = CDbl(Decimal.Round(CDec(UnitY / Delta), 3, System.MidpointRounding.AwayFromZero))
-															UnitZ = CDbl(Decimal.Round(CDec(UnitZ / Delta), 3, System.MidpointRounding.AwayFromZero))
+													VectorLength = CommonNumbers.Sqrt(System.Math.Pow(UnitX, 2) + System.Math.Pow(UnitY, 2) + System.Math.Pow(UnitZ, 2))
+													If VectorLength <> 0 Then
+														If VectorLength < 0.99 OrElse VectorLength > 1.01 Then
+															UnitX = CDbl(Decimal.Round(CDec(UnitX / VectorLength), 3, System.MidpointRounding.AwayFromZero))
+															UnitY = CDbl(Decimal.Round(CDec(UnitY / VectorLength), 3, System.MidpointRounding.AwayFromZero))
+															UnitZ = CDbl(Decimal.Round(CDec(UnitZ / VectorLength), 3, System.MidpointRounding.AwayFromZero))
 														End If
 													End If
 												End If
@@ -203,20 +203,20 @@ Partial Friend Class CaesarIIForceFileForm
 								' Each pair's times are written relative to its first written
 								' point, so every table starts at 0.
 								TimeSoFar = TimeSoFar - InitTime
-								CaesarTime = Format(TimeSoFar, "0.0000e+00")
+								ColumnText = Format(TimeSoFar, "0.0000e+00")
 								
-								NumToInclude = CaesarTime.Length
+								TextLength = ColumnText.Length
 								' Right-aligns the time in a 10-character field. A positive
 								' "1.2340e-02" is already 10 characters and gets no padding.
-								If NumToInclude < 10 Then
-									If NumToInclude > 0 Then
-										SpaceStr = New String(" "c, 10 - NumToInclude)
+								If TextLength < 10 Then
+									If TextLength > 0 Then
+										SpaceStr = New String(" "c, 10 - TextLength)
 									Else
 										SpaceStr = ""
 									End If
-									CaesarTime = SpaceStr & CaesarTime
+									ColumnText = SpaceStr & ColumnText
 								End If
-								AxialTime = CaesarTime
+								OutputLine = ColumnText
 								
 								' PairNum counts matched pairs in grid row order, so the
 								' columns of TransientForceArray must follow the order of the
@@ -231,31 +231,31 @@ Partial Friend Class CaesarIIForceFileForm
 								' are then padded to 15.
 								If ForceFilePipeStressSoftwareName = "CAESAR II" & System.Convert.ToChar(174) Then
 									If AxialValue <= 0 Then
-										CaesarTime = Format(AxialValue, "0.0000000e+00")
+										ColumnText = Format(AxialValue, "0.0000000e+00")
 									Else
-										CaesarTime = Format(AxialValue, "0.00000000e+00")
+										ColumnText = Format(AxialValue, "0.00000000e+00")
 									End If
 								Else
-									CaesarTime = Format(AxialValue, "0.00000000e+00")
+									ColumnText = Format(AxialValue, "0.00000000e+00")
 								End If
-								NumToInclude = CaesarTime.Length
-								If NumToInclude < 15 Then
-									If NumToInclude > 0 Then
-										SpaceStr = New String(" "c, 15 - NumToInclude)
+								TextLength = ColumnText.Length
+								If TextLength < 15 Then
+									If TextLength > 0 Then
+										SpaceStr = New String(" "c, 15 - TextLength)
 									Else
 										SpaceStr = ""
 									End If
-									CaesarTime = SpaceStr & CaesarTime
+									ColumnText = SpaceStr & ColumnText
 								End If
 								' Keeps at least one space between the time and force columns
 								' when the force text already fills 15 or more characters.
-								If Not CaesarTime.StartsWith(" ") Then
-									CaesarTime = " " & CaesarTime
+								If Not ColumnText.StartsWith(" ") Then
+									ColumnText = " " & ColumnText
 								End If
 								
-								AxialTime = AxialTime & CaesarTime
+								OutputLine = OutputLine & ColumnText
 								
-								PrintLine(K, AxialTime)
+								PrintLine(K, OutputLine)
 							Next i
 						End If
 						
