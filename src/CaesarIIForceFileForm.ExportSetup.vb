@@ -35,12 +35,10 @@ Partial Friend Class CaesarIIForceFileForm
     Private Sub SetupExportObjFromGrid(ByRef LocalForceExportObj As ForceExportObj, ByRef Cancel_Op As Boolean)
         Dim CancelForm As Cancel_Form = Nothing
         Try
-            Dim DI As SaveFileDialog
             Dim MSg As String
             Dim UpperText As String
 
-            DI = FORMMDI.CMDialogSave
-            With DI
+            With FORMMDI.CMDialogSave
                 .ShowHelp = False
                 .OverwritePrompt = True
                 .CheckPathExists = True
@@ -78,7 +76,7 @@ Partial Friend Class CaesarIIForceFileForm
                 Exit Sub
             End If
 
-            ' DI is FORMMDI.CMDialogSave, so this is the file chosen in the dialog above.
+            ' This is the file chosen in the dialog above.
             LocalForceExportObj.ExportFilePathName = FORMMDI.CMDialogSave.FileName
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 

@@ -146,8 +146,6 @@ Partial Friend Class CaesarIIForceFileForm
 					End If
 
 					OutputFileName = NameForTimeHistoryFiles & " - " & GRD_ForcePairData.TextMatrix(RowInGRD_ForcePairData, 1) & ".frc"
-				Else
-					OutputFileName = OutputFileName
 				End If
 			End If
 		End If

@@ -116,7 +116,7 @@ Partial Friend Class CaesarIIForceFileForm
 		' 5 = 0.01.
 		PrintLine(K, "Output interval : " & Format(ComponentData.SectioningData.TimeStep * ComponentData.TransientControl.Frequency * ForceFileOutputFrequency, "0.000000e+00") & _
 				  "    Impulse Simulation Time at Start : " & Format(InitTime, "0.0000e+00") & " " & CMB_OutputTimeUnits.Text)
-		PrintLine(K, "Number of forces tabulated : " & CStr(CInt(ForceSetsSelectedInGrid)))
+		PrintLine(K, "Number of forces tabulated : " & CStr(ForceSetsSelectedInGrid))
 		PrintLine(K, "Number of points per table : " & CStr(DisplayPoints))
 		
 		With GRD_ForcePairData
