@@ -107,8 +107,8 @@ Partial Friend Class CaesarIIForceFileForm
             LocalForceExportObj.WriteFrequency = ForceFileOutputFrequency
 
             'Scaling factors from seconds and lbf to time and force units being exported (written to file)
-            LocalForceExportObj.TimeConverstionFactor = GetConversionFactor(24, "seconds", CMB_OutputTimeUnits.Text)
-            LocalForceExportObj.ForceConverstionFactor = GetConversionFactor(36, "lbf", CMB_OutputForceUnits.Text)
+            LocalForceExportObj.TimeConverstionFactor = GetConversionFactor(UnitID.Time, "seconds", CMB_OutputTimeUnits.Text)
+            LocalForceExportObj.ForceConverstionFactor = GetConversionFactor(UnitID.Force, "lbf", CMB_OutputForceUnits.Text)
 
             'Set the file type according to which pipe stress software
             Select Case ForceFilePipeStressSoftwareName

@@ -205,9 +205,8 @@ Partial Friend Class CaesarIIForceFileForm
                                 GRD_ForcePairData.set_TextMatrix(iRow, 5, (CStr(ForceSetManager.Item(jcount).FromPipeStation) & " (" & CommonStrings.FormatStandard(CStr(StationLength), False) & ")"))
                                 GRD_ForcePairData.set_TextMatrix(iRow, 9, AmbientPressureText)
 
-                            ' These types are matched by number. GetNodeTypeText maps the same
-                            ' numbers 3 and 4 to "Difference Exit".
-                            Case 3, 4
+                            ' GetNodeTypeText maps both of these types to "Difference Exit".
+                            Case NodeType.DifferenceExit, NodeType.DifferenceExitTransient
                                 GRD_ForcePairData.Cell(CellPropertySettings.flexcpChecked, iRow, 0, iRow, 0) = CellCheckedSettings.flexUnchecked
                                 GRD_ForcePairData.Cell(CellPropertySettings.flexcpData, iRow, 0, iRow, 0) = 1
 
@@ -419,7 +418,7 @@ Partial Friend Class CaesarIIForceFileForm
         ButtonStyle = MessageBoxButtons.YesNo
         IconStyle = MessageBoxIcon.Exclamation
         DefaultButton = MessageBoxDefaultButton.Button2
-        Response = ShowMessage(PromptMsg, ButtonStyle, IconStyle, Me, CType(-1, HelpSource.HelpEnum), DefaultButton, Nothing, CType(0, MessageBoxOptions))
+        Response = ShowMessage(PromptMsg, ButtonStyle, IconStyle, Me, HelpSource.HelpEnum.None, DefaultButton, Nothing, CType(0, MessageBoxOptions))
 
         If Response = Windows.Forms.DialogResult.Yes Then
             'Need to write in the ini file if user specified to show point on the form so that these settings will be retained next time a user comes in accessing the Transient Force form from input file
@@ -592,7 +591,7 @@ Partial Friend Class CaesarIIForceFileForm
             If String.IsNullOrEmpty(TXT_StopTimeforce.Text) Then
                 ' An empty stop time defaults to the transient stop time, converted from the
                 ' transient time units into the units selected in the combo box.
-                TXT_StopTimeforce.Text = CStr(ComponentData.TransientControl.StopTime * GetConversionFactor(24, ComponentData.TransientControl.TimeUnits, CMB_TimeUnits.Text))
+                TXT_StopTimeforce.Text = CStr(ComponentData.TransientControl.StopTime * GetConversionFactor(UnitID.Time, ComponentData.TransientControl.TimeUnits, CMB_TimeUnits.Text))
             End If
 
             'We will update the Number of data points avaiable here

@@ -102,7 +102,7 @@ ReturnToMain:
         Else
             ' The transient control stop time is converted into the displayed time unit so it
             ' compares directly with the typed values.
-            StopTimeForceValue = ComponentData.TransientControl.StopTimeSeconds * GetConversionFactor(24, "Seconds", CMB_TimeUnits.Text)
+            StopTimeForceValue = ComponentData.TransientControl.StopTimeSeconds * GetConversionFactor(UnitID.Time, "Seconds", CMB_TimeUnits.Text)
             'changes to have Start time less than Transient Control Stop time
             If CommonNumbers.CSingle(TXT_StartTimeForce.Text, False, False) > StopTimeForceValue Then
                 TXT_StartTimeForce.Text = ""
@@ -113,7 +113,7 @@ ReturnToMain:
                 StartStop_Time_Status = False
                 Exit Function
             End If
-            StopTimeForceValue = ComponentData.TransientControl.StopTimeSeconds * GetConversionFactor(24, "Seconds", CMB_TimeUnits.Text)
+            StopTimeForceValue = ComponentData.TransientControl.StopTimeSeconds * GetConversionFactor(UnitID.Time, "Seconds", CMB_TimeUnits.Text)
             'changes to have Stop time less than Transient Control Stop time
             If CommonNumbers.CSingle(TXT_StopTimeforce.Text, False, False) > StopTimeForceValue Then
                 TXT_StopTimeforce.Text = ""
@@ -186,8 +186,8 @@ ReturnToMain:
         Cursor.Current = Cursors.WaitCursor ''Change to hourglass
         Text = "Export " & ForceFilePipeStressSoftwareName & " Force File"
         Call SetupForceSetGrid(False)
-        Call LoadUnitsInCombo(CMB_TimeUnits, 24)
-        Call Change_ComboBox_ListIndex(CMB_TimeUnits, ComponentData.ParameterData.PreferredUnits(24), False, False, False)
+        Call LoadUnitsInCombo(CMB_TimeUnits, UnitID.Time)
+        Call Change_ComboBox_ListIndex(CMB_TimeUnits, ComponentData.ParameterData.PreferredUnits(UnitID.Time), False, False, False)
 
         LBL_TimeStepSizeHeader.Text = "Time Step Size (" & CMB_TimeUnits.RENVEVIAListSelectedNameDisplayText() & "):"
         LBL_TimeStepSize.Text = FormatStandard(ComponentData.SectioningData.TimeStep * Convert_From_seconds(CMB_TimeUnits.Text), True)
@@ -214,18 +214,18 @@ ReturnToMain:
                 CMB_OutputForceUnits.BindStart()
                 ' This branch offers a single force unit and a single time unit, so the user
                 ' cannot choose others.
-                CMB_OutputForceUnits.RENVEVIAListAdd(GetCustomDisplayUnit(36, "lbf"), "lbf", 1)
+                CMB_OutputForceUnits.RENVEVIAListAdd(GetCustomDisplayUnit(UnitID.Force, "lbf"), "lbf", 1)
                 CMB_OutputForceUnits.BindEnd()
                 CMB_OutputForceUnits.SelectedItem = CMB_OutputForceUnits.RENVEVIAList.Item(0)
 
                 CMB_OutputTimeUnits.BindStart()
-                CMB_OutputTimeUnits.RENVEVIAListAdd(GetCustomDisplayUnit(24, "seconds"), "seconds", 1)
+                CMB_OutputTimeUnits.RENVEVIAListAdd(GetCustomDisplayUnit(UnitID.Time, "seconds"), "seconds", 1)
                 CMB_OutputTimeUnits.BindEnd()
                 CMB_OutputTimeUnits.SelectedItem = CMB_OutputTimeUnits.RENVEVIAList.Item(0)
             Case "CAESAR II" & Convert.ToChar(174), "TRIFLEX" & Convert.ToChar(174), "ROHR2" & Convert.ToChar(174)
-                Call LoadUnitsInCombo(CMB_OutputForceUnits, 36)
-                Call Change_ComboBox_ListIndex(CMB_OutputForceUnits, ComponentData.ParameterData.PreferredUnits(36), False, False, False)
-                Call LoadUnitsInCombo(CMB_OutputTimeUnits, 24)
+                Call LoadUnitsInCombo(CMB_OutputForceUnits, UnitID.Force)
+                Call Change_ComboBox_ListIndex(CMB_OutputForceUnits, ComponentData.ParameterData.PreferredUnits(UnitID.Force), False, False, False)
+                Call LoadUnitsInCombo(CMB_OutputTimeUnits, UnitID.Time)
                 Call Change_ComboBox_ListIndex(CMB_OutputTimeUnits, "seconds", False, False, False)
         End Select
 

@@ -176,7 +176,7 @@ Partial Friend Class CaesarIIForceFileForm
 		End Select
 		PrintLine(FNum, "Force Units : " & UnitString)
 		' The start time is that of the first point written, in the output time units.
-		FirstStep = GetNearestTimeStep(StartTimeSeconds, False) * ComponentData.SectioningData.TimeStep * GetConversionFactor(24, "seconds", CMB_OutputTimeUnits.Text)
+		FirstStep = GetNearestTimeStep(StartTimeSeconds, False) * ComponentData.SectioningData.TimeStep * GetConversionFactor(UnitID.Time, "seconds", CMB_OutputTimeUnits.Text)
 
 		' This gives the spacing between output rows in seconds, for example TimeStep 0.001 *
 		' Frequency 2 * ForceFileOutputFrequency 5 = 1.000000e-02.
@@ -208,7 +208,7 @@ Partial Friend Class CaesarIIForceFileForm
 						' Convert the time and force values to the output units
 						' selected by the user
 
-						StepTime *= GetConversionFactor(24, "seconds", CMB_OutputTimeUnits.Text)
+						StepTime *= GetConversionFactor(UnitID.Time, "seconds", CMB_OutputTimeUnits.Text)
 
 						' The first point fixes the time origin and writes the one label line for
 						' the set.
@@ -296,7 +296,7 @@ Partial Friend Class CaesarIIForceFileForm
 						OutputForce = TransientForceArray(k, ForceSetIndex)
 
 						' convert the forces to selected output unit
-						OutputForce *= GetConversionFactor(36, "lbf", CMB_OutputForceUnits.Text)
+						OutputForce *= GetConversionFactor(UnitID.Force, "lbf", CMB_OutputForceUnits.Text)
 
 
 						If ForceFilePipeStressSoftwareName = "CAESAR II" & Convert.ToChar(&HAE) Then

@@ -111,7 +111,7 @@ Partial Friend Class CaesarIIForceFileForm
 		End Select
 		PrintLine(K, "Force Units : " & ForceUnits)
 		' The start time is that of the first point written, in the output time units.
-		InitTime = GetNearestTimeStep(StartTimeSeconds, False) * ComponentData.SectioningData.TimeStep * GetConversionFactor(24, "seconds", CMB_OutputTimeUnits.Text)
+		InitTime = GetNearestTimeStep(StartTimeSeconds, False) * ComponentData.SectioningData.TimeStep * GetConversionFactor(UnitID.Time, "seconds", CMB_OutputTimeUnits.Text)
 		' Interval = TimeStep * Frequency * ForceFileOutputFrequency. For example, 0.001 * 2 *
 		' 5 = 0.01.
 		PrintLine(K, "Output interval : " & Format(ComponentData.SectioningData.TimeStep * ComponentData.TransientControl.Frequency * ForceFileOutputFrequency, "0.000000e+00") & _
@@ -141,7 +141,7 @@ Partial Friend Class CaesarIIForceFileForm
 								TimeSoFar = (CDbl(i - 1) * ComponentData.SectioningData.TimeStep * ComponentData.TransientControl.Frequency) + (TimeStepToNow * ComponentData.SectioningData.TimeStep)
 								' Times are held in seconds and converted to the selected
 								' output units.
-								TimeSoFar = TimeSoFar * GetConversionFactor(24, "seconds", CMB_OutputTimeUnits.Text)
+								TimeSoFar = TimeSoFar * GetConversionFactor(UnitID.Time, "seconds", CMB_OutputTimeUnits.Text)
 								
 								' The loop always starts at i = 1, so each pair's heading line
 								' is written exactly once, ahead of its rows.
@@ -224,7 +224,7 @@ Partial Friend Class CaesarIIForceFileForm
 								AxialValue = TransientForceArray(i, PairNum)
 								' Forces are held in lbf and converted to the selected output
 								' units.
-								AxialValue = AxialValue * GetConversionFactor(36, "lbf", CMB_OutputForceUnits.Text)
+								AxialValue = AxialValue * GetConversionFactor(UnitID.Force, "lbf", CMB_OutputForceUnits.Text)
 								' For CAESAR II a value of zero or below gets one mantissa
 								' digit fewer, so room is left for the minus sign. Both
 								' "-1.2345678e+03" and "1.23456789e+03" are 14 characters and
