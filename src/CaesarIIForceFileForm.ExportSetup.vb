@@ -292,7 +292,7 @@ Partial Friend Class CaesarIIForceFileForm
 
 End Class
 ''' <summary>
-''' Item1: Elevation starts equal to Z.
+''' Elevation starts equal to Z.
 ''' </summary>
 Class PCFPoint : Implements IComparable
     Friend Property PointName As String
