@@ -28,13 +28,13 @@ Partial Friend Class CaesarIIForceFileForm
 	
 	Private Sub WriteCaesarIIForceFile_AFT(ByRef TransientForceArray(,) As Single, ByRef Cancel_Op As Boolean)
 		Dim Message As String
-		Dim AxialTime As String ' - 9.1153e-02
+		Dim OutputLine As String ' - 9.1153e-02
 		Dim SpaceStr As String
 		Dim i, J, K, CFN, PairNum As Integer
 		Dim CurPath As String
 		Dim AxialValue, TimeSoFar As Double
-		Dim CaesarTime As String
-		Dim NumToInclude As Integer
+		Dim ColumnText As String
+		Dim TextLength As Integer
 		Dim DiffPoint As String
 		Dim PairName As String
 		Dim InitTime As Double
@@ -44,7 +44,7 @@ Partial Friend Class CaesarIIForceFileForm
 		Dim UnitX As Double
 		Dim UnitY As Double
 		Dim UnitZ As Double
-		Dim Delta As Double
+		Dim VectorLength As Double
 		Dim TimeStepToNow As Double
 		
 		CurPath = ""
@@ -111,12 +111,12 @@ Partial Friend Class CaesarIIForceFileForm
 		End Select
 		PrintLine(K, "Force Units : " & ForceUnits)
 		' The start time is that of the first point written, in the output time units.
-		InitTime = GetNearestTimeStep(StartTimeSeconds, False) * ComponentData.SectioningData.TimeStep * GetConversionFactor(24, "seconds", CMB_OutputTimeUnits.Text)
+		InitTime = GetNearestTimeStep(StartTimeSeconds, False) * ComponentData.SectioningData.TimeStep * GetConversionFactor(UnitID.Time, "seconds", CMB_OutputTimeUnits.Text)
 		' Interval = TimeStep * Frequency * ForceFileOutputFrequency. For example, 0.001 * 2 *
 		' 5 = 0.01.
 		PrintLine(K, "Output interval : " & Format(ComponentData.SectioningData.TimeStep * ComponentData.TransientControl.Frequency * ForceFileOutputFrequency, "0.000000e+00") & _
 				  "    Impulse Simulation Time at Start : " & Format(InitTime, "0.0000e+00") & " " & CMB_OutputTimeUnits.Text)
-		PrintLine(K, "Number of forces tabulated : " & CStr(CInt(ForceSetsSelectedInGrid)))
+		PrintLine(K, "Number of forces tabulated : " & CStr(ForceSetsSelectedInGrid))
 		PrintLine(K, "Number of points per table : " & CStr(DisplayPoints))
 		
 		With GRD_ForcePairData
@@ -141,7 +141,7 @@ Partial Friend Class CaesarIIForceFileForm
 								TimeSoFar = (CDbl(i - 1) * ComponentData.SectioningData.TimeStep * ComponentData.TransientControl.Frequency) + (TimeStepToNow * ComponentData.SectioningData.TimeStep)
 								' Times are held in seconds and converted to the selected
 								' output units.
-								TimeSoFar = TimeSoFar * GetConversionFactor(24, "seconds", CMB_OutputTimeUnits.Text)
+								TimeSoFar = TimeSoFar * GetConversionFactor(UnitID.Time, "seconds", CMB_OutputTimeUnits.Text)
 								
 								' The loop always starts at i = 1, so each pair's heading line
 								' is written exactly once, ahead of its rows.
@@ -182,12 +182,12 @@ Partial Friend Class CaesarIIForceFileForm
 													' length falls outside 0.99 to 1.01. For example,
 													' (3, 4, 0) has length 5 and becomes (0.6, 0.8, 0).
 													' A zero-length vector is left unchanged.
-													Delta = CommonNumbers.Sqrt(System.Math.Pow(UnitX, 2) + System.Math.Pow(UnitY, 2) + System.Math.Pow(UnitZ, 2))
-													If Delta <> 0 Then
-														If Delta < 0.99 OrElse Delta > 1.01 Then
-															UnitX = CDbl(Decimal.Round(CDec(UnitX / Delta), 3, System.MidpointRounding.AwayFromZero))
-															UnitY = CDbl(Decimal.Round(CDec(UnitY / Delta), 3, System.MidpointRounding.AwayFromZero))
-															UnitZ = CDbl(Decimal.Round(CDec(UnitZ / Delta), 3, System.MidpointRounding.AwayFromZero))
+													VectorLength = CommonNumbers.Sqrt(System.Math.Pow(UnitX, 2) + System.Math.Pow(UnitY, 2) + System.Math.Pow(UnitZ, 2))
+													If VectorLength <> 0 Then
+														If VectorLength < 0.99 OrElse VectorLength > 1.01 Then
+															UnitX = CDbl(Decimal.Round(CDec(UnitX / VectorLength), 3, System.MidpointRounding.AwayFromZero))
+															UnitY = CDbl(Decimal.Round(CDec(UnitY / VectorLength), 3, System.MidpointRounding.AwayFromZero))
+															UnitZ = CDbl(Decimal.Round(CDec(UnitZ / VectorLength), 3, System.MidpointRounding.AwayFromZero))
 														End If
 													End If
 												End If
@@ -203,20 +203,20 @@ Partial Friend Class CaesarIIForceFileForm
 								' Each pair's times are written relative to its first written
 								' point, so every table starts at 0.
 								TimeSoFar = TimeSoFar - InitTime
-								CaesarTime = Format(TimeSoFar, "0.0000e+00")
+								ColumnText = Format(TimeSoFar, "0.0000e+00")
 								
-								NumToInclude = CaesarTime.Length
+								TextLength = ColumnText.Length
 								' Right-aligns the time in a 10-character field. A positive
 								' "1.2340e-02" is already 10 characters and gets no padding.
-								If NumToInclude < 10 Then
-									If NumToInclude > 0 Then
-										SpaceStr = New String(" "c, 10 - NumToInclude)
+								If TextLength < 10 Then
+									If TextLength > 0 Then
+										SpaceStr = New String(" "c, 10 - TextLength)
 									Else
 										SpaceStr = ""
 									End If
-									CaesarTime = SpaceStr & CaesarTime
+									ColumnText = SpaceStr & ColumnText
 								End If
-								AxialTime = CaesarTime
+								OutputLine = ColumnText
 								
 								' PairNum counts matched pairs in grid row order, so the
 								' columns of TransientForceArray must follow the order of the
@@ -224,38 +224,38 @@ Partial Friend Class CaesarIIForceFileForm
 								AxialValue = TransientForceArray(i, PairNum)
 								' Forces are held in lbf and converted to the selected output
 								' units.
-								AxialValue = AxialValue * GetConversionFactor(36, "lbf", CMB_OutputForceUnits.Text)
+								AxialValue = AxialValue * GetConversionFactor(UnitID.Force, "lbf", CMB_OutputForceUnits.Text)
 								' For CAESAR II a value of zero or below gets one mantissa
 								' digit fewer, so room is left for the minus sign. Both
 								' "-1.2345678e+03" and "1.23456789e+03" are 14 characters and
 								' are then padded to 15.
 								If ForceFilePipeStressSoftwareName = "CAESAR II" & System.Convert.ToChar(174) Then
 									If AxialValue <= 0 Then
-										CaesarTime = Format(AxialValue, "0.0000000e+00")
+										ColumnText = Format(AxialValue, "0.0000000e+00")
 									Else
-										CaesarTime = Format(AxialValue, "0.00000000e+00")
+										ColumnText = Format(AxialValue, "0.00000000e+00")
 									End If
 								Else
-									CaesarTime = Format(AxialValue, "0.00000000e+00")
+									ColumnText = Format(AxialValue, "0.00000000e+00")
 								End If
-								NumToInclude = CaesarTime.Length
-								If NumToInclude < 15 Then
-									If NumToInclude > 0 Then
-										SpaceStr = New String(" "c, 15 - NumToInclude)
+								TextLength = ColumnText.Length
+								If TextLength < 15 Then
+									If TextLength > 0 Then
+										SpaceStr = New String(" "c, 15 - TextLength)
 									Else
 										SpaceStr = ""
 									End If
-									CaesarTime = SpaceStr & CaesarTime
+									ColumnText = SpaceStr & ColumnText
 								End If
 								' Keeps at least one space between the time and force columns
 								' when the force text already fills 15 or more characters.
-								If Not CaesarTime.StartsWith(" ") Then
-									CaesarTime = " " & CaesarTime
+								If Not ColumnText.StartsWith(" ") Then
+									ColumnText = " " & ColumnText
 								End If
 								
-								AxialTime = AxialTime & CaesarTime
+								OutputLine = OutputLine & ColumnText
 								
-								PrintLine(K, AxialTime)
+								PrintLine(K, OutputLine)
 							Next i
 						End If
 						
