@@ -486,7 +486,7 @@ Partial Friend Class ExcelExportManager
         Dim ParameterID As Integer
         Dim OutputGridFlag As String
         Dim OutputGridTag As String
-        Dim LocalExportItemID As Integer
+        Dim LocalObjIndex As Integer
         Dim ExportItemUnits As String
 
         GetInfoFromGridClick(QuickGrid, ExportItemType, SourceObjectType, SourceObjectTag, ParameterID, OutputGridFlag, OutputGridTag)
@@ -510,7 +510,7 @@ Partial Friend Class ExcelExportManager
             Select Case SourceObjectType
 
                 Case ComponentData.objtypesEnum.objtypePipe
-                    LocalExportItemID = PipeIndexFromTag(ExportItem.ObjectTag)
+                    LocalObjIndex = PipeIndexFromTag(ExportItem.ObjectTag)
 
                 Case ComponentData.objtypesEnum.objtypeProfileGraph, ComponentData.objtypesEnum.objTypePumpSystemCurveGraph, ComponentData.objtypesEnum.objtypeSlurrySystemCurveGraph,
                     ComponentData.objtypesEnum.objtypeForceGraph, ComponentData.objtypesEnum.objtypePFAGraph, ComponentData.objtypesEnum.objtypeTransientPipeGraph,
@@ -518,14 +518,14 @@ Partial Friend Class ExcelExportManager
                     ' Don't change the index
 
                 Case Else
-                    LocalExportItemID = JctIndexFromTag(ExportItem.ObjectTag)
+                    LocalObjIndex = JctIndexFromTag(ExportItem.ObjectTag)
 
             End Select
 
             ' The stored ObjectTag is converted to a pipe or junction index above, so
             ' SourceObjectTag from the grid click is compared as an index. All five fields
             ' must match.
-            If ExportItem.ExportType = ExportItemType And ExportItem.SourceObjectType = SourceObjectType And LocalExportItemID = SourceObjectTag And ExportItem.ParameterID = ParameterID And ExportItem.Units = ExportItemUnits Then
+            If ExportItem.ExportType = ExportItemType And ExportItem.SourceObjectType = SourceObjectType And LocalObjIndex = SourceObjectTag And ExportItem.ParameterID = ParameterID And ExportItem.Units = ExportItemUnits Then
                 LocatedExportItemID.Add(ExportItem.ExportItemID)
             End If
 

@@ -228,15 +228,15 @@ Partial Friend Class ExcelExportManager
             Dim ListCount As Integer = 0
 
             ' Loop through each string in LibrarySourcesList
-            For Each earlyBindString As String In LibrarySourcesList
+            For Each ListLine As String In LibrarySourcesList
                 ' Check if data will be overwritten.
                 CheckForCellData(ExcelWorkbook.Name, ExcelWorksheet, ExcelExportManager.WhatDataIsOverwritten.Data, ExportItemRow, (StartCellRow + ListCount), StartCellColumn)
 
                 ' Use late binding to set the value of each cell
-                ExcelWorksheet.Cells(StartCellRow + ListCount, StartCellColumn).Value2 = earlyBindString
+                ExcelWorksheet.Cells(StartCellRow + ListCount, StartCellColumn).Value2 = ListLine
 
                 ' Blank lines are written but get no cell comment.
-                If ExportItem.ExcelComments = True And earlyBindString.Trim <> "" Then
+                If ExportItem.ExcelComments = True And ListLine.Trim <> "" Then
                     ProcessComments(ExcelWorksheet, ExportItemRow, StartCellRow + ListCount, StartCellColumn, "General Output Information", "None")
                 End If
 
@@ -261,16 +261,16 @@ Partial Friend Class ExcelExportManager
                 Dim ListCount As Integer = 0
 
                 ' Loop through each string in GeneralOutputList
-                For Each earlyBindString As String In GeneralOutputList
+                For Each ListLine As String In GeneralOutputList
                     ' Check if data will be overwritten.
                     CheckForCellData(ExcelWorkbook.Name, ExcelWorksheet, ExcelExportManager.WhatDataIsOverwritten.Data, ExportItemRow, (StartCellRow + ListCount), StartCellColumn)
 
 
                     ' Use late binding to set the value of each cell
-                    ExcelWorksheet.Cells(StartCellRow + ListCount, StartCellColumn).Value2 = earlyBindString
+                    ExcelWorksheet.Cells(StartCellRow + ListCount, StartCellColumn).Value2 = ListLine
 
                     ' Blank lines are written but get no cell comment.
-                    If ExportItem.ExcelComments = True And earlyBindString.Trim <> "" Then
+                    If ExportItem.ExcelComments = True And ListLine.Trim <> "" Then
                         ProcessComments(ExcelWorksheet, ExportItemRow, StartCellRow + ListCount, StartCellColumn, "General Output Information", "None")
                     End If
 

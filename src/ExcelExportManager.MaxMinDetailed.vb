@@ -26,7 +26,7 @@ Partial Friend Class ExcelExportManager
         Dim ColOffset As Integer
         Dim NumberFormatString As String
         Dim MaxMinEnumForData As MaxMinEnum
-        Dim PipeIsMaxMinNum As Short
+        Dim NumStationElevCols As Short
         Dim DataIsMeaningful As Boolean
         Dim TempValues() As Double
         Dim TimeValues() As Double
@@ -35,7 +35,7 @@ Partial Friend Class ExcelExportManager
         Dim MaxColOffset As Integer
 
         Dim LabelString As String
-        Dim TimeString As String
+        Dim StationElevText As String
         Dim TimeStep As Integer
 
         Dim VectValLen As Integer
@@ -105,12 +105,12 @@ Partial Friend Class ExcelExportManager
             ColOffset = 0
         End If
 
-        PipeIsMaxMinNum = 0
+        NumStationElevCols = 0
         For ParamID = 0 To ExportParamIDList.Count - 1
             ' Params 16 (station) and 15 (elevation) each take one plain column, placed before the
             ' max/min columns.
             If ExportParamIDList.Item(ParamID) = 16 Or ExportParamIDList.Item(ParamID) = 15 Then
-                PipeIsMaxMinNum = PipeIsMaxMinNum + 1
+                NumStationElevCols = NumStationElevCols + 1
             End If
         Next '  ParamID
 
@@ -222,7 +222,7 @@ Partial Friend Class ExcelExportManager
         End If
 
         If ExportItem.ExcelUnits Then
-            If PipeIsMaxMinNum > 0 Then
+            If NumStationElevCols > 0 Then
                 Dim UnitColOffset As Integer
                 UnitColOffset = 0
                 For ParamID = 0 To ExportParamIDList.Count - 1
@@ -241,7 +241,7 @@ Partial Friend Class ExcelExportManager
             Dim ColOffsetRevised As Integer
             ColOffsetRevised = 0
             ' The max/min unit cells start after the station and elevation columns.
-            ColOffsetRevised = PipeIsMaxMinNum
+            ColOffsetRevised = NumStationElevCols
 
             For ParamID = 0 To ExportParamIDList.Count - 1
                 If IsPipeParamMaxMin(ExportParamIDList.Item(ParamID)) AndAlso (Not IsPipeTransParamSSLOnly(ExportParamIDList.Item(ParamID)) OrElse IsSettlingSlurryMode()) Then
@@ -284,7 +284,7 @@ Partial Friend Class ExcelExportManager
 
         ReDim TimeValues(VectSize)
         Dim UnitName As String : UnitName = "None"
-        Dim TimeMinMaxFlag As Boolean = False
+        Dim UseScientificFormat As Boolean = False
         Dim UnitString As String : UnitString = ComponentData.TransientControl.TimeUnits ' need to establish time units for time (delta t) fields in max min wrapped format
         Dim UnitFamilyIndex As Integer = 0
         Dim ConversionFactor As Single
@@ -292,13 +292,13 @@ Partial Friend Class ExcelExportManager
         ConversionFactor = Single.NaN
         ColumnIndex = 0
         ' station and elevation columns
-        If PipeIsMaxMinNum > 0 Then
+        If NumStationElevCols > 0 Then
             Dim LoopCounter As Integer
             Dim RowCounter As Integer
             LoopCounter = 0
             RowCounter = 1
 
-            TimeString = ""
+            StationElevText = ""
             For ParamID = 0 To ExportParamIDList.Count - 1
                 If ExportParamIDList.Item(ParamID) = 16 Or ExportParamIDList.Item(ParamID) = 15 Then
 
@@ -338,9 +338,9 @@ Partial Friend Class ExcelExportManager
                     For VectValLen = 1 To TempValues.Length - 1
                         ' Every station or elevation cell in this column is formatted against the
                         ' same minimum and maximum found above.
-                        TimeString = FormattedNumber(TempValues(VectValLen), MinValue, MaxValue, ComponentData.OutputData.Digits)
+                        StationElevText = FormattedNumber(TempValues(VectValLen), MinValue, MaxValue, ComponentData.OutputData.Digits)
                         CheckForCellData(ExcelWorkbook.Name, ExcelWorksheet, WhatDataIsOverwritten.Data, ExportItemRow, RowField + ParamRowIndex + NewUnitLine + RowCounter - 1, ColField + NewColOffset + ColOffset + ColumnIndex)
-                        ExcelWorksheet.Cells(RowField + ParamRowIndex + NewUnitLine + RowCounter - 1, ColField + NewColOffset + ColOffset + ColumnIndex).Value2 = TimeString
+                        ExcelWorksheet.Cells(RowField + ParamRowIndex + NewUnitLine + RowCounter - 1, ColField + NewColOffset + ColOffset + ColumnIndex).Value2 = StationElevText
                         RowCounter = RowCounter + 1
                     Next
 
@@ -357,9 +357,9 @@ Partial Friend Class ExcelExportManager
                 Select Case ExportParamIDList.Item(ParamID)
                     ' This flag selects scientific notation when the values are written.
                     Case 31, 32, 33
-                        TimeMinMaxFlag = True
+                        UseScientificFormat = True
                     Case Else
-                        TimeMinMaxFlag = False
+                        UseScientificFormat = False
                 End Select
 
                 UnitName = ExportUnitList.Item(ParamID)
@@ -392,7 +392,7 @@ Partial Friend Class ExcelExportManager
                     ConversionFactor = 1
                 End If
                 IsTimeValue = False
-                Dim IsOXRD As Boolean = False ' for File Export Only - not necessary for other purporses
+                Dim IsMaxPctPass As Boolean = False ' for File Export Only - not necessary for other purporses
                 Dim TempValuesLen As Integer
 
                 For MaxMinLoopIndex = 1 To 2 ' doing both max and min now in each line on grid
@@ -402,7 +402,7 @@ Partial Friend Class ExcelExportManager
                         MaxMinEnumForData = MaxMinEnum.MinFlag
                     End If
 
-                    IsOXRD = False
+                    IsMaxPctPass = False
 
                     ' For param 14 the second pass reads the maximum again instead of the minimum.
                     ' This is why its header and comments say "Max. Pct." and why its unit cell is
@@ -410,7 +410,7 @@ Partial Friend Class ExcelExportManager
                     ' station of this pass is converted.
                     If ExportParamIDList.Item(ParamID) = 14 And MaxMinLoopIndex = 2 Then
                         ' special case for ParamMaxPctFlag
-                        IsOXRD = True
+                        IsMaxPctPass = True
                         MaxMinEnumForData = MaxMinEnum.MaxFlag
                         ConversionFactor = 1
                     End If
@@ -474,7 +474,7 @@ Partial Friend Class ExcelExportManager
                                         ' values are < special value flag;  do not convert
                                     End If
 
-                                    If IsOXRD Then ' doing this on the fly here to be able to deal with any number of sections assigned to the component
+                                    If IsMaxPctPass Then ' doing this on the fly here to be able to deal with any number of sections assigned to the component
                                         ' Param 14's second pass becomes a percentage of one
                                         ' section's volume. Example: a 1000 ft pipe with area 0.5
                                         ' ft² and 4 sections has a section volume of 125 ft³, so a
@@ -518,7 +518,7 @@ Partial Friend Class ExcelExportManager
                         For PipeLoopIndex = 0 To PipeObj(ObjIndex).NSections
                             For TimeLineLoopIndex = 1 To 2
                                 Dim ScientificFormat As String = ""
-                                Dim TempTempValStr As String = ""
+                                Dim CellText As String = ""
 
                                 If TimeLineLoopIndex = 1 Then
                                     IsTimeValue = False
@@ -526,38 +526,38 @@ Partial Friend Class ExcelExportManager
                                     IsTimeValue = True
                                 End If
 
-                                If TimeMinMaxFlag Then
+                                If UseScientificFormat Then
                                     If Not IsTimeValue Then
                                         ' Params 31 to 33 are written in scientific notation with
                                         ' Digits significant digits. Example: Digits = 4 gives
                                         ' "0.000E+00", so 12345 shows as "1.235E+04". A Digits
                                         ' value below 1 makes New String throw.
                                         ScientificFormat = "0." & New String("0"c, ComponentData.OutputData.Digits - 1) & "E+00"
-                                        TempTempValStr = Format(TempValues(RowIndex), ScientificFormat)
+                                        CellText = Format(TempValues(RowIndex), ScientificFormat)
                                     Else
                                         ' Each time is passed as its own minimum and maximum, so
                                         ' it is formatted alone rather than against a column
                                         ' range.
-                                        TempTempValStr = FormattedNumber(TimeValues(RowIndex), TimeValues(RowIndex), TimeValues(RowIndex), ComponentData.OutputData.Digits)
+                                        CellText = FormattedNumber(TimeValues(RowIndex), TimeValues(RowIndex), TimeValues(RowIndex), ComponentData.OutputData.Digits)
                                     End If
                                 Else
                                     If TempValues(RowIndex) > GetSpecialOutputFlags(0, True) Then
                                         If Not IsTimeValue Then
-                                            TempTempValStr = FormattedNumber(TempValues(RowIndex), DetailMinValue, DetailMaxValue, ComponentData.OutputData.Digits)
+                                            CellText = FormattedNumber(TempValues(RowIndex), DetailMinValue, DetailMaxValue, ComponentData.OutputData.Digits)
                                         Else
-                                            TempTempValStr = FormattedNumber(TimeValues(RowIndex), TimeValues(RowIndex), TimeValues(RowIndex), ComponentData.OutputData.Digits)
+                                            CellText = FormattedNumber(TimeValues(RowIndex), TimeValues(RowIndex), TimeValues(RowIndex), ComponentData.OutputData.Digits)
                                         End If
                                     Else
-                                        TempTempValStr = GetSpecialOutputText(TempValues(RowIndex))
+                                        CellText = GetSpecialOutputText(TempValues(RowIndex))
                                     End If
                                 End If
 
                                 ' Station and elevation columns come first, so the value columns
-                                ' are shifted right by PipeIsMaxMinNum. Example: with a header and
+                                ' are shifted right by NumStationElevCols. Example: with a header and
                                 ' both of those columns, the first max value goes to ColField + 3
                                 ' and its time to ColField + 4.
-                                CheckForCellData(ExcelWorkbook.Name, ExcelWorksheet, WhatDataIsOverwritten.Data, ExportItemRow, RowField + ParamRowIndex + NewUnitLine + RowIndex - 1, ColField + NewColOffset + ColOffset + ColumnIndex + PipeIsMaxMinNum)
-                                ExcelWorksheet.Cells(RowField + ParamRowIndex + NewUnitLine + RowIndex - 1, ColField + NewColOffset + ColOffset + ColumnIndex + PipeIsMaxMinNum).Value2 = TempTempValStr
+                                CheckForCellData(ExcelWorkbook.Name, ExcelWorksheet, WhatDataIsOverwritten.Data, ExportItemRow, RowField + ParamRowIndex + NewUnitLine + RowIndex - 1, ColField + NewColOffset + ColOffset + ColumnIndex + NumStationElevCols)
+                                ExcelWorksheet.Cells(RowField + ParamRowIndex + NewUnitLine + RowIndex - 1, ColField + NewColOffset + ColOffset + ColumnIndex + NumStationElevCols).Value2 = CellText
 
                                 ' Each cell comment names the pipe and station, Max. or Min., and
                                 ' the parameter. Time cells add "Time" and use the time units.
@@ -583,10 +583,10 @@ Partial Friend Class ExcelExportManager
 
                                     Select Case TimeLineLoopIndex
                                         Case 1
-                                            ProcessComments(ExcelWorksheet, ExportItemRow, RowField + ParamRowIndex + NewUnitLine + RowIndex - 1, ColField + NewColOffset + ColOffset + ColumnIndex + PipeIsMaxMinNum, CommentString, ExportUnitList.Item(ParamID))
+                                            ProcessComments(ExcelWorksheet, ExportItemRow, RowField + ParamRowIndex + NewUnitLine + RowIndex - 1, ColField + NewColOffset + ColOffset + ColumnIndex + NumStationElevCols, CommentString, ExportUnitList.Item(ParamID))
                                         Case 2
                                             CommentString = CommentString & " " & LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Time", "", "", "", "", "", "")
-                                            ProcessComments(ExcelWorksheet, ExportItemRow, RowField + ParamRowIndex + NewUnitLine + RowIndex - 1, ColField + NewColOffset + ColOffset + ColumnIndex + PipeIsMaxMinNum, CommentString, ComponentData.TransientControl.TimeUnits)
+                                            ProcessComments(ExcelWorksheet, ExportItemRow, RowField + ParamRowIndex + NewUnitLine + RowIndex - 1, ColField + NewColOffset + ColOffset + ColumnIndex + NumStationElevCols, CommentString, ComponentData.TransientControl.TimeUnits)
                                     End Select
 
                                 End If

@@ -21,7 +21,7 @@ Partial Friend Class ExcelExportManager
         Dim ColIndex As Integer
         Dim TagSortedList As SortedList(Of Integer, Integer)
         Dim UnitsList As List(Of String), ParameterIDList As List(Of Integer)
-        Dim ParameterList As List(Of Integer)
+        Dim UnitFamilyList As List(Of Integer)
         Dim LocalIndex1 As Integer
         Dim Pipe As PipeData, TagIndex As Integer
         Dim Comment As String, Col_Save As Integer
@@ -30,12 +30,12 @@ Partial Friend Class ExcelExportManager
         Dim ExtraHeader As String
         Dim LocationFactor_NoExcel As Single, IsTotalPress As Boolean
         Dim SaveCol As Integer, MaxMinSelection As GlobalDeclarations.MaxMinEnum
-        Dim IsDensity As Boolean, LoopMaxMin As Integer
-        Dim DimService As Integer
+        Dim IsMaxPctPass As Boolean, LoopMaxMin As Integer
+        Dim TagCount As Integer
         Dim Units As String
-        Dim MinValue As Single, MaxValue As Single, ParameterUnits As String, MaxMinTime As Integer
-        Dim RawMaxMinValueArray() As Double, CellValue As String, RUnitVals() As Long, LogicalRow As Integer
-        Dim LocationValueLocal_NoExcel() As Double
+        Dim MinValue As Single, MaxValue As Single, ParameterUnits As String, MaxMinStation As Integer
+        Dim RawMaxMinValueArray() As Double, CellValue As String, StationValues() As Long, LogicalRow As Integer
+        Dim TimeValues() As Double
         Dim UnitFamilyIndex As Integer, NumExtraMaxMin As Integer, k As Integer
         Dim MaxMinHeader As String, MaxMinComment As String
         Dim LoopItemNum As Integer, ColOffset As Integer
@@ -43,7 +43,7 @@ Partial Friend Class ExcelExportManager
 
         TagSortedList = New SortedList(Of Integer, Integer)
         ParameterIDList = New List(Of Integer)
-        ParameterList = New List(Of Integer)
+        UnitFamilyList = New List(Of Integer)
         UnitsList = New List(Of String)
 
         NumExtraMaxMin = 1
@@ -56,26 +56,26 @@ Partial Friend Class ExcelExportManager
                 TagIndex = PipeIndexFromTag(ExportItem.ObjectTag)
                 TagSortedList.Add(ExportItem.ObjectTag, TagIndex)
                 ParameterIDList.Add(ExportItem.ParameterID)
-                ParameterList.Add(ExportItem.UnitFamily)
+                UnitFamilyList.Add(ExportItem.UnitFamily)
                 UnitsList.Add(ExportItem.Units)
 
             ' All objects of the source type, one parameter.
             Case CodeBase.ExcelExportItem.ExportTypeEnum.FormTotal
                 TagSortedList = FileIO_Mod.GetSortedTagIndexList(ExportItem.SourceObjectType)
                 ParameterIDList.Add(ExportItem.ParameterID)
-                ParameterList.Add(ExportItem.UnitFamily)
+                UnitFamilyList.Add(ExportItem.UnitFamily)
                 UnitsList.Add(ExportItem.Units)
 
             ' One pipe, every output parameter of its type.
             Case CodeBase.ExcelExportItem.ExportTypeEnum.SingleObject
                 TagIndex = PipeIndexFromTag(ExportItem.ObjectTag)
                 TagSortedList.Add(ExportItem.ObjectTag, TagIndex)
-                FileIO_Mod.GetListOfOutputParams(ExportItem.SourceObjectType, ParameterIDList, ParameterList, UnitsList, 0)
+                FileIO_Mod.GetListOfOutputParams(ExportItem.SourceObjectType, ParameterIDList, UnitFamilyList, UnitsList, 0)
 
             ' All objects of the source type, every output parameter.
             Case CodeBase.ExcelExportItem.ExportTypeEnum.TotalComponent
                 TagSortedList = FileIO_Mod.GetSortedTagIndexList(ExportItem.SourceObjectType)
-                FileIO_Mod.GetListOfOutputParams(ExportItem.SourceObjectType, ParameterIDList, ParameterList, UnitsList, 0)
+                FileIO_Mod.GetListOfOutputParams(ExportItem.SourceObjectType, ParameterIDList, UnitFamilyList, UnitsList, 0)
         End Select
 
 
@@ -228,13 +228,13 @@ Partial Friend Class ExcelExportManager
         'Process the Data Table
         '******************************************
 
-        DimService = TagSortedList.Count
+        TagCount = TagSortedList.Count
 
         ' Slots are 1-based and index 0 is never filled. Only pipes with ShowInOutput <> 0 take a
         ' slot, in tag order.
-        ReDim RawMaxMinValueArray(DimService)
-        ReDim LocationValueLocal_NoExcel(DimService)
-        ReDim RUnitVals(DimService)
+        ReDim RawMaxMinValueArray(TagCount)
+        ReDim TimeValues(TagCount)
+        ReDim StationValues(TagCount)
 
         ParameterUnits = "None" : IsTotalPress = False : TimeUnits = ComponentData.TransientControl.TimeUnits
         UnitFamilyIndex = 0
@@ -280,7 +280,7 @@ Partial Friend Class ExcelExportManager
 
                 'Begin to loop through max/min variables
 
-                IsDensity = False
+                IsMaxPctPass = False
                 For LoopMaxMin = 1 To 2 'Max, Min
 
                     If LoopMaxMin = 1 Then
@@ -289,11 +289,11 @@ Partial Friend Class ExcelExportManager
                         MaxMinSelection = GlobalDeclarations.MaxMinEnum.MinFlag
                     End If
 
-                    IsDensity = False
+                    IsMaxPctPass = False
                     If ParameterIDList.Item(k) = OutputParamsEnum.paramPipeMaxMinPercent And LoopMaxMin = 2 Then 'checks Max/Min Solids and makes corrections if necessary
-                        IsDensity = True
+                        IsMaxPctPass = True
                         ' The percent parameter never reads minimum data. Its second pass re-reads
-                        ' the maximum, is flagged IsDensity, and is labelled "Max. Pct." in the
+                        ' the maximum, is flagged IsMaxPctPass, and is labelled "Max. Pct." in the
                         ' headers and comments.
                         MaxMinSelection = GlobalDeclarations.MaxMinEnum.MaxFlag 'moved the MaxFlag here so min % is calculated properly
                     End If
@@ -307,15 +307,15 @@ Partial Friend Class ExcelExportManager
                         If Pipe.ShowInOutput <> 0 Then
                             ColIndex += 1
 
-                            ' After this call MaxMinTime holds the station of the extreme, which
+                            ' After this call MaxMinStation holds the station of the extreme, which
                             ' fills the Station column; the Time column comes from
                             ' GetMaxMinSummaryExcelTime instead. CInt rounds the factor to a whole
                             ' number before it is passed to the read.
-                            RawMaxMinValueArray(ColIndex) = FileIO_Mod.GetMaxMinSummaryExcelValues(NumExtraMaxMin, CInt(LocationFactor_NoExcel), ParameterIDList.Item(k), LocalIndex1, MaxMinTime, MaxMinSelection, ParameterUnits)
-                            RUnitVals(ColIndex) = MaxMinTime
-                            LocationValueLocal_NoExcel(ColIndex) = FileIO_Mod.GetMaxMinSummaryExcelTime(NumExtraMaxMin, ParameterIDList.Item(k), LocalIndex1, MaxMinTime, MaxMinSelection)
+                            RawMaxMinValueArray(ColIndex) = FileIO_Mod.GetMaxMinSummaryExcelValues(NumExtraMaxMin, CInt(LocationFactor_NoExcel), ParameterIDList.Item(k), LocalIndex1, MaxMinStation, MaxMinSelection, ParameterUnits)
+                            StationValues(ColIndex) = MaxMinStation
+                            TimeValues(ColIndex) = FileIO_Mod.GetMaxMinSummaryExcelTime(NumExtraMaxMin, ParameterIDList.Item(k), LocalIndex1, MaxMinStation, MaxMinSelection)
 
-                            If IsDensity Then 'max/min percent of solids
+                            If IsMaxPctPass Then 'max/min percent of solids
                                 ' Turns the raw value into a percent of one section's volume. For
                                 ' example, a length of 1000, an area of 2 and 10 sections give 200
                                 ' per section, so a raw 50 becomes 25. A zero length, area or
@@ -326,7 +326,7 @@ Partial Friend Class ExcelExportManager
                                 LocationFactor_NoExcel = 1.0F
                                 'This mess handles the doubling for max and min when solids
                                 'fall out of suspension for solids transport or settling self cleaning
-                                If MaxMinTime = 0 Or MaxMinTime = Pipe.NSections Then
+                                If MaxMinStation = 0 Or MaxMinStation = Pipe.NSections Then
                                     RawMaxMinValueArray(ColIndex) = RawMaxMinValueArray(ColIndex) * 2
                                 End If
                             End If
@@ -369,10 +369,10 @@ Partial Friend Class ExcelExportManager
                             ElseIf LoopItemNum = 2 Then
                                 ' Passing the time as its own minimum and maximum formats each
                                 ' time on its own range.
-                                CellValue = CommonNumbers.FormattedNumber(LocationValueLocal_NoExcel(LogicalRow), LocationValueLocal_NoExcel(LogicalRow), LocationValueLocal_NoExcel(LogicalRow), ComponentData.OutputData.Digits)
+                                CellValue = CommonNumbers.FormattedNumber(TimeValues(LogicalRow), TimeValues(LogicalRow), TimeValues(LogicalRow), ComponentData.OutputData.Digits)
                             ElseIf LoopItemNum = 3 Then
                                 ' Option Strict Off lets the Long station convert to text here.
-                                CellValue = RUnitVals(LogicalRow)
+                                CellValue = StationValues(LogicalRow)
                             End If
 
                             CheckForCellData(ExcelWorkbook.Name, ExcelWorksheet, WhatDataIsOverwritten.Data, ExportItemRow, StartCellRow + Line1RowOffset + UnitsRowOffset + LogicalRow - 1, StartCellColumn + Line1ColumnOffset + UnitsColumnOffset + SaveCol)

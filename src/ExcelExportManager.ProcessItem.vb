@@ -30,7 +30,7 @@ Partial Friend Class ExcelExportManager
 		Dim k As Integer
 
 		Dim StartIndex As Integer
-		Dim StartIndex1 As Integer
+		Dim ObjIndex As Integer
 		Dim KOffset As Integer
 
 		Dim StartColumnOffset As Integer
@@ -393,37 +393,37 @@ Partial Friend Class ExcelExportManager
 
 				' *** now record a comment alongside the the cell if requested*******************
 				If ExportItem.ExcelComments = True Then
-					StartIndex1 = ObjTagIndexList.Values.Item(j)
-					Dim ermmm As String
+					ObjIndex = ObjTagIndexList.Values.Item(j)
+					Dim CommentText As String
 					Select Case ExportItem.SourceObjectType
 						Case objtypePipe, objtypePipeInternal, objtypeSlurryOutput, objtypePipeHTOutput, objtypeSizingSizingTable, objtypeCostReportPipes
-							With PipeObj(StartIndex1)
-								ermmm = .NumberAndName(True, 1, False)
+							With PipeObj(ObjIndex)
+								CommentText = .NumberAndName(True, 1, False)
 							End With
 						Case objtypeForceSet
-							ermmm = ForceSetManager(StartIndex1).NumberAndName & " " & GetParameterHeaderNoUnits(ExportItem.SourceObjectType, ParamIDList.Item(k))
+							CommentText = ForceSetManager(ObjIndex).NumberAndName & " " & GetParameterHeaderNoUnits(ExportItem.SourceObjectType, ParamIDList.Item(k))
 						Case Else
-							With JctObj(StartIndex1)
-								ermmm = .NumberAndName(True, 1, False)
+							With JctObj(ObjIndex)
+								CommentText = .NumberAndName(True, 1, False)
 								Dim ValveNumber As String
 								' Same valve label as the header: the connected pipe number,
 								' chosen by the sign of ObjectTag.
-								If ExportItem.SourceObjectType = objtypeValveSummary And JctObj(StartIndex1).JctType = JunctionType.optjctTypeCostValve Then
+								If ExportItem.SourceObjectType = objtypeValveSummary And JctObj(ObjIndex).JctType = JunctionType.optjctTypeCostValve Then
 									If ExportItem.ObjectTag < 0 Then
-										ValveNumber = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(StartIndex1).PipeNumber(3))), False)
+										ValveNumber = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(ObjIndex).PipeNumber(3))), False)
 									Else
-										ValveNumber = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(StartIndex1).PipeNumber(2))), False)
+										ValveNumber = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(ObjIndex).PipeNumber(2))), False)
 									End If
 								Else
 									ValveNumber = ""
 								End If
-								ermmm = .NumberAndName(True, 1, False) & ValveNumber
-								ermmm = ermmm & " " & GetParameterHeaderNoUnits(ExportItem.SourceObjectType, ParamIDList.Item(k))
+								CommentText = .NumberAndName(True, 1, False) & ValveNumber
+								CommentText = CommentText & " " & GetParameterHeaderNoUnits(ExportItem.SourceObjectType, ParamIDList.Item(k))
 							End With
 					End Select
 					' Junction comments carry the parameter name as well. Pipe comments carry only
 					' the object name.
-					ProcessComments(ExcelWorksheet, ExportItemRow, DataRow + j, DataColumn + KOffset, ermmm, ParamOutputUnitsList.Item(k))
+					ProcessComments(ExcelWorksheet, ExportItemRow, DataRow + j, DataColumn + KOffset, CommentText, ParamOutputUnitsList.Item(k))
 				End If
 
 			Next j     ' For each Objtype

@@ -489,7 +489,7 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                         ' the row goes on to export.
                         If LastPipeIndex = 0 And Not (bIsGraph Or bIsGSC Or bIsCostReport) Then
                             Dim ObjNameAndNumber As String         ''Junction name, etc
-                            Dim ObjIndexFromTag As String
+                            Dim SortedObjTag As String
 
                             Select Case tempExportItem.SourceObjectType
                                 Case ObjTypesEnum.objtypePipe, ObjTypesEnum.objtypePipeInternal,
@@ -503,8 +503,8 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                                     For Each value In PipeSort
                                         If value = 0 Then Continue For
                                         ObjNameAndNumber = GetObjNameAndNumber(ObjTypesEnum.objtypePipe, value, NumRegistrySortedPipes, PipeSort)
-                                        ObjIndexFromTag = GetSortedObjTag(ObjTypesEnum.objtypePipe, value)
-                                        If ObjIndexFromTag = tempExportItem.ObjectTag Then
+                                        SortedObjTag = GetSortedObjTag(ObjTypesEnum.objtypePipe, value)
+                                        If SortedObjTag = tempExportItem.ObjectTag Then
                                             AddError("The pipe """ & ObjNameAndNumber & """ could not be found in this scenario. Could not export row " & CurrentRowsArrayIndexCount + 1 & ".")
                                             HasError = True
                                             Exit For
@@ -515,11 +515,11 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                                     For Each JctSortIndex In JctSort
                                         If JctSortIndex = 0 Then Continue For
                                         ObjNameAndNumber = GetObjNameAndNumber(ObjTypesEnum.objtypeJct, JctSortIndex, NumRegistrySortedJct, JctSort)
-                                        ObjIndexFromTag = GetSortedObjTag(ObjTypesEnum.objtypeJct, JctSortIndex)
+                                        SortedObjTag = GetSortedObjTag(ObjTypesEnum.objtypeJct, JctSortIndex)
                                         Dim CurrentJctType As JunctionTypeEnum = GetSortedJctType(JctSortIndex)
                                         Dim BranchNotationString As String = ""
 
-                                        If ObjIndexFromTag = tempExportItem.ObjectTag Then
+                                        If SortedObjTag = tempExportItem.ObjectTag Then
                                             '' Only want ending pipe for three way valves in error message
                                             '  the Junction Sort is triggering on each pipe id attributed to that junction and creating multiple issuse at present
                                             ' So added check to only work on the valve on the run leg and then add the outer "legs" number to the common error message.
