@@ -75,8 +75,7 @@ Partial Friend Class ExcelExportManager
         ' reported as a collision. CollisionOverwriteList must be created before the first
         ' call.
         If Not CollisionOverwriteList.ContainsKey(ExcelWorksheet.Name) Then
-            Dim NewCellList As New List(Of String)
-            CollisionOverwriteList.Add(ExcelWorksheet.Name, NewCellList)
+            CollisionOverwriteList.Add(ExcelWorksheet.Name, New List(Of String))
         End If
 
         If CollisionOverwriteList(ExcelWorksheet.Name).Contains(CellRef) Then

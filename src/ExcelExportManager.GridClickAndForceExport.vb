@@ -226,9 +226,7 @@ Partial Friend Class ExcelExportManager
                     ' Index 0 of the display order is not searched.
                     For SearchIndex = 1 To DisplayOrder.Length - 1
                         With DisplayOrder(SearchIndex)
-                            Dim SearchCol As Integer = Integer.MinValue
-                            SearchCol = QuickGrid.MouseDownCol
-                            If .GridColumn + UseColumn = SearchCol Then
+                            If .GridColumn + UseColumn = QuickGrid.MouseDownCol Then
                                 ParameterIDReturned = .ParamID
                                 UnitsReturned = .OutputDisplayUnits
                                 Exit For

@@ -36,7 +36,6 @@ Partial Friend Class ExcelExportManager
 
         Dim LabelString As String
         Dim StationElevText As String
-        Dim TimeStep As Integer
 
         Dim VectValLen As Integer
 
@@ -332,7 +331,6 @@ Partial Friend Class ExcelExportManager
                     Next
                     Call Find_MaxMin_AbsoluteValues_In_Array(TempValues, TempValues.Length - 1, MinValue, MaxValue)
 
-                    TimeStep = RowCounter
                     RowCounter = 1
 
                     For VectValLen = 1 To TempValues.Length - 1

@@ -22,7 +22,7 @@ Partial Friend Class ExcelExportManager
         Dim TagSortedList As SortedList(Of Integer, Integer)
         Dim UnitsList As List(Of String), ParameterIDList As List(Of Integer)
         Dim UnitFamilyList As List(Of Integer)
-        Dim LocalIndex1 As Integer
+        Dim PipeIndex As Integer
         Dim Pipe As PipeData, TagIndex As Integer
         Dim Comment As String, Col_Save As Integer
         Dim PipeTag As Integer
@@ -299,10 +299,9 @@ Partial Friend Class ExcelExportManager
                     End If
 
                     ColIndex = 0
-                    For Each def As Integer In TagSortedList.Values
-                        LocalIndex1 = def
+                    For Each PipeIndex In TagSortedList.Values
 
-                        Pipe = PipeObj(LocalIndex1)
+                        Pipe = PipeObj(PipeIndex)
 
                         If Pipe.ShowInOutput <> 0 Then
                             ColIndex += 1
@@ -311,9 +310,9 @@ Partial Friend Class ExcelExportManager
                             ' fills the Station column; the Time column comes from
                             ' GetMaxMinSummaryExcelTime instead. CInt rounds the factor to a whole
                             ' number before it is passed to the read.
-                            RawMaxMinValueArray(ColIndex) = FileIO_Mod.GetMaxMinSummaryExcelValues(NumExtraMaxMin, CInt(LocationFactor_NoExcel), ParameterIDList.Item(k), LocalIndex1, MaxMinStation, MaxMinSelection, ParameterUnits)
+                            RawMaxMinValueArray(ColIndex) = FileIO_Mod.GetMaxMinSummaryExcelValues(NumExtraMaxMin, CInt(LocationFactor_NoExcel), ParameterIDList.Item(k), PipeIndex, MaxMinStation, MaxMinSelection, ParameterUnits)
                             StationValues(ColIndex) = MaxMinStation
-                            TimeValues(ColIndex) = FileIO_Mod.GetMaxMinSummaryExcelTime(NumExtraMaxMin, ParameterIDList.Item(k), LocalIndex1, MaxMinStation, MaxMinSelection)
+                            TimeValues(ColIndex) = FileIO_Mod.GetMaxMinSummaryExcelTime(NumExtraMaxMin, ParameterIDList.Item(k), PipeIndex, MaxMinStation, MaxMinSelection)
 
                             If IsMaxPctPass Then 'max/min percent of solids
                                 ' Turns the raw value into a percent of one section's volume. For
@@ -343,7 +342,7 @@ Partial Friend Class ExcelExportManager
                             End If
                         End If
                         Pipe = Nothing
-                    Next def
+                    Next PipeIndex
 
                     ' These extremes are passed to FormattedNumber so every value in the column is
                     ' formatted against the same range.

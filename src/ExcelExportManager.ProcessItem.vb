@@ -67,7 +67,6 @@ Partial Friend Class ExcelExportManager
 				ParamOutputUnitsList.Add(ExportItem.Units)
 
 			Case ExcelExportManager.DataExportTypeEnum.AllObjectsSingleOutputMultiplesTimesteps
-				Dim rval As ComponentData.objtypesEnum = ExportItem.SourceObjectType
 				' Replaces the list, so the rows follow the order of its keys.
 				ObjTagIndexList = GetSortedTagIndexList(ExportItem.SourceObjectType)
 				ParamIDList.Add(ExportItem.ParameterID)
@@ -88,7 +87,6 @@ Partial Friend Class ExcelExportManager
 				End Select
 
 			Case ExcelExportManager.DataExportTypeEnum.AllObjectsMultipleOutputsSingleTimestep
-				Dim rval As ComponentData.objtypesEnum = ExportItem.SourceObjectType
 				ObjTagIndexList = GetSortedTagIndexList(ExportItem.SourceObjectType)
 
 				GetListOfOutputParams(ExportItem.SourceObjectType, ParamIDList, ParamUnitFamilyList, ParamOutputUnitsList, 0)

@@ -31,8 +31,7 @@ Partial Friend Class ExcelExportManager
         ' 60 = 210.
         Dim x As Single = (screenWidth / 2) - (frm.Width / 2)
         Dim y As Single = (screenHeight / 4) - (frm.Height / 2)
-        Dim p As New System.Drawing.Point(x, y)
-        frm.Location = p
+        frm.Location = New System.Drawing.Point(x, y)
 
         frm.Show()
 
@@ -525,9 +524,9 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                                             ' So added check to only work on the valve on the run leg and then add the outer "legs" number to the common error message.
                                             If CurrentJctType = JunctionTypeEnum.THREE_WAY_VALVE Then
                                                 If tempExportItem.ObjectTag > 0 Then
-                                                    BranchNotationString = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(JctSortIndex).PipeNumber(2))).ToString, False)
+                                                    BranchNotationString = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(JctSortIndex).PipeNumber(2))), False)
                                                 Else
-                                                    BranchNotationString = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(JctSortIndex).PipeNumber(3))).ToString, False)
+                                                    BranchNotationString = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(JctSortIndex).PipeNumber(3))), False)
                                                 End If
                                             End If
                                             AddError("The junction """ & ObjNameAndNumber & BranchNotationString & """ could not be found in this scenario. Could not export row " & CurrentRowsArrayIndexCount + 1 & ".")
