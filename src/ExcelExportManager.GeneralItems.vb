@@ -66,30 +66,30 @@ Partial Friend Class ExcelExportManager
 
             ' Parameter IDs map to fixed fields. Numbers 13 and 14 are list items and are handled
             ' after the Select.
-            Case 0
+            Case ExcelExportGeneralInformationEnum.ModelTitle
                 DataString = LanguageObj.GetLangString(GlobalDeclarations.LangGroupEnum.langgroupSOLUTION_INFO, "Title") & ": " & ComponentData.OutputData.Title.Trim
 
 
-            Case 1
+            Case ExcelExportGeneralInformationEnum.AnalysisRunDateTime
                 DataString = LanguageObj.GetLangString(GlobalDeclarations.LangGroupEnum.langgroupSOLUTION_INFO, "Analysis run on") & ": " & SolveMod.StartDateAndTime
 
 
-            Case 2
+            Case ExcelExportGeneralInformationEnum.InputFileName
                 DataString = LanguageObj.GetLangString(GlobalDeclarations.LangGroupEnum.langgroupSOLUTION_INFO, "Input File") & ": " & GlobalDeclarations.ProjectPathName
 
-            Case 3
+            Case ExcelExportGeneralInformationEnum.OutputFileName
                 DataString = LanguageObj.GetLangString(GlobalDeclarations.LangGroupEnum.langgroupSOLUTION_INFO, "Output File") & ": " & ComponentData.ScenarioMgr.Scenario(ComponentData.ScenarioMgr.CurrentNumber).TransientOutputFileNameFullPath
 
 
-            Case 4
+            Case ExcelExportGeneralInformationEnum.ScenarioName
                 DataString = LanguageObj.GetLangString(GlobalDeclarations.LangGroupEnum.langgroupSOLUTION_INFO, "Scenario") & ": " & ComponentData.ScenarioMgr.Scenario(ComponentData.ScenarioMgr.CurrentNumber).Name
 
             ' Same "Scenario" label as ID 4, but with the full path instead of the name.
-            Case 5
+            Case ExcelExportGeneralInformationEnum.ScenarioFullPathName
                 DataString = LanguageObj.GetLangString(GlobalDeclarations.LangGroupEnum.langgroupSOLUTION_INFO, "Scenario") & ": " & ComponentData.ScenarioMgr.Scenario(ComponentData.ScenarioMgr.CurrentNumber).FullPath
 
 
-            Case 6
+            Case ExcelExportGeneralInformationEnum.FluidLibrary
                 ' The library comes from ProjectFluid(1) only. A fluid type not listed here leaves
                 ' DataString unset.
                 Select Case ComponentData.SystemData.ProjectFluid(1).FluidType
@@ -112,7 +112,7 @@ Partial Friend Class ExcelExportManager
                 End Select
 
 
-            Case 7
+            Case ExcelExportGeneralInformationEnum.FluidName
                 With ComponentData.SystemData.ProjectFluid(1)
                     Select Case ComponentData.SystemData.ProjectFluid(1).FluidType
                         Case FluidLibraryConstants.HARLEM
@@ -132,7 +132,7 @@ Partial Friend Class ExcelExportManager
 
                 End With
 
-            Case 8
+            Case ExcelExportGeneralInformationEnum.FluidPressure
                 With ComponentData.SystemData
                     Select Case ComponentData.SystemData.ProjectFluid(1).FluidType
                         ' Pressure applies only to these libraries. RENVEVIA_STANDARD, HARLEM and
@@ -152,7 +152,7 @@ Partial Friend Class ExcelExportManager
                 End With
 
 
-            Case 9
+            Case ExcelExportGeneralInformationEnum.FluidTemperature
                 With ComponentData.SystemData
                     Select Case ComponentData.SystemData.ProjectFluid(1).FluidType
                         Case FluidLibraryConstants.HARLEM
@@ -182,7 +182,7 @@ Partial Friend Class ExcelExportManager
 
                 End With
 
-            Case 10
+            Case ExcelExportGeneralInformationEnum.FluidDensity
                 If UnitsExist(ComponentData.SystemData.DensityUnits) = True Then
                     DataString = DefaultLabel & LanguageObj.GetLangString(GlobalDeclarations.LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Density") & "= " & ToSTR(ComponentData.SystemData.Density) & " " & ComponentData.SystemData.DensityUnits
                 Else
@@ -190,7 +190,7 @@ Partial Friend Class ExcelExportManager
                 End If
 
 
-            Case 11
+            Case ExcelExportGeneralInformationEnum.FluidViscosity
                 If UnitsExist(ComponentData.SystemData.ViscosityUnits) = True Then
                     DataString = DefaultLabel & LanguageObj.GetLangString(GlobalDeclarations.LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Viscosity") & "= " & ToSTR(ComponentData.SystemData.Viscosity) & " " & ComponentData.SystemData.ViscosityUnits
                 Else
@@ -198,7 +198,7 @@ Partial Friend Class ExcelExportManager
                 End If
 
 
-            Case 12
+            Case ExcelExportGeneralInformationEnum.FluidVaporPressure
                 If UnitsExist(ComponentData.SystemData.VaporPressureUnits) = True Then
                     DataString = DefaultLabel & LanguageObj.GetLangString(GlobalDeclarations.LangGroupEnum.langgroupSYSTEM_PROPERTIES, "Vapor Pressure") & "= " & ToSTR(ComponentData.SystemData.VaporPressure) & " " & ComponentData.SystemData.VaporPressureUnits
                 Else
@@ -206,11 +206,11 @@ Partial Friend Class ExcelExportManager
                 End If
 
             ' Writes only the cost library block of the general output, not the whole list.
-            Case 14     'The following cost libraries were used: (from the cost library index sheet)
+            Case ExcelExportGeneralInformationEnum.LibrarySources     'The following cost libraries were used: (from the cost library index sheet)
                 LibrarySourcesList = GetLibrarySourcesList()
 
 
-            Case 13
+            Case ExcelExportGeneralInformationEnum.AllGeneralAreaInformation
                 ' Copies every line of the general output list box so the lines can be written one
                 ' per row.
                 GeneralOutputList = New List(Of String)

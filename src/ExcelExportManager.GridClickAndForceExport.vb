@@ -251,7 +251,7 @@ Partial Friend Class ExcelExportManager
                         End If
                     Next n
 
-                    If OutputData.MaxMinTransientType = 1 Or SingleColumnTrans = 0 Then
+                    If OutputData.MaxMinTransientType = OutputListControl.eRuntimeOrMaxMin.ShowSummary Or SingleColumnTrans = 0 Then
                         For SearchIndex = 1 To DisplayOrder.Length - 1
                             With DisplayOrder(SearchIndex)
                                 Dim SearchCol As Integer = Integer.MinValue
@@ -333,7 +333,7 @@ Partial Friend Class ExcelExportManager
                 Else
                     ' With SelectExisting and the manager set not to open, the duplicate is
                     ' dropped and only this message is shown.
-                    ShowMessage("This item already exists in the Excel Export Manager. It will not be added because you have chosen not to open the Excel Export Manager when adding items.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Nothing, -1, MessageBoxDefaultButton.Button1, Nothing, 0)
+                    ShowMessage("This item already exists in the Excel Export Manager. It will not be added because you have chosen not to open the Excel Export Manager when adding items.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Nothing, HelpSource.HelpEnum.None, MessageBoxDefaultButton.Button1, Nothing, 0)
                 End If
 
             Case ExcelExportManager.ExcelExportExistingItemEnum.Ask

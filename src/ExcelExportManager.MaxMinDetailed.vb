@@ -60,22 +60,22 @@ Partial Friend Class ExcelExportManager
         ' Types 0 and 2 export one pipe, and types 1 and 3 export every object of the source type.
         ' Types 0 and 1 export one parameter, and types 2 and 3 export the full output list.
         Select Case ExportItem.ExportType
-            Case 0
+            Case DataExportTypeEnum.SingleObjectSingleOutputMultipleTimesteps
                 ObjIndex = PipeIndexFromTag(ExportItem.ObjectTag)
                 PipeCollection.Add(Key:=ExportItem.ObjectTag, Value:=ObjIndex)
                 ExportParamIDList.Add(ExportItem.ParameterID)
                 UnitFamilyList.Add(ExportItem.UnitFamily)
                 ExportUnitList.Add(ExportItem.Units)
-            Case 1
+            Case DataExportTypeEnum.AllObjectsSingleOutputMultiplesTimesteps
                 PipeCollection = GetSortedTagIndexList(ExportItem.SourceObjectType)
                 ExportParamIDList.Add(ExportItem.ParameterID)
                 UnitFamilyList.Add(ExportItem.UnitFamily)
                 ExportUnitList.Add(ExportItem.Units)
-            Case 2
+            Case DataExportTypeEnum.SingleObjectMultipleOutputsSingleTimestep
                 ObjIndex = PipeIndexFromTag(ExportItem.ObjectTag)
                 PipeCollection.Add(Key:=ExportItem.ObjectTag, Value:=ObjIndex)
                 GetListOfOutputParams(ExportItem.SourceObjectType, ExportParamIDList, UnitFamilyList, ExportUnitList, 0)
-            Case 3
+            Case DataExportTypeEnum.AllObjectsMultipleOutputsSingleTimestep
                 PipeCollection = GetSortedTagIndexList(ExportItem.SourceObjectType)
                 GetListOfOutputParams(ExportItem.SourceObjectType, ExportParamIDList, UnitFamilyList, ExportUnitList, 0)
         End Select
@@ -190,7 +190,7 @@ Partial Friend Class ExcelExportManager
                             With LanguageObj
                                 CommentLine1 = .GetLangString(LangGroupEnum.langgroupGENERAL, "Min.", "", "", "", "", "", "")
                                 ' above will supply "Min."  below must supply "Max. Pct."
-                                If ExportParamIDList.Item(ParamID) = 14 Then
+                                If ExportParamIDList.Item(ParamID) = OutputParamsEnum.paramPipeMaxMinPercent Then
                                     CommentLine1 = .GetLangString(LangGroupEnum.langgroupGENERAL, "Max. Pct.", "", "", "", "", "", "")
                                 End If
                             End With
@@ -252,7 +252,7 @@ Partial Friend Class ExcelExportManager
                         Case Else
                             For MaxMinLoopIndex = 1 To 2
                                 If MaxMinLoopIndex = 2 Then
-                                    If ExportParamIDList.Item(ParamID) = 14 Then
+                                    If ExportParamIDList.Item(ParamID) = OutputParamsEnum.paramPipeMaxMinPercent Then
                                         ' Param 14's second pair is a percentage, so its unit cell
                                         ' is blank.
                                         CheckForCellData(ExcelWorkbook.Name, ExcelWorksheet, WhatDataIsOverwritten.Units, ExportItemRow, RowField + ParamRowIndex, ColField + NewColOffset + ColOffsetRevised)
@@ -354,7 +354,7 @@ Partial Friend Class ExcelExportManager
             If IsPipeParamMaxMin(ExportParamIDList.Item(ParamID)) AndAlso (Not IsPipeTransParamSSLOnly(ExportParamIDList.Item(ParamID)) OrElse IsSettlingSlurryMode()) Then
                 Select Case ExportParamIDList.Item(ParamID)
                     ' This flag selects scientific notation when the values are written.
-                    Case 31, 32, 33
+                    Case OutputParamsEnum.paramPipeTransMinMaxPressSSLTot, OutputParamsEnum.paramPipeTransMinMaxPressSSLMV, OutputParamsEnum.paramPipeTransMinMaxPressSSLIGV
                         UseScientificFormat = True
                     Case Else
                         UseScientificFormat = False
@@ -380,7 +380,7 @@ Partial Friend Class ExcelExportManager
                         ' change of units is not a pure scale.
                         ConversionFactor = -1
 
-                    ElseIf ExportParamIDList.Item(ParamID) = 29 Then
+                    ElseIf ExportParamIDList.Item(ParamID) = OutputParamsEnum.paramPipeGrade Then
                         ' Param 29 uses its own ft/ft conversion rather than its family's factor.
                         ConversionFactor = Convert_From_FtPerFt(UnitName)
                     Else
@@ -406,7 +406,7 @@ Partial Friend Class ExcelExportManager
                     ' This is why its header and comments say "Max. Pct." and why its unit cell is
                     ' left blank. The percent is taken from the value in base units, so no
                     ' station of this pass is converted.
-                    If ExportParamIDList.Item(ParamID) = 14 And MaxMinLoopIndex = 2 Then
+                    If ExportParamIDList.Item(ParamID) = OutputParamsEnum.paramPipeMaxMinPercent And MaxMinLoopIndex = 2 Then
                         ' special case for ParamMaxPctFlag
                         IsMaxPctPass = True
                         MaxMinEnumForData = MaxMinEnum.MaxFlag
@@ -486,7 +486,7 @@ Partial Friend Class ExcelExportManager
                                         End If
 
                                     Else
-                                        If ExportParamIDList.Item(ParamID) = 14 And MaxMinEnumForData = MaxMinEnum.MinFlag Then
+                                        If ExportParamIDList.Item(ParamID) = OutputParamsEnum.paramPipeMaxMinPercent And MaxMinEnumForData = MaxMinEnum.MinFlag Then
                                             ' formula for MaxPct -- if actually calculating the pulled pipe min pct
                                             TempValues(TempValuesLen) = (TempValues(TempValuesLen) / (PipeObj(ObjIndex).LengthTotalFeet * PipeObj(ObjIndex).Area(diaChangeEnum.diaSolverReduced))) * 100.0
                                         End If
@@ -571,7 +571,7 @@ Partial Friend Class ExcelExportManager
                                         With LanguageObj
                                             CommentLine1 = .GetLangString(LangGroupEnum.langgroupGENERAL, "Min.", "", "", "", "", "", "")
                                             ' above will supply "Min."  below must supply "Max. Pct."
-                                            If ExportParamIDList.Item(ParamID) = 14 Then
+                                            If ExportParamIDList.Item(ParamID) = OutputParamsEnum.paramPipeMaxMinPercent Then
                                                 CommentLine1 = .GetLangString(LangGroupEnum.langgroupGENERAL, "Max. Pct.", "", "", "", "", "", "")
                                             End If
                                         End With

@@ -469,7 +469,7 @@ Partial Friend Class ExcelExportManager
 			Case objtypeHexSummary
 			Case objtypeTankSummary
 			Case objtypeSlurryOutput
-			Case objtypeCostReport, CType(25, ComponentData.objtypesEnum)
+			Case objtypeCostReport, objtypeCostReportPipes
 		End Select
 
 		Return False

@@ -209,7 +209,7 @@ Partial Friend Class ExcelExportManager
                             ' reaches the outer handler as an unexpected error.
                             If BatchMode = False Then
                                 Dim msg = "The Workbook you selected cannot be found. Do you want to create a new Workbook instead?"
-                                result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, CType(-1, HelpSource.HelpEnum), MessageBoxDefaultButton.Button1, Nothing, 0)
+                                result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, HelpSource.HelpEnum.None, MessageBoxDefaultButton.Button1, Nothing, 0)
                             Else
                                 ' see if we can save as something to see if the path is ok.
 
@@ -297,7 +297,7 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                             Catch ex As Exception
                                 If BatchMode = False Then
                                     Dim msg = $"You are currently editing a cell in{ExcelWorkbook.Name}. Please exit the cell-edit mode and try again."
-                                    result = ShowMessage(msg, MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation, Nothing, CType(-1, HelpSource.HelpEnum), MessageBoxDefaultButton.Button1, Nothing, 0)
+                                    result = ShowMessage(msg, MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation, Nothing, HelpSource.HelpEnum.None, MessageBoxDefaultButton.Button1, Nothing, 0)
                                 Else
                                     result = DialogResult.Cancel
                                     AddError($"You are currently editing a cell in{ExcelWorkbook.Name}. Please exit the cell-edit mode and try again.")
@@ -312,7 +312,7 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                     Catch ex As WorkbookNotFoundException
                         If BatchMode = False Then
                             Dim msg = "The instance of Excel that " & RENVEVIAAppName & " attached to does not contain the Workbook named " & WorkBookPathName & ". Do you want to create a new Workbook instead?"
-                            result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, CType(-1, HelpSource.HelpEnum), MessageBoxDefaultButton.Button1, Nothing, 0)
+                            result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, HelpSource.HelpEnum.None, MessageBoxDefaultButton.Button1, Nothing, 0)
                         Else
                             result = DialogResult.No
                             AddError("The instance of Excel that " & RENVEVIAAppName & " attached to does not contain the Workbook named " & WorkBookPathName & ".")
@@ -328,7 +328,7 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                     Catch ex As COMException
                         If BatchMode = False Then
                             Dim msg = "There is not an instance of Excel that " & RENVEVIAAppName & " can attach to. Do you want to start Excel and create a new Workbook instead?"
-                            result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, CType(-1, HelpSource.HelpEnum), MessageBoxDefaultButton.Button1, Nothing, 0)
+                            result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, HelpSource.HelpEnum.None, MessageBoxDefaultButton.Button1, Nothing, 0)
                         Else
                             result = DialogResult.No
                             AddError("There is not an instance of Excel that " & RENVEVIAAppName & " can attach to.")
