@@ -31,8 +31,7 @@ Partial Friend Class ExcelExportManager
         ' 60 = 210.
         Dim x As Single = (screenWidth / 2) - (frm.Width / 2)
         Dim y As Single = (screenHeight / 4) - (frm.Height / 2)
-        Dim p As New System.Drawing.Point(x, y)
-        frm.Location = p
+        frm.Location = New System.Drawing.Point(x, y)
 
         frm.Show()
 
@@ -210,7 +209,7 @@ Partial Friend Class ExcelExportManager
                             ' reaches the outer handler as an unexpected error.
                             If BatchMode = False Then
                                 Dim msg = "The Workbook you selected cannot be found. Do you want to create a new Workbook instead?"
-                                result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, CType(-1, HelpSource.HelpEnum), MessageBoxDefaultButton.Button1, Nothing, 0)
+                                result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, HelpSource.HelpEnum.None, MessageBoxDefaultButton.Button1, Nothing, 0)
                             Else
                                 ' see if we can save as something to see if the path is ok.
 
@@ -298,7 +297,7 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                             Catch ex As Exception
                                 If BatchMode = False Then
                                     Dim msg = $"You are currently editing a cell in{ExcelWorkbook.Name}. Please exit the cell-edit mode and try again."
-                                    result = ShowMessage(msg, MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation, Nothing, CType(-1, HelpSource.HelpEnum), MessageBoxDefaultButton.Button1, Nothing, 0)
+                                    result = ShowMessage(msg, MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation, Nothing, HelpSource.HelpEnum.None, MessageBoxDefaultButton.Button1, Nothing, 0)
                                 Else
                                     result = DialogResult.Cancel
                                     AddError($"You are currently editing a cell in{ExcelWorkbook.Name}. Please exit the cell-edit mode and try again.")
@@ -313,7 +312,7 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                     Catch ex As WorkbookNotFoundException
                         If BatchMode = False Then
                             Dim msg = "The instance of Excel that " & RENVEVIAAppName & " attached to does not contain the Workbook named " & WorkBookPathName & ". Do you want to create a new Workbook instead?"
-                            result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, CType(-1, HelpSource.HelpEnum), MessageBoxDefaultButton.Button1, Nothing, 0)
+                            result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, HelpSource.HelpEnum.None, MessageBoxDefaultButton.Button1, Nothing, 0)
                         Else
                             result = DialogResult.No
                             AddError("The instance of Excel that " & RENVEVIAAppName & " attached to does not contain the Workbook named " & WorkBookPathName & ".")
@@ -329,7 +328,7 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                     Catch ex As COMException
                         If BatchMode = False Then
                             Dim msg = "There is not an instance of Excel that " & RENVEVIAAppName & " can attach to. Do you want to start Excel and create a new Workbook instead?"
-                            result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, CType(-1, HelpSource.HelpEnum), MessageBoxDefaultButton.Button1, Nothing, 0)
+                            result = ShowMessage(msg, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, Nothing, HelpSource.HelpEnum.None, MessageBoxDefaultButton.Button1, Nothing, 0)
                         Else
                             result = DialogResult.No
                             AddError("There is not an instance of Excel that " & RENVEVIAAppName & " can attach to.")
@@ -489,7 +488,7 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                         ' the row goes on to export.
                         If LastPipeIndex = 0 And Not (bIsGraph Or bIsGSC Or bIsCostReport) Then
                             Dim ObjNameAndNumber As String         ''Junction name, etc
-                            Dim ObjIndexFromTag As String
+                            Dim SortedObjTag As String
 
                             Select Case tempExportItem.SourceObjectType
                                 Case ObjTypesEnum.objtypePipe, ObjTypesEnum.objtypePipeInternal,
@@ -503,8 +502,8 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                                     For Each value In PipeSort
                                         If value = 0 Then Continue For
                                         ObjNameAndNumber = GetObjNameAndNumber(ObjTypesEnum.objtypePipe, value, NumRegistrySortedPipes, PipeSort)
-                                        ObjIndexFromTag = GetSortedObjTag(ObjTypesEnum.objtypePipe, value)
-                                        If ObjIndexFromTag = tempExportItem.ObjectTag Then
+                                        SortedObjTag = GetSortedObjTag(ObjTypesEnum.objtypePipe, value)
+                                        If SortedObjTag = tempExportItem.ObjectTag Then
                                             AddError("The pipe """ & ObjNameAndNumber & """ could not be found in this scenario. Could not export row " & CurrentRowsArrayIndexCount + 1 & ".")
                                             HasError = True
                                             Exit For
@@ -515,19 +514,19 @@ MarkerFromSuccessfulSaveAsGreaterThan100CharacterPaths:
                                     For Each JctSortIndex In JctSort
                                         If JctSortIndex = 0 Then Continue For
                                         ObjNameAndNumber = GetObjNameAndNumber(ObjTypesEnum.objtypeJct, JctSortIndex, NumRegistrySortedJct, JctSort)
-                                        ObjIndexFromTag = GetSortedObjTag(ObjTypesEnum.objtypeJct, JctSortIndex)
+                                        SortedObjTag = GetSortedObjTag(ObjTypesEnum.objtypeJct, JctSortIndex)
                                         Dim CurrentJctType As JunctionTypeEnum = GetSortedJctType(JctSortIndex)
                                         Dim BranchNotationString As String = ""
 
-                                        If ObjIndexFromTag = tempExportItem.ObjectTag Then
+                                        If SortedObjTag = tempExportItem.ObjectTag Then
                                             '' Only want ending pipe for three way valves in error message
                                             '  the Junction Sort is triggering on each pipe id attributed to that junction and creating multiple issuse at present
                                             ' So added check to only work on the valve on the run leg and then add the outer "legs" number to the common error message.
                                             If CurrentJctType = JunctionTypeEnum.THREE_WAY_VALVE Then
                                                 If tempExportItem.ObjectTag > 0 Then
-                                                    BranchNotationString = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(JctSortIndex).PipeNumber(2))).ToString, False)
+                                                    BranchNotationString = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(JctSortIndex).PipeNumber(2))), False)
                                                 Else
-                                                    BranchNotationString = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(JctSortIndex).PipeNumber(3))).ToString, False)
+                                                    BranchNotationString = " " & AddBrackets("P" & ToSTR(Math.Abs(JctObj(JctSortIndex).PipeNumber(3))), False)
                                                 End If
                                             End If
                                             AddError("The junction """ & ObjNameAndNumber & BranchNotationString & """ could not be found in this scenario. Could not export row " & CurrentRowsArrayIndexCount + 1 & ".")
